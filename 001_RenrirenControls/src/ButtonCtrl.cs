@@ -1,0 +1,8 @@
+namespace Renriren.Controls
+{
+    public enum SelectedScheme { Standard, MouseOver, MouseDown }
+    /// <summary>
+    /// Disabled has no matching scheme; IColourTheme offers only a single Disabled colour.
+    /// </summary>
+    public enum ButtonStyleType { Standard, MouseOver, MouseDown, Disabled }
+}

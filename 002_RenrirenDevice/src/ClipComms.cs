@@ -1,0 +1,9 @@
+namespace Renriren.Device
+{
+	public class ClipComms
+	{
+		public ClipComms()
+		{
+		}
+	}
+}

@@ -1,0 +1,10 @@
+namespace Renriren.Device
+{
+    public enum Status
+    {
+        OK,
+        Nag,
+        Warning,
+        Fault
+    }
+}

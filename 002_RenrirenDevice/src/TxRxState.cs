@@ -1,0 +1,11 @@
+namespace Renriren.Device
+{
+    public enum TxRxState
+    {
+        None,
+        Read,
+        Write,
+        ReadError,
+        WriteError
+    }
+}
