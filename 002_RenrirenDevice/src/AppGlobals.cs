@@ -163,7 +163,7 @@ namespace Renriren.Device
             short val = Convert.ToInt16(bytes[0]);
             return val;
         }
-        public static short Int16FromBytes(byte[] bytes, int StartIndex)
+        public static short Int16FromBytes(byte[] bytes, int StartIndex = 0)
         {
             bytes = CropArray(bytes, StartIndex, 2, true);
             short val = BitConverter.ToInt16(bytes, 0);
@@ -182,7 +182,7 @@ namespace Renriren.Device
             Int32 val = BitConverter.ToInt32(bytes, 0);
             return val;
         }
-        public static UInt32 UInt32FromBytes(byte[] bytes, int StartIndex)
+        public static UInt32 UInt32FromBytes(byte[] bytes, int StartIndex = 0)
         {
             bytes = CropArray(bytes, StartIndex, 4, true);
             UInt32 val = BitConverter.ToUInt32(bytes, 0);

@@ -26,6 +26,11 @@ namespace Renriren.Device
         public virtual DeviceType Type { get; set; } = DeviceType.Unknown;
 
         /// <summary>
+        /// The charger the device pairs with; none unless a device family says so.
+        /// </summary>
+        public virtual DeviceType PairedChargerType { get { return DeviceType.Unknown; } }
+
+        /// <summary>
         /// Only a virtual device may take a file name. Setting it otherwise throws
         /// InvalidOperationException, so set IsVirtual first.
         /// </summary>

@@ -65,7 +65,7 @@ namespace  Renriren.Device
                 CreateNewDatabase(path);
             }
 
-            var conFactory = new OleDatabaseConnectionFactory();
+            var conFactory = AppGlobals.DefaultDBFactory ?? new OleDatabaseConnectionFactory();
 
             using (var conn = conFactory.GetConnection(path))
             {
@@ -109,9 +109,10 @@ namespace  Renriren.Device
             string connString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + path;
 
             // Loads the ADOX Catalog COM class by its CLSID. Create then writes an empty Jet 4.0
-            // database file.
+            // database file. Without Jet (the database on the Access stand-in) the stand-in's
+            // Catalog makes the file.
             Type catType = Type.GetTypeFromCLSID(new Guid("00000602-0000-0010-8000-00AA006D2EA4"));
-            var catalog = (Catalog)Activator.CreateInstance(catType);
+            var catalog = AppGlobals.DefaultDBFactory is OleDatabaseConnectionFactory ? (Catalog)Activator.CreateInstance(catType) : new Catalog();
 
             catalog.Create(connString);
         }
@@ -186,7 +187,7 @@ namespace  Renriren.Device
         {
             DataTable data = null;
 
-            var conFactory = new OleDatabaseConnectionFactory();
+            var conFactory = AppGlobals.DefaultDBFactory ?? new OleDatabaseConnectionFactory();
 
             var sql = "SELECT TOP 1 * FROM " + table.Name;
 

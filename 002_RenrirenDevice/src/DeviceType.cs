@@ -31,6 +31,7 @@ namespace Renriren.Device
         TriplePlusPlus,
         DetectivePlus,
         ITest,
-        SprintPro
+        SprintPro,
+        Trio
     }
 }

@@ -1,5 +1,4 @@
 using System.Runtime;
-using Renriren.Comms.Common.Protocol;
 
 namespace Renriren.Device
 {

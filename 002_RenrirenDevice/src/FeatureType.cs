@@ -47,11 +47,14 @@ namespace Renriren.Device
         Bootloader,
         ClearPosSafety,
         IRLearn,
+        DueReporting,
+        ServiceReporting,
+        BumpTest,
         /// <summary>
         /// Minimum shares 0 with ChangeLanguage; the range starts at the first feature.
         /// </summary>
         Minimum = 0, //IO: ZeroTrim, EvtLog, DatLog, 4-20, AOutZero, AOutCal, Ramp, AlarmRelay(with global inhibit), FaultRelay
         // Mimimum T4: SpanAdjust,
-        Maximum = IRLearn
+        Maximum = BumpTest
     }
 }

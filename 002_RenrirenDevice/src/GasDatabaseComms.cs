@@ -167,7 +167,7 @@ namespace Renriren.Device
 		/// The certification argument is dropped and the single-key overload is called with 1 as
 		/// the key.
 		/// </summary>
-		public virtual DataTable GetCharacterisation(int key, int certification) { return GetCharacterisation(key, 1); }
+		public virtual DataTable GetCharacterisation(int key, int certification) { return GetCharacterisation(key); }
 		public virtual DataTable GetCharacterisation(int key) { throw new NotImplementedException(); }
 		public virtual DataTable GetTemperatureCompensation(int tempCompKey) { throw new NotImplementedException(); }
 		public virtual DataTable GetLinearization(int linKey) { throw new NotImplementedException(); }

@@ -1,5 +1,4 @@
 using System;
-using static Renriren.Device.DeviceComms;
 
 namespace Renriren.Device
 {

@@ -113,17 +113,17 @@ namespace Renriren.Device
 			HarmonyIdentification.PCBVersion = 0;
 
 			//Bay Type definitions
-			HarmonyBay(0).SensorType = Renriren.Device.Harmony.BAYTYPE.TOXICDUAL;
-			HarmonyBay(1).SensorType = Renriren.Device.Harmony.BAYTYPE.PELLISTOR;
-			HarmonyBay(2).SensorType = Renriren.Device.Harmony.BAYTYPE.IRSINGLETOXIC;
-			HarmonyBay(3).SensorType = Renriren.Device.Harmony.BAYTYPE.OXYGEN;
+			get_HarmonyBay(0).SensorType = Renriren.Device.Harmony.BAYTYPE.TOXICDUAL;
+			get_HarmonyBay(1).SensorType = Renriren.Device.Harmony.BAYTYPE.PELLISTOR;
+			get_HarmonyBay(2).SensorType = Renriren.Device.Harmony.BAYTYPE.IRSINGLETOXIC;
+			get_HarmonyBay(3).SensorType = Renriren.Device.Harmony.BAYTYPE.OXYGEN;
 
 			//Bay - Channel link
-			HarmonyBay(0).ChannelAID = 1;
-			HarmonyBay(0).ChannelBID = 2;
-			HarmonyBay(1).ChannelAID = 3;
-			HarmonyBay(2).ChannelAID = 4;
-			HarmonyBay(3).ChannelAID = 5;
+			get_HarmonyBay(0).ChannelAID = 1;
+			get_HarmonyBay(0).ChannelBID = 2;
+			get_HarmonyBay(1).ChannelAID = 3;
+			get_HarmonyBay(2).ChannelAID = 4;
+			get_HarmonyBay(3).ChannelAID = 5;
 
 			// Channel 1 goes to bay 0 and channel n goes to bay n-2. For example, channel 2 goes
 			// to bay 0 (the dual toxic bay) and channel 5 goes to bay 3. This matches the
@@ -137,65 +137,65 @@ namespace Renriren.Device
 			for (int chIdx = 0; chIdx < 5; chIdx++)
 			{
 				//Global channel defaults
-				HarmonyChannel(chIdx).CalInterval = 180;
-				HarmonyChannel(chIdx).Alarm1Latching = 2;
-				HarmonyChannel(chIdx).Alarm1Type = 1;
-				HarmonyChannel(chIdx).Alarm2Type = 1;
-				HarmonyChannel(chIdx).DisplayUnits = CharacterisationData.Unit.PPM;
-				HarmonyChannel(chIdx).Alarm1Level = 0;
-				HarmonyChannel(chIdx).Alarm2Level = 0;
-				HarmonyChannel(chIdx).LTWA = 0;
-				HarmonyChannel(chIdx).STWA = 0;
-				HarmonyChannel(chIdx).BumpTestGroup = 2;
-				HarmonyChannel(chIdx).BumpTestLimits = 5;
-				HarmonyChannel(chIdx).SerialBumpStabiliseTime = 45;
-				HarmonyChannel(chIdx).PIDCorrectionFactor = 1.0F;
+				get_HarmonyChannel(chIdx).CalInterval = 180;
+				get_HarmonyChannel(chIdx).Alarm1Latching = 2;
+				get_HarmonyChannel(chIdx).Alarm1Type = 1;
+				get_HarmonyChannel(chIdx).Alarm2Type = 1;
+				get_HarmonyChannel(chIdx).DisplayUnits = CharacterisationData.Unit.PPM;
+				get_HarmonyChannel(chIdx).Alarm1Level = 0;
+				get_HarmonyChannel(chIdx).Alarm2Level = 0;
+				get_HarmonyChannel(chIdx).LTWA = 0;
+				get_HarmonyChannel(chIdx).STWA = 0;
+				get_HarmonyChannel(chIdx).BumpTestGroup = 2;
+				get_HarmonyChannel(chIdx).BumpTestLimits = 5;
+				get_HarmonyChannel(chIdx).SerialBumpStabiliseTime = 45;
+				get_HarmonyChannel(chIdx).PIDCorrectionFactor = 1.0F;
 			}
 
 			// The per-channel values below override the shared defaults set in the loop above.
-			HarmonyChannel(0).SensorID = 1006;
-			HarmonyChannel(0).DisplayName = "CO";
-			HarmonyChannel(0).Range = 500;
-			HarmonyChannel(0).Alarm1Level = 30;
-			HarmonyChannel(0).Alarm2Level = 100;
-			HarmonyChannel(0).LTWA = 30;
-			HarmonyChannel(0).STWA = 100;
+			get_HarmonyChannel(0).SensorID = 1006;
+			get_HarmonyChannel(0).DisplayName = "CO";
+			get_HarmonyChannel(0).Range = 500;
+			get_HarmonyChannel(0).Alarm1Level = 30;
+			get_HarmonyChannel(0).Alarm2Level = 100;
+			get_HarmonyChannel(0).LTWA = 30;
+			get_HarmonyChannel(0).STWA = 100;
 
-			HarmonyChannel(1).SensorID = 1007;
-			HarmonyChannel(1).DisplayName = "H2S";
-			HarmonyChannel(1).Range = 100;
-			HarmonyChannel(1).BumpTestLimits = 14;
-			HarmonyChannel(1).SerialBumpStabiliseTime = 60;
-			HarmonyChannel(1).Alarm1Level = 5;
-			HarmonyChannel(1).Alarm2Level = 10;
-			HarmonyChannel(1).LTWA = 5;
-			HarmonyChannel(1).STWA = 10;
+			get_HarmonyChannel(1).SensorID = 1007;
+			get_HarmonyChannel(1).DisplayName = "H2S";
+			get_HarmonyChannel(1).Range = 100;
+			get_HarmonyChannel(1).BumpTestLimits = 14;
+			get_HarmonyChannel(1).SerialBumpStabiliseTime = 60;
+			get_HarmonyChannel(1).Alarm1Level = 5;
+			get_HarmonyChannel(1).Alarm2Level = 10;
+			get_HarmonyChannel(1).LTWA = 5;
+			get_HarmonyChannel(1).STWA = 10;
 
-			HarmonyChannel(2).SensorID = 1004;
-			HarmonyChannel(2).DisplayName = "CH4";
-			HarmonyChannel(2).Range = 100;
-			HarmonyChannel(2).DisplayUnits = CharacterisationData.Unit.PercentLEL;
-			HarmonyChannel(2).Alarm1Level = 20;
-			HarmonyChannel(2).Alarm2Level = 40;
+			get_HarmonyChannel(2).SensorID = 1004;
+			get_HarmonyChannel(2).DisplayName = "CH4";
+			get_HarmonyChannel(2).Range = 100;
+			get_HarmonyChannel(2).DisplayUnits = CharacterisationData.Unit.PercentLEL;
+			get_HarmonyChannel(2).Alarm1Level = 20;
+			get_HarmonyChannel(2).Alarm2Level = 40;
 
-			HarmonyChannel(3).SensorID = 1005;
-			HarmonyChannel(3).DisplayName = "CO2";
-			HarmonyChannel(3).Range = 5;
-			HarmonyChannel(3).DisplayUnits = CharacterisationData.Unit.PercentVol;
-			HarmonyChannel(3).Alarm1Level = 0.5F;
-			HarmonyChannel(3).Alarm2Level = 1.0F;
-			HarmonyChannel(3).STWA = 1.0F;
-			HarmonyChannel(3).LTWA = 0.5F;
-			HarmonyChannel(3).AmbientGasLevel = 0.04F;
+			get_HarmonyChannel(3).SensorID = 1005;
+			get_HarmonyChannel(3).DisplayName = "CO2";
+			get_HarmonyChannel(3).Range = 5;
+			get_HarmonyChannel(3).DisplayUnits = CharacterisationData.Unit.PercentVol;
+			get_HarmonyChannel(3).Alarm1Level = 0.5F;
+			get_HarmonyChannel(3).Alarm2Level = 1.0F;
+			get_HarmonyChannel(3).STWA = 1.0F;
+			get_HarmonyChannel(3).LTWA = 0.5F;
+			get_HarmonyChannel(3).AmbientGasLevel = 0.04F;
 
-			HarmonyChannel(4).SensorID = 1000;
-			HarmonyChannel(4).DisplayName = "O2";
-			HarmonyChannel(4).Range = 25;
-			HarmonyChannel(4).DisplayUnits = CharacterisationData.Unit.PercentVol;
-			HarmonyChannel(4).Alarm1Level = 19;
-			HarmonyChannel(4).Alarm2Level = 23.5F;
-			HarmonyChannel(4).Alarm1Type = 0;
-			HarmonyChannel(4).SerialBumpStabiliseTime = 30;
+			get_HarmonyChannel(4).SensorID = 1000;
+			get_HarmonyChannel(4).DisplayName = "O2";
+			get_HarmonyChannel(4).Range = 25;
+			get_HarmonyChannel(4).DisplayUnits = CharacterisationData.Unit.PercentVol;
+			get_HarmonyChannel(4).Alarm1Level = 19;
+			get_HarmonyChannel(4).Alarm2Level = 23.5F;
+			get_HarmonyChannel(4).Alarm1Type = 0;
+			get_HarmonyChannel(4).SerialBumpStabiliseTime = 30;
 		}
 
 		/// <summary>

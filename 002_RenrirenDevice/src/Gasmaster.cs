@@ -273,10 +273,10 @@ namespace Renriren.Device
             switch (this.GetOverallStatus())
             {
                 case Status.Fault:
-                    nl.Add(new NotificationData(this, NotificationType.InFault, NotificationListType.AlarmNotification));
+                    nl.Add(new NotificationData(this, NotificationType.InFault, (int)NotificationListType.AlarmNotification));
                     break;
                 case Status.Warning:
-                    nl.Add(new NotificationData(this, NotificationType.InWarning, NotificationListType.WarningNotification));
+                    nl.Add(new NotificationData(this, NotificationType.InWarning, (int)NotificationListType.WarningNotification));
                     break;
             }
             // At most one alarm notification is added however many channels are in alarm.
@@ -285,7 +285,7 @@ namespace Renriren.Device
                 if (this.GasmasterOperational.ChannelStatus[i] == GasmasterEnums.GasmasterChannelStatus.Alarm1 ||
                     this.GasmasterOperational.ChannelStatus[i] == GasmasterEnums.GasmasterChannelStatus.Alarm2)
                 {
-                    nl.Add(new NotificationData(this, NotificationType.InAlarm, NotificationListType.AlarmNotification));
+                    nl.Add(new NotificationData(this, NotificationType.InAlarm, (int)NotificationListType.AlarmNotification));
                     break;
                 }
             }
@@ -431,7 +431,7 @@ namespace Renriren.Device
             /// Keeps the worker so events can be reported as they arrive; ReadFromDevice alone
             /// reports nothing until a worker has been set.
             /// </summary>
-            public bool ReadFromDeviceThread(BackgroundWorker bgw)
+            public override bool ReadFromDeviceThread(BackgroundWorker bgw)
             {
                 this.Thread = bgw;
                 return ReadFromDevice();
@@ -672,6 +672,8 @@ namespace Renriren.Device
             public uint Warning1 { get; set; }
             public uint Warning2 { get; set; }
             public GasmasterEnums.GasmasterChannelStatus[] ChannelStatus = new GasmasterEnums.GasmasterChannelStatus[4];
+            public new float[] Value = new float[5];
+            public new short[] RawGas = new short[5];
             public OperationalData(Device par)
                 : base(par)
             {

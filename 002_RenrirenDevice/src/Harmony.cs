@@ -147,7 +147,7 @@ namespace Renriren.Device
 
                 if (cnt == idx)
                 {
-                    retVal = bay.get_Channel(1);
+                    retVal = bay.Channel(1);
                     break;
                 }
 
@@ -158,7 +158,7 @@ namespace Renriren.Device
                     // the numbering stays fixed whatever sensor is fitted.
                     if ((cnt == idx) && (bay?.SensorType ?? BAYTYPE.NONE) == BAYTYPE.TOXICDUAL)
                     {
-                        retVal = bay.get_Channel(2);
+                        retVal = bay.Channel(2);
                         break;
                     }
                     cnt++;
@@ -248,11 +248,11 @@ namespace Renriren.Device
         {
             if (Bays == null)
             {
-                Bays = new List<Portable.Bay>();
+                Bays = new List<Bay>();
             }
             if (Channels == null)
             {
-                Channels = new List<Portable.Channel>();
+                Channels = new List<Channel>();
             }
             Configuration = new ConfigurationData(dev);
             Identification = new IdentificationData(dev);
@@ -285,15 +285,15 @@ namespace Renriren.Device
 
             if (HarmonyConfiguration.PositiveSafety.BumpDueState != 0)
             {
-                retVal.Add(new NotificationData(this, NotificationType.BumpDue, NOTIFICATION_PRIORITY.VERYHIGH));
+                retVal.Add(new NotificationData(this, NotificationType.BumpDue, (int)NOTIFICATION_PRIORITY.VERYHIGH));
             }
             if (HarmonyConfiguration.PositiveSafety.CalDueState != 0)
             {
-                retVal.Add(new NotificationData(this, NotificationType.CalDue, NOTIFICATION_PRIORITY.VERYHIGH));
+                retVal.Add(new NotificationData(this, NotificationType.CalDue, (int)NOTIFICATION_PRIORITY.VERYHIGH));
             }
             if (HarmonyConfiguration.PositiveSafety.InAlarmState != 0)
             {
-                retVal.Add(new NotificationData(this, NotificationType.InAlarm, NOTIFICATION_PRIORITY.HIGH));
+                retVal.Add(new NotificationData(this, NotificationType.InAlarm, (int)NOTIFICATION_PRIORITY.HIGH));
             }
             // Positive safety is reported for every GasPro, and otherwise only when
             // ConfidenceEnable is above 3.
@@ -301,7 +301,7 @@ namespace Renriren.Device
             {
                 if (HarmonyConfiguration.PositiveSafety.Active)
                 {
-                    retVal.Add(new NotificationData(this, NotificationType.PositiveSafety, NOTIFICATION_PRIORITY.INTERMEDIATE));
+                    retVal.Add(new NotificationData(this, NotificationType.PositiveSafety, (int)NOTIFICATION_PRIORITY.INTERMEDIATE));
                 }
             }
             return retVal;
@@ -1117,30 +1117,30 @@ namespace Renriren.Device
                 return null;
             }
             // The first value is the date read from register 252.
-            uint date = Renriren.Device.AppGlobals.UInt32FromBytes(Renriren.Device.MBComms.ResultBytes, 0);
+            uint date = Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 0);
             retVal.Add(Renriren.Device.AppGlobals.CalcDate(date).ToString());
 
             if (!Read(101, 4))
             {
                 return null;
             }
-            retVal.Add(Renriren.Device.AppGlobals.UInt32FromBytes(Renriren.Device.MBComms.ResultBytes, 0));
-            retVal.Add(Renriren.Device.AppGlobals.UInt32FromBytes(Renriren.Device.MBComms.ResultBytes, 4));
+            retVal.Add(Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 0));
+            retVal.Add(Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 4));
 
             if (!Read(144, 7))
             {
                 return null;
             }
-            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(Renriren.Device.MBComms.ResultBytes, 0));
-            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(Renriren.Device.MBComms.ResultBytes, 4));
-            retVal.Add(Renriren.Device.AppGlobals.Int16FromBytes(Renriren.Device.MBComms.ResultBytes, 8));
+            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(MBComms.ResultBytes, 0));
+            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(MBComms.ResultBytes, 4));
+            retVal.Add(Renriren.Device.AppGlobals.Int16FromBytes(MBComms.ResultBytes, 8));
             // Bytes 8 and 12 are read, and bytes 10 and 11 are skipped.
-            retVal.Add(Renriren.Device.AppGlobals.Int16FromBytes(Renriren.Device.MBComms.ResultBytes, 12));
+            retVal.Add(Renriren.Device.AppGlobals.Int16FromBytes(MBComms.ResultBytes, 12));
             if (!Read(1121, 2))
             {
                 return null;
             }
-            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(Renriren.Device.MBComms.ResultBytes, 0));
+            retVal.Add(Renriren.Device.AppGlobals.FloatFromBytes(MBComms.ResultBytes, 0));
 
             if (Type == DeviceType.T4)
             {
@@ -1148,7 +1148,7 @@ namespace Renriren.Device
                 {
                     return null;
                 }
-                byte[] result = Renriren.Device.MBComms.ResultBytes;
+                byte[] result = MBComms.ResultBytes;
                 // Only the third 32-bit word of the register 153 block is returned for T4.
                 retVal.Add(Renriren.Device.AppGlobals.UInt32FromBytes(result, 8)); // Get the power cycle count as an unsigned int 32.
             }

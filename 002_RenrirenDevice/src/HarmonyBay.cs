@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
-using static Renriren.Device.DeviceComms;
 
 namespace Renriren.Device
 {

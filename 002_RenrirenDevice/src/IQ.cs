@@ -4,7 +4,7 @@ using System.ComponentModel;
 using System.Data.OleDb;
 using System.Linq;
 using System.Text;
-using ModbusComms;
+using static Renriren.Device.ModbusComms;
 
 namespace Renriren.Device
 {
@@ -1323,9 +1323,9 @@ namespace Renriren.Device
 				if (Read(3009, 36) == false) return false;
 
 				b = MBComms.ResultBytes;
-				CalDueDate = AppGlobals.Int32FromBytes(b, 0, true);
+				((Fixed)Parent).CalDueDate = AppGlobals.Int32FromBytes(b, 0, true);
 				CalNagDate = AppGlobals.Int32FromBytes(b, 4, true);
-				BumpDueDate = AppGlobals.Int32FromBytes(b, 8, true);
+				((Fixed)Parent).BumpDueDate = AppGlobals.Int32FromBytes(b, 8, true);
 				LastZeroTime = AppGlobals.Int32FromBytes(b, 12, true);
 				LastZeroBy = AppGlobals.StringFromBytes(b, 16, 16, true);
 				LastCalTime = AppGlobals.Int32FromBytes(b, 32, true);

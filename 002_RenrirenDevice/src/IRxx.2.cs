@@ -905,7 +905,7 @@ namespace Renriren.Device
                     }
                 }
 
-                ReportProgress("Configuration");
+                ReportProgress("Configuration", 0);
 
                 // The AOut, Obscuration, Modbus and Identification blocks all belong to the
                 // Characterisation verify code. CalculateVerifyCode covers fields from each of
@@ -961,7 +961,7 @@ namespace Renriren.Device
                     }
                 }
 
-                ReportProgress("Sensor");
+                ReportProgress("Sensor", 0);
 
                 if (!OpenWrite(VerifyCodeType.Imodule))
                 {
@@ -998,7 +998,7 @@ namespace Renriren.Device
                     }
                 }
 
-                ReportProgress("Production");
+                ReportProgress("Production", 0);
 
                 if (!OpenWrite(VerifyCodeType.Production))
                 {
@@ -1194,7 +1194,7 @@ namespace Renriren.Device
                         AppGlobals.AddFloatToArray(ref data, 42, AmbientGasLevel);
                         break;
                 }
-                return AppGlobals.CalculateIRmaxVerifyCode(data);
+                return AppGlobals.CalculateIRmaxVerifyCode(data, (int)type);
             }
         }
 

@@ -332,7 +332,7 @@ namespace Renriren.Device
                     {
                         //Consediered a basic scan if we are JUST going for device detection
                         //ScanType == ScanTypes.Basic assumes we just want a basic device found result
-                        dev.GetSysInfo(blRaiseChangeEvent:true);
+                        dev.GetSysInfo(update: true);
                         dev.CheckTime();
                         dev.GetCalibDueDate();
 
@@ -729,7 +729,7 @@ namespace Renriren.Device
                     {
                         //Consediered a basic scan if we are JUST going for device detection
                         //ScanType == ScanTypes.Basic assumes we just want a basic device found result
-                        dev.GetSysInfo(blRaiseChangeEvent:true);
+                        dev.GetSysInfo(update: true);
                         dev.CheckTime();
                         dev.GetCalibDueDate();
 

@@ -4,7 +4,7 @@ namespace Renriren.Device
     /// Any device that can be used on a lease station or connected to the PC using a cradle.
     /// This includes Tetra3/4 Clip/GasMan and Gas-Pro T12
     /// </summary>
-    public abstract class Portable : Device
+    public abstract partial class Portable : Device
     {
 		#region "Properties"
 		/// <summary>

@@ -8,7 +8,7 @@ namespace Renriren.Device
     /// Base for portable devices; SetCalDueDate and SetGasCharacterisation must be overridden or
     /// they throw.
     /// </summary>
-    public class Portable : Device
+    public partial class Portable : Device
     {
         public List<Bay>       Bays     = new List<Bay>();
         public List<Channel>   Channels = new List<Channel>();

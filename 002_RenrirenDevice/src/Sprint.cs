@@ -1,4 +1,3 @@
-using Renriren.Compatibility;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -110,21 +109,21 @@ namespace Renriren.Device
 
                 // Get the selected fuel
                 data = MBComms.ResultBytes;
-                FuelSelection = Renriren.Compatibility.AppGlobals.Int16FromBytes(data);
+                FuelSelection = AppGlobals.Int16FromBytes(data);
 
                 // Now get the temperature unit
-                TemperatureUnit = Renriren.Compatibility.AppGlobals.Int16FromBytes(data, 2);
+                TemperatureUnit = AppGlobals.Int16FromBytes(data, 2);
 
                 // For SprintEVOs, pressure unit is separate
                 if (Read(304, 1))
-                    PressureUnit = Renriren.Compatibility.AppGlobals.Int16FromBytes(MBComms.ResultBytes);
+                    PressureUnit = AppGlobals.Int16FromBytes(MBComms.ResultBytes);
                 else
                     PressureUnit = -1;
 
                 if (!Read(306, 1))
                     return false;
                 data = MBComms.ResultBytes;
-                BacklightLevel = Renriren.Compatibility.AppGlobals.Int16FromBytes(data);
+                BacklightLevel = AppGlobals.Int16FromBytes(data);
 
                 // Display contrast is only read on a SprintV.
                 if (Parent.Type == DeviceType.SprintV)
@@ -132,7 +131,7 @@ namespace Renriren.Device
                     if (!Read(308, 1))
                         return false;
                     data = MBComms.ResultBytes;
-                    DisplayContrast = Renriren.Compatibility.AppGlobals.Int16FromBytes(data);
+                    DisplayContrast = AppGlobals.Int16FromBytes(data);
                 }
 
                 // Four registers: key click at byte 0, auto-off at byte 2, CO alarm threshold as a
@@ -140,29 +139,29 @@ namespace Renriren.Device
                 if (!Read(310, 4))
                     return false;
                 data = MBComms.ResultBytes;
-                KeyClickDisabled = Renriren.Compatibility.AppGlobals.Int16FromBytes(data);
-                AutoOffTimeout = Renriren.Compatibility.AppGlobals.Int16FromBytes(data, 2);
+                KeyClickDisabled = AppGlobals.Int16FromBytes(data);
+                AutoOffTimeout = AppGlobals.Int16FromBytes(data, 2);
                 // The alarm threshold is reduced to an on/off flag; any positive value gives 1.
-                COAlarm = (Renriren.Compatibility.AppGlobals.FloatFromBytes(data, 4) > 0 ? (short)(1) : (short)(0));
+                COAlarm = (AppGlobals.FloatFromBytes(data, 4) > 0 ? (short)(1) : (short)(0));
 
                 // We need to use the new, larger version of efficiency as the NOx has a bigger range - existing devices have only 50% resolution
                 if (!Read(321, 1))
                     return false;
                 data = MBComms.ResultBytes;
-                Efficiency = Renriren.Compatibility.AppGlobals.Int16FromBytes(data);
+                Efficiency = AppGlobals.Int16FromBytes(data);
 
                 // 24 registers hold two 24-byte header strings back to back.
                 if (!Read(350, 24))
                     return false;
                 data = MBComms.ResultBytes;
-                HeaderOne = Renriren.Compatibility.AppGlobals.StringFromBytes(data, 0, 24, true);
-                HeaderTwo = Renriren.Compatibility.AppGlobals.StringFromBytes(data, 24, 24, true);
+                HeaderOne = AppGlobals.StringFromBytes(data, 0, 24, true);
+                HeaderTwo = AppGlobals.StringFromBytes(data, 24, 24, true);
 
                 // Fuel data is paged: writing the slot number to 1100 selects which fuel the 26
                 // registers at 1101 show, so the write must come before each read.
                 for (int n = 0; n <= 9; n++)
                 {
-                    if (!Write(1100, n, Modbus.ModbusComms.IntegerType.Int16))
+                    if (!Write(1100, n, ModbusComms.IntegerType.Int16))
                         return false;
                     if (!Read(1101, 26))
                         return false;
@@ -192,27 +191,27 @@ namespace Renriren.Device
                     // Pressure unit is written only when it was read successfully (not -1).
                     if (PressureUnit >= 0)
                     {
-                        if (!Write(304, PressureUnit, Modbus.ModbusComms.IntegerType.Int16))
+                        if (!Write(304, PressureUnit, ModbusComms.IntegerType.Int16))
                             return false;
                     }
-                    if (!Write(306, BacklightLevel, Modbus.ModbusComms.IntegerType.Int16))
+                    if (!Write(306, BacklightLevel, ModbusComms.IntegerType.Int16))
                         return false;
 
                     // Auto-off is only written for a SprintV, although it is read for every model.
                     if (Parent.Type == DeviceType.SprintV)
                     {
-                        if (!Write(308, DisplayContrast, Modbus.ModbusComms.IntegerType.Int16))
+                        if (!Write(308, DisplayContrast, ModbusComms.IntegerType.Int16))
                             return false;
-                        if (!Write(311, AutoOffTimeout, Modbus.ModbusComms.IntegerType.Int16))
+                        if (!Write(311, AutoOffTimeout, ModbusComms.IntegerType.Int16))
                             return false;
                     }
-                    if (!Write(310, KeyClickDisabled, Modbus.ModbusComms.IntegerType.Int16))
+                    if (!Write(310, KeyClickDisabled, ModbusComms.IntegerType.Int16))
                         return false;
                     // The alarm flag is written back as a threshold: 0 stays 0, any nonzero flag
                     // becomes 300.
                     if (!Write(312, (float)(COAlarm == 0 ? 0 : 300)))
                         return false;
-                    if (!Write(321, Efficiency, Modbus.ModbusComms.IntegerType.Int16))
+                    if (!Write(321, Efficiency, ModbusComms.IntegerType.Int16))
                         return false;
                 }
 
@@ -232,7 +231,7 @@ namespace Renriren.Device
                     {
                         // Select the fuel slot before writing its 52 bytes to the paged block at
                         // 1101.
-                        if (!Write(1100, n, Modbus.ModbusComms.IntegerType.Int16))
+                        if (!Write(1100, n, ModbusComms.IntegerType.Int16))
                             return false;
 
                         if (get_FuelData(n) != null)
@@ -290,13 +289,13 @@ namespace Renriren.Device
                 // Eight registers give a 16-byte tag.
                 if (!Read(1, 8))        // Read device tag - if it says "SprintEVO1" or "SprintV1" then there is no data to get
                     return false;
-                string tag = Renriren.Compatibility.AppGlobals.StringFromBytes(MBComms.ResultBytes, 0, 16, true);
+                string tag = AppGlobals.StringFromBytes(MBComms.ResultBytes, 0, 16, true);
                 if (tag == "SprintEVO1" || tag=="SprintV1")
                     return true;
 
                 if (!Read(1001, 1))    // Get number of reports
                     return false;
-                num = Renriren.Compatibility.AppGlobals.Int16FromBytes(MBComms.ResultBytes);
+                num = AppGlobals.Int16FromBytes(MBComms.ResultBytes);
 
                 // A count of zero or less skips the loop and only flushes the empty list.
                 for (int n = 1; n <= num; n++)
@@ -308,15 +307,15 @@ namespace Renriren.Device
                     // reports step by writing 1 to 1002.
                     if (n == 1)
                     {
-                        if (!Write(1004, 1, Modbus.ModbusComms.IntegerType.Int16))  // Reset pointer to top
+                        if (!Write(1004, 1, ModbusComms.IntegerType.Int16))  // Reset pointer to top
                             return false;
 
-                        if (!Write(1002, 2, Modbus.ModbusComms.IntegerType.Int16))   // Tell device to move pointer to next report
+                        if (!Write(1002, 2, ModbusComms.IntegerType.Int16))   // Tell device to move pointer to next report
                             return false;
                     }
                     else
                     {
-                        if (!Write(1002, 1, Modbus.ModbusComms.IntegerType.Int16))   // Tell device to move pointer to next report
+                        if (!Write(1002, 1, ModbusComms.IntegerType.Int16))   // Tell device to move pointer to next report
                             return false;
                     }
                     
@@ -327,7 +326,7 @@ namespace Renriren.Device
 
                     // Reports whose type is not recognised are dropped.
                     SprintReport sr = new SprintReport((Sprint)this.Parent, resultBytes);
-                    if (sr.Type != SprintReport.ReportType.Unknown)
+                    if (sr.Type != SprintEnums.SprintLogType.BLANK)
                         Reports.Add(sr);
 
                     // Cancellation is checked after each report, so reports already read are still
@@ -434,28 +433,28 @@ namespace Renriren.Device
             if (!Read(5, 2))
                 return false;
             result = MBComms.ResultBytes;
-            Sensor2Type = (SprintEnums.SprintSensorType)Renriren.Compatibility.AppGlobals.Int16FromBytes(result);
-            Sensor3Type = (SprintEnums.SprintSensorType)Renriren.Compatibility.AppGlobals.Int16FromBytes(result, 2);
+            Sensor2Type = (SprintEnums.SprintSensorType)AppGlobals.Int16FromBytes(result);
+            Sensor3Type = (SprintEnums.SprintSensorType)AppGlobals.Int16FromBytes(result, 2);
 
             if (!Read(10, 1))
                 return false;
-            Sensor1Type = (SprintEnums.SprintSensorType)Renriren.Compatibility.AppGlobals.Int16FromBytes(MBComms.ResultBytes);
+            Sensor1Type = (SprintEnums.SprintSensorType)AppGlobals.Int16FromBytes(MBComms.ResultBytes);
 
             if (!Read(301, 2))
                 return false;
 
             // Calibration due is a 32-bit seconds value turned into a date by AppGlobals.CalcDate.
-            CalibrationDue = Renriren.Compatibility.AppGlobals.UInt32FromBytes(MBComms.ResultBytes);
+            CalibrationDue = AppGlobals.UInt32FromBytes(MBComms.ResultBytes);
             
 
             if (!Read(352, 8))
                 return false;
-            SupervisorPassword = Renriren.Compatibility.AppGlobals.StringFromBytes(MBComms.ResultBytes, 0, 16, true);
+            SupervisorPassword = AppGlobals.StringFromBytes(MBComms.ResultBytes, 0, 16, true);
             
 
             if (!Read(331, 1))
                 return false;
-            RegionCode = Renriren.Compatibility.AppGlobals.Int16FromBytes(MBComms.ResultBytes);
+            RegionCode = AppGlobals.Int16FromBytes(MBComms.ResultBytes);
 
             if (!Configuration.ReadFromDevice())
                 return false;
@@ -494,7 +493,7 @@ namespace Renriren.Device
             if (!Read(300, 2))
                 return DateTime.Now;
 
-            UInt32 h = Renriren.Compatibility.AppGlobals.UInt32FromBytes(MBComms.ResultBytes);
+            UInt32 h = AppGlobals.UInt32FromBytes(MBComms.ResultBytes);
             return AppGlobals.CalcDate(h);
         }
 
@@ -506,7 +505,7 @@ namespace Renriren.Device
             // The device clock is a 32-bit seconds count written to registers 300-301.
             UInt32 num = Convert.ToUInt32(AppGlobals.CalcSecs(dt.Value));
 
-            return Write(300, (int)num, Modbus.ModbusComms.IntegerType.UInt32);
+            return Write(300, (int)num, ModbusComms.IntegerType.UInt32);
         }
 
         public override bool SetProcessState(FeatureType type, ushort state, ushort channel)
@@ -524,17 +523,17 @@ namespace Renriren.Device
                     if (channel < 1 || channel > 3) return false;
 
                     // Channels 1 to 3 map to registers 200 to 202.
-                    result = Write((int)(199 + channel), (int)state, Modbus.ModbusComms.IntegerType.Int16);
+                    result = Write((int)(199 + channel), (int)state, ModbusComms.IntegerType.Int16);
                     break;
                 case FeatureType.FieldZero:
                 case FeatureType.FieldCal:
                 case FeatureType.ProdZero:
                 case FeatureType.ProdCal:
                     // the request address is the cal channel, then write the number (1-8) to the next address up
-                    result = Write(800, (int)channel, Modbus.ModbusComms.IntegerType.Int16);
+                    result = Write(800, (int)channel, ModbusComms.IntegerType.Int16);
                     if (result)
                     {
-                        result = Write(801, (int)state, Modbus.ModbusComms.IntegerType.Int16);
+                        result = Write(801, (int)state, ModbusComms.IntegerType.Int16);
                     }
                     break;
                 default:
@@ -554,15 +553,15 @@ namespace Renriren.Device
                 case FeatureType.ForceNVMSave:
                     // Writing 2 to 200 saves memory; the 2500 ms wait lets the save finish before
                     // anything else talks to the device.
-                    result = Write(200, 2, Modbus.ModbusComms.IntegerType.Int16);
+                    result = Write(200, 2, ModbusComms.IntegerType.Int16);
                     if (result)
                         Thread.Sleep(2500);
                     break;
                 case FeatureType.PumpControl:
-                    result = Write(203, (int)state, Modbus.ModbusComms.IntegerType.Int16);
+                    result = Write(203, (int)state, ModbusComms.IntegerType.Int16);
                     break;
                 case FeatureType.ButtonPush:
-                    result = Write(204, (int)state, Modbus.ModbusComms.IntegerType.Int16);
+                    result = Write(204, (int)state, ModbusComms.IntegerType.Int16);
                     break;
                 default:
                     result = base.SetProcessState(type, state);

@@ -21,7 +21,10 @@ namespace Renriren.Device
             PRESSURE_OPERATING,
             APPLIANCE_SWEEP,
             GASEAIRDETECTION,
-            AMBIENTAIRMONITOR
+            AMBIENTAIRMONITOR,
+            USER,
+            WORKSAFE,
+            NoReport = BLANK
         }
 
         public enum SprintSensorType

@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using System.IO.Ports;
 using System.ComponentModel;
 using System.Text;
-using DatabaseComms;
+using static Renriren.Device.DatabaseComms;
 using System.Threading;
 
 namespace Renriren.Device
@@ -85,9 +85,7 @@ namespace Renriren.Device
             // The serial port object is shared with the source device, not reopened, so closing
             // either instance affects both.
             sprintProPort = dev.sprintProPort;
-            // Assignment runs from this instance to the source, so the source's GasDBComms is
-            // replaced by this one's, which is still unset at this point.
-            dev.GasDBComms = GasDBComms;
+            GasDBComms = dev.GasDBComms;
             DeviceRegioncode = dev.DeviceRegioncode;
             DeviceFuelRegion = dev.DeviceFuelRegion;
             Rtype = dev.Rtype;

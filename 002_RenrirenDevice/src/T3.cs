@@ -1,6 +1,5 @@
 using System;
 using System.ServiceModel.Security.Tokens;
-using static Renriren.Device.DeviceComms;
 
 namespace Renriren.Device
 {

@@ -74,16 +74,16 @@ namespace Renriren.Device
 
             #region four bay
             //put sensor in each bay
-            this[0].SensorType = Harmony.BAYTYPE.TOXICSINGLE;
-            this[1].SensorType = Harmony.BAYTYPE.OXYGEN;
-            this[2].SensorType = Harmony.BAYTYPE.TOXICSINGLE;
-            this[3].SensorType = Harmony.BAYTYPE.PELLISTOR;
+            get_HarmonyBay(0).SensorType = Harmony.BAYTYPE.TOXICSINGLE;
+            get_HarmonyBay(1).SensorType = Harmony.BAYTYPE.OXYGEN;
+            get_HarmonyBay(2).SensorType = Harmony.BAYTYPE.TOXICSINGLE;
+            get_HarmonyBay(3).SensorType = Harmony.BAYTYPE.PELLISTOR;
 
             // set bay associations
-            this[0].ChannelAID = 1;
-            this[1].ChannelAID = 2;
-            this[2].ChannelAID = 3;
-            this[3].ChannelAID = 4;
+            get_HarmonyBay(0).ChannelAID = 1;
+            get_HarmonyBay(1).ChannelAID = 2;
+            get_HarmonyBay(2).ChannelAID = 3;
+            get_HarmonyBay(3).ChannelAID = 4;
 
 
             // set channel associations
@@ -97,61 +97,61 @@ namespace Renriren.Device
             // override LTWA, STWA, units, Alarm1Type and stabilise time.
             for (int chan = 0; chan <= 3; chan++)
             {
-                this[chan].CalInterval = 180;
-                this[chan].Alarm1Latching = 1;
-                this[chan].Alarm1Type = 1;
-                this[chan].Alarm2Type = 1;
-                this[chan].DisplayUnits = Harmony.CharacterisationData.Unit.PPM;
-                this[chan].LTWA = 0; 
-                this[chan].STWA = 0; 
-                this[chan].BumpTestLimits = 5;
-                this[chan].SerialBumpStabiliseTime = 45;
+                get_HarmonyChannel(chan).CalInterval = 180;
+                get_HarmonyChannel(chan).Alarm1Latching = 1;
+                get_HarmonyChannel(chan).Alarm1Type = 1;
+                get_HarmonyChannel(chan).Alarm2Type = 1;
+                get_HarmonyChannel(chan).DisplayUnits = Harmony.CharacterisationData.Unit.PPM;
+                get_HarmonyChannel(chan).LTWA = 0; 
+                get_HarmonyChannel(chan).STWA = 0; 
+                get_HarmonyChannel(chan).BumpTestLimits = 5;
+                get_HarmonyChannel(chan).SerialBumpStabiliseTime = 45;
             }
 
 
             // CH1 H2S
-            this[0].SensorID = 1029;
-            this[0].DisplayName = "H2S";
-            this[0].Range = 100;
-            this[0].Alarm1Level = 5f;
-            this[0].Alarm2Level = 10f;
-            this[0].LTWA = 5;
-            this[0].STWA = 10;
-            this[0].LogThreshold = 1f;
-            this[0].SerialBumpStabiliseTime = 60;
+            get_HarmonyChannel(0).SensorID = 1029;
+            get_HarmonyChannel(0).DisplayName = "H2S";
+            get_HarmonyChannel(0).Range = 100;
+            get_HarmonyChannel(0).Alarm1Level = 5f;
+            get_HarmonyChannel(0).Alarm2Level = 10f;
+            get_HarmonyChannel(0).LTWA = 5;
+            get_HarmonyChannel(0).STWA = 10;
+            get_HarmonyChannel(0).LogThreshold = 1f;
+            get_HarmonyChannel(0).SerialBumpStabiliseTime = 60;
 
             // CH2 O2
-            this[1].SensorID = 1030;
-            this[1].DisplayName = "O2";
-            this[1].Range = 30;
-            this[1].DisplayUnits = CharacterisationData.Unit.PercentVol;
-            this[1].Alarm1Level = 19f;
-            this[1].Alarm2Level = 23.5f;
+            get_HarmonyChannel(1).SensorID = 1030;
+            get_HarmonyChannel(1).DisplayName = "O2";
+            get_HarmonyChannel(1).Range = 30;
+            get_HarmonyChannel(1).DisplayUnits = CharacterisationData.Unit.PercentVol;
+            get_HarmonyChannel(1).Alarm1Level = 19f;
+            get_HarmonyChannel(1).Alarm2Level = 23.5f;
             // Alarm 1 on oxygen is set off 19 %, below normal air, so its alarm type differs from
             // the toxic channels.
-            this[1].Alarm1Type = 0;
-            this[1].LogThreshold = 0.2f;
-            this[1].SerialBumpStabiliseTime = 30;
+            get_HarmonyChannel(1).Alarm1Type = 0;
+            get_HarmonyChannel(1).LogThreshold = 0.2f;
+            get_HarmonyChannel(1).SerialBumpStabiliseTime = 30;
 
             // CH3 CO
-            this[2].SensorID = 1031;
-            this[2].DisplayName = "CO";
-            this[2].Range = 999f;
-            this[2].Alarm1Level = 30f;
-            this[2].Alarm2Level = 100f;
-            this[2].LTWA = 30;
-            this[2].STWA = 100;
-            this[2].LogThreshold = 3;
+            get_HarmonyChannel(2).SensorID = 1031;
+            get_HarmonyChannel(2).DisplayName = "CO";
+            get_HarmonyChannel(2).Range = 999f;
+            get_HarmonyChannel(2).Alarm1Level = 30f;
+            get_HarmonyChannel(2).Alarm2Level = 100f;
+            get_HarmonyChannel(2).LTWA = 30;
+            get_HarmonyChannel(2).STWA = 100;
+            get_HarmonyChannel(2).LogThreshold = 3;
 
             // CH4 CH4
-            this[3].SensorID = 1032;
-            this[3].DisplayName = "FLAM";
-            this[3].Range = 100;
-            this[3].DisplayUnits = CharacterisationData.Unit.PercentLEL;
-            this[3].Alarm1Level = 20f;
-            this[3].Alarm2Level = 40f;
-            this[3].PIDCorrectionFactor = 1f;
-            this[3].LogThreshold = 2;
+            get_HarmonyChannel(3).SensorID = 1032;
+            get_HarmonyChannel(3).DisplayName = "FLAM";
+            get_HarmonyChannel(3).Range = 100;
+            get_HarmonyChannel(3).DisplayUnits = CharacterisationData.Unit.PercentLEL;
+            get_HarmonyChannel(3).Alarm1Level = 20f;
+            get_HarmonyChannel(3).Alarm2Level = 40f;
+            get_HarmonyChannel(3).PIDCorrectionFactor = 1f;
+            get_HarmonyChannel(3).LogThreshold = 2;
            #endregion
         }
 

@@ -6,6 +6,8 @@ namespace Renriren.Device
         Read,
         Write,
         ReadError,
-        WriteError
+        WriteError,
+        ReadFailed = ReadError,
+        WriteFailed = WriteError
     }
 }
