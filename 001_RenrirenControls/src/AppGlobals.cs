@@ -158,11 +158,11 @@ namespace Renriren.Controls
 
                 // The setup dialog's result is not checked. A type not listed here, or a cancelled
                 // dialog, leaves the result null.
-                if (dlg.SelectedType == DeviceType.IRMax)
+                if (dlg.SelectedType == DeviceType.IRmax)
                     result = df.GetDevice<IRmax>(dlg.SetupName);
-                else if (dlg.SelectedType == DeviceType.IREx)
+                else if (dlg.SelectedType == DeviceType.IREX)
                     result = df.GetDevice<IREX>(dlg.SetupName);
-                else if (dlg.SelectedType == DeviceType.IQ)
+                else if (dlg.SelectedType == DeviceType.XgardIQ)
                     result = df.GetDevice<IQ>(dlg.SetupName);
                 else if (dlg.SelectedType == DeviceType.GasPro)
                     result = df.GetDevice<GasPro>(dlg.SetupName);
@@ -249,21 +249,21 @@ namespace Renriren.Controls
         /// entries reuse a nearby size for a missing one.
         /// </summary>
         private static Dictionary<DeviceType, DeviceImages> DeviceImagesDictionary = new Dictionary<DeviceType, DeviceImages>() {
-            {DeviceType.IQ, new DeviceImages(My_Project.Resources.XgardIQ_16, My_Project.Resources.XgardIQ_24, My_Project.Resources.XgardIQ_24, My_Project.Resources.XgardIQ_64, My_Project.Resources.XgardIQ_96, My_Project.Resources.XgardIQ_256)},
-            {DeviceType.IQDisplay, new DeviceImages(My_Project.Resources.XgardIQDisplay_16, My_Project.Resources.XgardIQDisplay_24, My_Project.Resources.XgardIQDisplay_24, My_Project.Resources.XgardIQDisplay_64, My_Project.Resources.XgardIQDisplay_96, My_Project.Resources.XgardIQDisplay_256)},
-            {DeviceType.IQRound, new DeviceImages(My_Project.Resources.XgardIQSensor_16, My_Project.Resources.XgardIQSensor_24, My_Project.Resources.XgardIQSensor_24, My_Project.Resources.XgardIQSensor_64, My_Project.Resources.XgardIQSensor_96, My_Project.Resources.XgardIQSensor_256)},
-            {DeviceType.IREx, new DeviceImages(My_Project.Resources.IREX_16, My_Project.Resources.IREX_24, My_Project.Resources.IREX_32, My_Project.Resources.IREX_64, My_Project.Resources.IREX_96, My_Project.Resources.IREX_256)},
-            {DeviceType.IRMax, new DeviceImages(My_Project.Resources.IRmax_16, My_Project.Resources.IRmax_24, My_Project.Resources.IRmax_32, My_Project.Resources.IRmax_64, My_Project.Resources.IRmax_96, My_Project.Resources.IRmax_256)},
+            {DeviceType.XgardIQ, new DeviceImages(My_Project.Resources.XgardIQ_16, My_Project.Resources.XgardIQ_24, My_Project.Resources.XgardIQ_24, My_Project.Resources.XgardIQ_64, My_Project.Resources.XgardIQ_96, My_Project.Resources.XgardIQ_256)},
+            {DeviceType.XgardIQDisplay, new DeviceImages(My_Project.Resources.XgardIQDisplay_16, My_Project.Resources.XgardIQDisplay_24, My_Project.Resources.XgardIQDisplay_24, My_Project.Resources.XgardIQDisplay_64, My_Project.Resources.XgardIQDisplay_96, My_Project.Resources.XgardIQDisplay_256)},
+            {DeviceType.XgardIQSensor, new DeviceImages(My_Project.Resources.XgardIQSensor_16, My_Project.Resources.XgardIQSensor_24, My_Project.Resources.XgardIQSensor_24, My_Project.Resources.XgardIQSensor_64, My_Project.Resources.XgardIQSensor_96, My_Project.Resources.XgardIQSensor_256)},
+            {DeviceType.IREX, new DeviceImages(My_Project.Resources.IREX_16, My_Project.Resources.IREX_24, My_Project.Resources.IREX_32, My_Project.Resources.IREX_64, My_Project.Resources.IREX_96, My_Project.Resources.IREX_256)},
+            {DeviceType.IRmax, new DeviceImages(My_Project.Resources.IRmax_16, My_Project.Resources.IRmax_24, My_Project.Resources.IRmax_32, My_Project.Resources.IRmax_64, My_Project.Resources.IRmax_96, My_Project.Resources.IRmax_256)},
             {DeviceType.IRMaxFiller, new DeviceImages(My_Project.Resources.IRmax_16, My_Project.Resources.IRmax_24, My_Project.Resources.IRmax_32, My_Project.Resources.IRmax_64, My_Project.Resources.IRmax_96, My_Project.Resources.IRmax_256)},
-            {DeviceType.GasMasterII, new DeviceImages(My_Project.Resources.gasmasterii_16, My_Project.Resources.gasmasterii_24, My_Project.Resources.gasmasterii_32, My_Project.Resources.gasmasterii_64, My_Project.Resources.gasmasterii_96, My_Project.Resources.gasmasterii_256)},
-            {DeviceType.GasMasterIII, new DeviceImages(My_Project.Resources.gasmasteriii_16, My_Project.Resources.gasmasteriii_24, My_Project.Resources.gasmasteriii_32, My_Project.Resources.gasmasteriii_64, My_Project.Resources.gasmasteriii_96, My_Project.Resources.gasmasteriii_256)},
+            {DeviceType.GasmasterII, new DeviceImages(My_Project.Resources.gasmasterii_16, My_Project.Resources.gasmasterii_24, My_Project.Resources.gasmasterii_32, My_Project.Resources.gasmasterii_64, My_Project.Resources.gasmasterii_96, My_Project.Resources.gasmasterii_256)},
+            {DeviceType.GasmasterIII, new DeviceImages(My_Project.Resources.gasmasteriii_16, My_Project.Resources.gasmasteriii_24, My_Project.Resources.gasmasteriii_32, My_Project.Resources.gasmasteriii_64, My_Project.Resources.gasmasteriii_96, My_Project.Resources.gasmasteriii_256)},
             {DeviceType.GasPro, new DeviceImages(My_Project.Resources.GasPro_16, My_Project.Resources.GasPro_24, My_Project.Resources.GasPro_32, My_Project.Resources.GasPro_64, My_Project.Resources.GasPro_96, My_Project.Resources.GasPro_256)},
             {DeviceType.T4, new DeviceImages(My_Project.Resources.T4_16, My_Project.Resources.T4_24, My_Project.Resources.T4_32, My_Project.Resources.T4_64, My_Project.Resources.T4_96, My_Project.Resources.T4_256)},
-            {DeviceType.Tetra1, new DeviceImages(My_Project.Resources.Tetra_16, My_Project.Resources.Tetra_24, My_Project.Resources.Tetra_32, My_Project.Resources.Tetra_64, My_Project.Resources.Tetra_96, My_Project.Resources.Tetra_256)},
+            {DeviceType.Tetra, new DeviceImages(My_Project.Resources.Tetra_16, My_Project.Resources.Tetra_24, My_Project.Resources.Tetra_32, My_Project.Resources.Tetra_64, My_Project.Resources.Tetra_96, My_Project.Resources.Tetra_256)},
             {DeviceType.Tetra3, new DeviceImages(My_Project.Resources.Tetra3_16, My_Project.Resources.Tetra3_24, My_Project.Resources.Tetra3_32, My_Project.Resources.Tetra3_64, My_Project.Resources.Tetra3_96, My_Project.Resources.Tetra3_256)},
-            {DeviceType.Gasman, new DeviceImages(My_Project.Resources.Gasman_16, My_Project.Resources.Gasman_24, My_Project.Resources.Gasman_32, My_Project.Resources.Gasman_64, My_Project.Resources.Gasman_96, My_Project.Resources.Gasman_256)},
-            {DeviceType.GasmonitorA3K, new DeviceImages(My_Project.Resources.Gasmonitor_16, My_Project.Resources.Gasmonitor_24, My_Project.Resources.Gasmonitor_32, My_Project.Resources.Gasmonitor_64, My_Project.Resources.Gasmonitor_96, My_Project.Resources.Gasmonitor_256)},
-            {DeviceType.FGT, new DeviceImages(My_Project.Resources.Checkbox_16, My_Project.Resources.Checkbox_24, My_Project.Resources.Checkbox_32, My_Project.Resources.Checkbox_32, My_Project.Resources.Checkbox_96, My_Project.Resources.Checkbox_256)},
+            {DeviceType.GasMan, new DeviceImages(My_Project.Resources.Gasman_16, My_Project.Resources.Gasman_24, My_Project.Resources.Gasman_32, My_Project.Resources.Gasman_64, My_Project.Resources.Gasman_96, My_Project.Resources.Gasman_256)},
+            {DeviceType.GasMonitor, new DeviceImages(My_Project.Resources.Gasmonitor_16, My_Project.Resources.Gasmonitor_24, My_Project.Resources.Gasmonitor_32, My_Project.Resources.Gasmonitor_64, My_Project.Resources.Gasmonitor_96, My_Project.Resources.Gasmonitor_256)},
+            {DeviceType.CheckboxIMH, new DeviceImages(My_Project.Resources.Checkbox_16, My_Project.Resources.Checkbox_24, My_Project.Resources.Checkbox_32, My_Project.Resources.Checkbox_32, My_Project.Resources.Checkbox_96, My_Project.Resources.Checkbox_256)},
             {DeviceType.Vortex, new DeviceImages(My_Project.Resources.vortex_16, My_Project.Resources.vortex_24, My_Project.Resources.vortex_32, My_Project.Resources.vortex_64, My_Project.Resources.vortex_96, My_Project.Resources.vortex_256)},
             {DeviceType.SprintEVO, new DeviceImages(My_Project.Resources.sprintevo_16, My_Project.Resources.sprintevo_24, My_Project.Resources.sprintevo_32, My_Project.Resources.sprintevo_64, My_Project.Resources.sprintevo_96, My_Project.Resources.sprintevo_256)},
             {DeviceType.SprintV, new DeviceImages(My_Project.Resources.sprintv_16, My_Project.Resources.sprintv_24, My_Project.Resources.sprintv_32, My_Project.Resources.sprintv_64, My_Project.Resources.sprintv_96, My_Project.Resources.sprintv_96)},
@@ -271,7 +271,7 @@ namespace Renriren.Controls
         };
 
         private static Dictionary<DeviceType, DeviceImages> DeviceAltImagesDictionary = new Dictionary<DeviceType, DeviceImages>() {
-            {DeviceType.IQ, new DeviceImages(My_Project.Resources.XgardIQ_Stainless_16, My_Project.Resources.XgardIQ_Stainless_24, My_Project.Resources.XgardIQ_Stainless_24, My_Project.Resources.XgardIQ_Stainless_64, My_Project.Resources.XgardIQ_Stainless_96, My_Project.Resources.XgardIQ_Stainless_256)},
+            {DeviceType.XgardIQ, new DeviceImages(My_Project.Resources.XgardIQ_Stainless_16, My_Project.Resources.XgardIQ_Stainless_24, My_Project.Resources.XgardIQ_Stainless_24, My_Project.Resources.XgardIQ_Stainless_64, My_Project.Resources.XgardIQ_Stainless_96, My_Project.Resources.XgardIQ_Stainless_256)},
             {DeviceType.GasPro, new DeviceImages(My_Project.Resources.GasPro_16, My_Project.Resources.GasPro_24, My_Project.Resources.GasPro_32, My_Project.Resources.GasPro_64, My_Project.Resources.GasPro_96, My_Project.Resources.GasPro_256)}
         };
 
@@ -544,9 +544,9 @@ namespace Renriren.Controls
             // Service-level faults and, in the Fixed build, alarms and faults below Level_2 get
             // only the "InFault_Acknowledge" action. Otherwise the language is asked for
             // "<type>_Acknowledge", and "Dismiss" is used when that ID is absent.
-            if (t == NotificationType.DeviceFault && AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Service)
+            if (t == NotificationType.InFault && AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Service)
                 ack = "InFault_Acknowledge";
-            else if (AppGlobals.MainForm.Type == frmMain.AppType.Fixed && (t == NotificationType.InAlarm || t == NotificationType.InFault) && AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Level_2)
+            else if (AppGlobals.MainForm.Type == frmMain.AppType.Fixed && (t == NotificationType.InAlarm || t == NotificationType.InFault) && AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.UNUSED_LEVEL_2)
                 ack = "InFault_Acknowledge";
             else
                 ack = AppGlobals.ActiveLanguage.ContainsIdentifier(t.ToString() + "_Acknowledge") ? t.ToString() + "_Acknowledge" : "Dismiss";

@@ -87,7 +87,7 @@ namespace Renriren.Controls
 		public static string GetFriendlyName(DeviceType type)
 		{
 			string result;
-			if (type == DeviceType.GPII)
+			if (type == DeviceType.GasPro)
 			{
 				// The licensed company is checked before the device, so ActiveDevice is only read
 				// when that check fails. In that case it must not be null.
@@ -108,15 +108,15 @@ namespace Renriren.Controls
 			{
 				result = "T4";
 			}
-			else if (type == DeviceType.XgardIQ6)
+			else if (type == DeviceType.XgardIQ)
 			{
 				result = "XgardIQ";
 			}
-			else if (type == DeviceType.Display6)
+			else if (type == DeviceType.XgardIQDisplay)
 			{
 				result = "XgardIQ Display";
 			}
-			else if (type == DeviceType.Sensor6)
+			else if (type == DeviceType.XgardIQSensor)
 			{
 				result = "XgardIQ Sensor";
 			}

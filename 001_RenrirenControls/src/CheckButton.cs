@@ -34,7 +34,7 @@ namespace Renriren.Controls
 
 		private void InitializeComponent()
 		{
-			components = new Container();
+			components = new System.ComponentModel.Container();
 		}
 
 		public CheckButton()

@@ -82,7 +82,7 @@ namespace Renriren.Controls
         /// </summary>
         private void MouseAction(int targetOpacity, Cursor cursor)
         {
-            if (AppGlobalsModule.TabletMode == false)
+            if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
             {
                 if (AppGlobals.AppSettings.DisableTransitions)
                 {

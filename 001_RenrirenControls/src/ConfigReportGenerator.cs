@@ -66,7 +66,7 @@ namespace Renriren.Controls
         /// </summary>
         protected virtual void Generate(DeviceType type)
         {
-            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XGardIQ)
+            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
             {
                 XGardIQ();
             }
@@ -78,7 +78,7 @@ namespace Renriren.Controls
             {
                 this.GasPro();
             }
-            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IR24 || AppGlobalsModule.ActiveDevice.Type == DeviceType.IR34)
+            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IREX || AppGlobalsModule.ActiveDevice.Type == DeviceType.IRmax)
             {
                 IRxx();
             }
@@ -303,7 +303,7 @@ namespace Renriren.Controls
                     // table; any other factor is shown as custom. The lookup is an exact float key
                     // match, so a factor that differs only slightly from a table entry is reported
                     // as custom.
-                    if(chan.HarmonyBay.SensorType == Harmony.BAYTYPE.GENERAL_VOC)
+                    if(chan.HarmonyBay.SensorType == Harmony.BAYTYPE.PID)
                     {
                         float cFactor = chan.PIDCorrectionFactor;
                         string cFText = "Custom, ";
@@ -419,7 +419,7 @@ namespace Renriren.Controls
                     string header = chan.DisplayName + ", 0 - " + chan.Range.ToString(decimals) + " " + unit;
                     // Explosive bays also show the fixed 0 to 100 percent volume range in the
                     // header.
-                    if (chan.HarmonyBay.SensorType == Harmony.BAYTYPE.EXPLOSIVE)
+                    if (chan.HarmonyBay.SensorType == Harmony.BAYTYPE.IRDUALRANGE)
                     {
                         header += " / 0 - 100 " + AppGlobalsModule.LoadStr("UnitPercentVol");
                     }

@@ -173,7 +173,7 @@ namespace Renriren.Controls
         private void ConfigSection_MouseClick(object sender, MouseEventArgs e)
         {
             // Below a Full licence the header is inert: no toggling and no hand cursor.
-            if(AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Full)
+            if(AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Developer)
             {
                 return;
             }
@@ -187,7 +187,7 @@ namespace Renriren.Controls
         }
         private void ConfigSection_MouseMove(object sender, MouseEventArgs e)
         {
-            if(AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Full)
+            if(AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Developer)
             {
                 return;
             }
@@ -202,7 +202,7 @@ namespace Renriren.Controls
         }
         private void ConfigSection_MouseLeave(object sender, EventArgs e)
         {
-            if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Full)
+            if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Developer)
             {
                 return;
             }

@@ -6,7 +6,7 @@ using System.Windows.Forms.VisualStyles;
 
 namespace Renriren.Controls
 {
-    public class Container : Form
+    public class Container : System.Windows.Forms.Form
     {
 
         private double FadeCurrent { get; set; }

@@ -3,7 +3,7 @@ using System;
 using Renriren;
 using Renriren.Device;
 
-using LicenseManager;
+using static Renriren.Controls.LicenseManager;
 
 namespace Renriren.Controls;
 
@@ -17,7 +17,7 @@ public class DefaultConfig
     {
         switch (type)
         {
-            case DeviceType.Type_T4:
+            case DeviceType.T4:
                 T4 t4 = (T4)device;
                 switch (oem)
                 {
@@ -31,7 +31,7 @@ public class DefaultConfig
                     default: break;
                 }
                 break;
-            case DeviceType.Type_GasPro:
+            case DeviceType.GasPro:
                 GasPro gp = (GasPro)device;
                 switch (oem)
                 {
@@ -72,7 +72,7 @@ public class DefaultConfig
         Harmony.ConfigurationData conf = (Harmony.ConfigurationData)device.Configuration;
 
         conf.Splash1Enable = 1;
-        conf.Splash1Image = Properties.Resources.splash_renriren;
+        conf.Splash1Image = My_Project.Resources.splash_renriren;
         conf.Splash1Line1 = "Renriren";
         conf.Splash1Line2 = "Detecting Gas, Saving Lives";
 
@@ -130,7 +130,7 @@ public class DefaultConfig
         Harmony.ConfigurationData conf = (Harmony.ConfigurationData)device.Configuration;
 
         conf.Splash1Enable = 1;
-        conf.Splash1Image = global::Renriren.Controls.Properties.Resources.splash_cynorel;
+        conf.Splash1Image = global::Renriren.Controls.My_Project.Resources.splash_cynorel;
         conf.Splash1Line1 = "CYNOREL";
         conf.Splash1Line2 = "   Cynorel Gas-Pro";
 
@@ -154,7 +154,7 @@ public class DefaultConfig
         Harmony.ConfigurationData conf = (Harmony.ConfigurationData)device.Configuration;
 
         conf.Splash1Enable = 1;
-        conf.Splash1Image = global::Renriren.Controls.Properties.Resources.splash_ralrinor;
+        conf.Splash1Image = global::Renriren.Controls.My_Project.Resources.splash_ralrinor;
         conf.Splash1Line1 = "Northgate Sensing";
         conf.Splash1Line2 = "The Analyser People";
 

@@ -462,7 +462,7 @@ namespace Renriren.Controls {
         private void MuteThread_DoWork(object sender, DoWorkEventArgs e) {
             // Sends 1 for muted and 0 for unmuted, reading Muted when the worker runs, not when it
             // was queued. The bool result drives the retry in RunWorkerCompleted.
-            e.Result = _Device.SetProcessState(FeatureType.PortableAlarm, Convert.ToUInt16(Muted ? 1 : 0));
+            e.Result = _Device.SetProcessState(FeatureType.Mute, Convert.ToUInt16(Muted ? 1 : 0));
         }
 
         private void MuteThread_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e) {

@@ -51,7 +51,8 @@ namespace Renriren.Controls
             Production = 12,
             UNUSED_LEVEL_D = 13,
             UNUSED_LEVEL_E = 14,
-            Developer = 15
+            Developer = 15,
+            Trauma = 16,
         }
 
         /// <summary>
@@ -85,7 +86,10 @@ namespace Renriren.Controls
         {
             None = 0,
             Hide = 1,
-            ReadOnly = 2
+            ReadOnly = 2,
+            Enable = ReadOnly,
+            Locked = ReadOnly,
+            NoAccess = Hide
         }
 
         /// <summary>
@@ -312,6 +316,23 @@ namespace Renriren.Controls
         private static extern int GetVolumeInformation(string lpRootPathName, string lpVolumeNameBuffer, int nVolumeNameSize, ref int lpVolumeSerialNumber, ref int lpMaximumComponentLength, ref int lpFileSystemFlags, string lpFileSystemNameBuffer, int nFileSystemNameSize);
 
         /// <summary>
+        /// GetVolumeInformation where kernel32 is there; elsewhere (Mono) the volume serial is
+        /// taken from the first eight hex digits of the machine's id.
+        /// </summary>
+        private static int VolumeInformation(string lpRootPathName, string lpVolumeNameBuffer, int nVolumeNameSize, ref int lpVolumeSerialNumber, ref int lpMaximumComponentLength, ref int lpFileSystemFlags, string lpFileSystemNameBuffer, int nFileSystemNameSize)
+        {
+            try
+            {
+                return GetVolumeInformation(lpRootPathName, lpVolumeNameBuffer, nVolumeNameSize, ref lpVolumeSerialNumber, ref lpMaximumComponentLength, ref lpFileSystemFlags, lpFileSystemNameBuffer, nFileSystemNameSize);
+            }
+            catch (DllNotFoundException)
+            {
+                lpVolumeSerialNumber = Convert.ToInt32(File.ReadAllText("/etc/machine-id").Substring(0, 8), 16);
+                return 1;
+            }
+        }
+
+        /// <summary>
         /// Uses the key to license the application
         /// </summary>
         /// <param name="key">The key associated with the software</param>
@@ -422,7 +443,7 @@ namespace Renriren.Controls
                 {
                     try
                     {
-                        if (GetVolumeInformation(drive.Name, BlankString(14), 14,
+                        if (VolumeInformation(drive.Name, BlankString(14), 14,
                             ref serialNumber, ref maximumComponentLength, ref fileSystemFlags,
                             BlankString(32), 32) != 0)
                         {

@@ -374,7 +374,7 @@ public class ReportHandler
     do
     {
       string unitSuffix = " " + Convert.ToString(dictionary["UnitName"].Value).Trim();
-      if (this.DeviceType == DeviceType.Harmony || this.DeviceType == DeviceType.Harmony2)
+      if (this.DeviceType == DeviceType.GasPro || this.DeviceType == DeviceType.T4)
         unitSuffix = " " + AppGlobalsModule.LoadStr(Convert.ToString(dictionary["UnitName"].Value).Trim());
       float range = Convert.ToSingle(dictionary["Range"].Value);
       // The number of decimals shrinks as the range grows. A range of 1000 gives "1,000", 25 gives
@@ -390,7 +390,7 @@ public class ReportHandler
       reportCalChannel.HeaderPostCalReading = AppGlobalsModule.LoadStr("PostReading");
       reportCalChannel.HeaderResult = AppGlobalsModule.LoadStr("Result");
       reportCalChannel.HeaderCalDue = AppGlobalsModule.LoadStr("CalibrationDue");
-      reportCalChannel.bPortable = this.DeviceType == DeviceType.Harmony || this.DeviceType == DeviceType.Harmony2;
+      reportCalChannel.bPortable = this.DeviceType == DeviceType.GasPro || this.DeviceType == DeviceType.T4;
       reportCalChannel.bResult = false;
       reportCalChannel.bCrossCal = Convert.ToBoolean(dictionary["IsCrossCal"].Value);
       reportCalChannel.TargetGas = Convert.ToString(dictionary["GasName"].Value).Trim();
@@ -400,18 +400,18 @@ public class ReportHandler
       reportCalChannel.PreCalReading = Convert.ToSingle(dictionary["PreCalReading"].Value).ToString(numberFormat) + unitSuffix;
       reportCalChannel.PostCalReading = Convert.ToSingle(dictionary["PostCalReading"].Value).ToString(numberFormat) + unitSuffix;
       reportCalChannel.CalDue = Renriren.Device.AppGlobals.CalcDate(dictionary["CalDue"].Value);
-      if (((Info) item).Type == DeviceType.IQ300 || ((Info) item).Type == DeviceType.IQ500 || ((Info) item).Type == DeviceType.IQ102 || ((Info) item).Type == DeviceType.IQCharge)
+      if (((Info) item).Type == DeviceType.XgardIQ || ((Info) item).Type == DeviceType.XgardIQSensor || ((Info) item).Type == DeviceType.XgardIQDisplay || ((Info) item).Type == DeviceType.IQCharge)
       {
         Renriren.Device.IQ.CAL_STATUS_CAL calStatusCal = (Renriren.Device.IQ.CAL_STATUS_CAL) dictionary["Result"].Value;
         reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calStatusCal);
-        reportCalChannel.bResult = calStatusCal == Renriren.Device.IQ.CAL_STATUS_CAL.CAL_OK;
+        reportCalChannel.bResult = calStatusCal == Renriren.Device.IQ.CAL_STATUS_CAL.PASS;
       }
-      else if (((Info) item).Type == DeviceType.Harmony || ((Info) item).Type == DeviceType.Harmony2)
+      else if (((Info) item).Type == DeviceType.GasPro || ((Info) item).Type == DeviceType.T4)
       {
         Renriren.Device.Harmony.CAL_RESULT calResult = (Renriren.Device.Harmony.CAL_RESULT) dictionary["Result"].Value;
         reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calResult);
         // For these devices a warning still counts as a pass.
-        reportCalChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.CS_CR_SUCCESS || calResult == Renriren.Device.Harmony.CAL_RESULT.CS_CR_COMPLETE || calResult == Renriren.Device.Harmony.CAL_RESULT.CS_CR_WARNING;
+        reportCalChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.PASS || calResult == Renriren.Device.Harmony.CAL_RESULT.BUMP_CAL_PASS || calResult == Renriren.Device.Harmony.CAL_RESULT.PASS_GAIN_WARNING;
         if (reportCalChannel.TargetGas.StartsWith("FLAM"))
         {
           reportCalChannel.HeaderCalGas = AppGlobalsModule.LoadStr("ConfiguredGas");
@@ -434,11 +434,11 @@ public class ReportHandler
         if (Convert.ToInt32(dictionary["PostCalReading"].Value) == -9999)
           reportCalChannel.PostCalReading = "---";
       }
-      else if (((Info) item).Type == DeviceType.TetraMx || ((Info) item).Type == DeviceType.TetraMx6)
+      else if (((Info) item).Type == DeviceType.Tetra || ((Info) item).Type == DeviceType.Tetra3)
       {
         TetraCalibrationResult calibrationResult = (TetraCalibrationResult) dictionary["Result"].Value;
         reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calibrationResult);
-        reportCalChannel.bResult = calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_OK || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_COMPLETED_NO_RESULT || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_FAST_PASSED || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_SLOW_PASSED;
+        reportCalChannel.bResult = calibrationResult == TetraCalibrationResult.Pass || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_COMPLETED_NO_RESULT || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_FAST_PASSED || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_SLOW_PASSED;
         if (Convert.ToInt32(dictionary["CalLevel"].Value) == -9999)
           reportCalChannel.CalLevel = "---";
         if (Convert.ToInt32(dictionary["PreCalReading"].Value) == -9999)
@@ -518,7 +518,7 @@ public class ReportHandler
     {
       ReportBumpChannel reportBumpChannel = new ReportBumpChannel();
       string unitSuffix = " " + Convert.ToString(dictionary["UnitName"].Value).Trim();
-      if (this.DeviceType == DeviceType.Harmony || this.DeviceType == DeviceType.Harmony2)
+      if (this.DeviceType == DeviceType.GasPro || this.DeviceType == DeviceType.T4)
         unitSuffix = " " + AppGlobalsModule.LoadStr(Convert.ToString(dictionary["UnitName"].Value).Trim());
       float range = Convert.ToSingle(dictionary["Range"].Value);
       string numberFormat = range > 10f ? (range > 100f ? "N0" : "N1") : "N2";
@@ -541,17 +541,17 @@ public class ReportHandler
           testType = AppGlobalsModule.LoadStr("Smart");
           break;
       }
-      if (((Info) item).Type == DeviceType.IQ300 || ((Info) item).Type == DeviceType.IQ500)
+      if (((Info) item).Type == DeviceType.XgardIQ || ((Info) item).Type == DeviceType.XgardIQSensor)
       {
         Renriren.Device.IQ.BUMP_RESULT bumpResult = (Renriren.Device.IQ.BUMP_RESULT) dictionary["Result"].Value;
         reportBumpChannel.Result = AppGlobalsModule.LoadEStr((object) bumpResult);
-        reportBumpChannel.bResult = bumpResult == Renriren.Device.IQ.BUMP_RESULT.BUMP_OK;
+        reportBumpChannel.bResult = bumpResult == Renriren.Device.IQ.BUMP_RESULT.PASS;
       }
-      else if (((Info) item).Type == DeviceType.Harmony || ((Info) item).Type == DeviceType.Harmony2)
+      else if (((Info) item).Type == DeviceType.GasPro || ((Info) item).Type == DeviceType.T4)
       {
         Renriren.Device.Harmony.CAL_RESULT calResult = (Renriren.Device.Harmony.CAL_RESULT) dictionary["Result"].Value;
         reportBumpChannel.Result = AppGlobalsModule.LoadEStr((object) calResult);
-        reportBumpChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.CS_CR_BUMP_PASSED;
+        reportBumpChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.BUMP_PASS;
       }
       reportBumpChannel.TargetGas = Convert.ToString(dictionary["GasName"].Value).Trim();
       // With a range of 100 the format is N1, which gives "0-100.0 ppm" for a ppm unit.
@@ -565,7 +565,7 @@ public class ReportHandler
         allPassed = false;
       // For these devices the temperature column is blanked after being filled, so its header and
       // value print as spaces.
-      if (this.DeviceType == DeviceType.Harmony || this.DeviceType == DeviceType.Harmony2)
+      if (this.DeviceType == DeviceType.GasPro || this.DeviceType == DeviceType.T4)
       {
         reportBumpChannel.Temperature = "   ";
         reportBumpChannel.HeaderTemperature = "   ";

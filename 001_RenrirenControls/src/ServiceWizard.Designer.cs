@@ -200,7 +200,7 @@ namespace Renriren.Controls
             if (ParentWizard is object)
                 return this.InitPage();
             base.Init();
-            DB = new Device.UserDatabaseComms(Device.AppGlobals.DefaultDBFactory, null);
+            DB = new Renriren.Device.UserDatabaseComms(Renriren.Device.AppGlobals.DefaultDBFactory, null);
             DB.AddServiceEvent(Conversions.ToInteger(ProcessType), Conversions.ToInteger(OutcomeID.Started), "", AppGlobalsModule.ActiveDevice);
             Name = AppGlobalsModule.LoadStr(WizardNameID);
             UpdateDevice();

@@ -113,7 +113,7 @@ namespace Renriren.Controls
             {
                 // 25 pixels normally and 40 in tablet mode; drawing, collapse and message sizing
                 // all measure rows in this unit.
-                return Convert.ToInt32(AppGlobalsModule.TabletMode == AppGlobals.TabletModes.None ? 25 : 40);
+                return Convert.ToInt32(AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled ? 25 : 40);
             }
         }
         private bool First { get; set; } = true;
@@ -129,12 +129,12 @@ namespace Renriren.Controls
             this.InitializeComponent();
 
             this.SetStyle(ControlStyles.UserPaint | ControlStyles.ResizeRedraw | ControlStyles.SupportsTransparentBackColor | ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer, true);
-            this.Size = new System.Drawing.Size(200, AppGlobalsModule.TabletMode != AppGlobals.TabletModes.None ? 50 : 25);
+            this.Size = new System.Drawing.Size(200, AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled ? 50 : 25);
             DoubleBuffered = true;
             this.BackColor = Color.Transparent;
             this.Text = "";
             // Larger font in tablet mode
-            this.Font = new System.Drawing.Font("Segoe UI", AppGlobalsModule.TabletMode != AppGlobals.TabletModes.None ? 18 : 12, System.Drawing.GraphicsUnit.Pixel);
+            this.Font = new System.Drawing.Font("Segoe UI", AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled ? 18 : 12, System.Drawing.GraphicsUnit.Pixel);
 
             // The sidebar button starts off hidden
             base.Visible = false;
@@ -187,11 +187,11 @@ namespace Renriren.Controls
             try
             {
                 DrawBackground(e, 0);
-                Image img = AppGlobalsModule.TabletMode != AppGlobals.TabletModes.None ? ImageLarge : Image;
+                Image img = AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled ? ImageLarge : Image;
                 // Collapsed bar shows the greyscale icon unless the button is selected or cannot
                 // be selected.
                 if (Collapsed && !Selected && Selectable)
-                    img = AppGlobalsModule.TabletMode != AppGlobals.TabletModes.None ? BWImageLarge : BWImage;
+                    img = AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled ? BWImageLarge : BWImage;
                 DrawText(e, Text, img, SlideThread.Value);
             }
             catch (Exception ex)
@@ -296,7 +296,7 @@ namespace Renriren.Controls
             if (img != null)
             {
                 var imgPos = default(Point);
-                int imgSize = AppGlobalsModule.TabletMode != AppGlobals.TabletModes.None ? 36 : 18;
+                int imgSize = AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled ? 36 : 18;
                 // When collapsed the icon stays fixed at x = 6 and ignores the slide offset.
                 if (Collapsed)
                 {

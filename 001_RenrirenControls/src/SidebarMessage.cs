@@ -55,7 +55,7 @@ namespace Renriren.Controls
             // shows no icon.
             switch (AppGlobalsModule.TabletMode)
             {
-                case AppGlobals.TabletModes.None:
+                case Settings.TabletModeSetting.Disabled:
                     switch (level)
                     {
                         case 1:
@@ -155,7 +155,7 @@ namespace Renriren.Controls
 
             // A slide of -Width brings the response text, drawn at Width + offset, into view at x
             // = 4.
-            if (AppGlobalsModule.TabletMode == AppGlobals.TabletModes.None)
+            if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 SlideThread.Update(-Width, true);
 
             // 3.1.15.0 Fixed bug 8.3.1 Transition disabling not accepted by all transitions
@@ -176,7 +176,7 @@ namespace Renriren.Controls
             MouseOverType = 0;
             base.OnMouseLeave(e);
 
-            if (AppGlobalsModule.TabletMode == AppGlobals.TabletModes.None)
+            if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 SlideThread.Update(0, true);
 
             // 3.1.15.0 Fixed bug 8.3.1 Transition disabling not accepted by all transitions
@@ -205,7 +205,7 @@ namespace Renriren.Controls
             using (var br = new LinearGradientBrush(e.ClipRectangle, Color.Black, Color.Black, 90))
             {
                 var blend = new ColorBlend();
-                if (MouseOverType != 0 && AppGlobalsModule.TabletMode == AppGlobals.TabletModes.None)
+                if (MouseOverType != 0 && AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 {
                     // no highlight for tablet mode
                     Color tCol1 = Color.FromArgb(0, 0, 0, 0);
@@ -216,7 +216,7 @@ namespace Renriren.Controls
                     e.Graphics.FillRectangle(br, e.ClipRectangle);
                 }
             }
-            if (AppGlobalsModule.TabletMode == AppGlobals.TabletModes.None)
+            if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 DrawBackground(e, MouseOverType == 1 ? 0 : BaseHeight);
             DrawText(e, Text, Image, SlideThread.Value);
             if (AlternativeOption)
@@ -248,8 +248,8 @@ namespace Renriren.Controls
                 return;
 
             // No attempt can be made to process these messages here.
-            if (Type == NotificationType.BumpCheckRequired || Type == NotificationType.CalibrationRequired || Type == NotificationType.CalibrationOverdue || Type == NotificationType.License_Expiring || Type == NotificationType.License_Missing || Type == NotificationType.Battery_Fail || Type == NotificationType.Pump ||
-                Type == NotificationType.Update_Firmware)
+            if (Type == NotificationType.BumpDue || Type == NotificationType.CalNag || Type == NotificationType.CalDue || Type == NotificationType.LicenseExpiry || Type == NotificationType.LicenseInvalid || Type == NotificationType.BatteryLow || Type == NotificationType.Pump ||
+                Type == NotificationType.FirmwareUpdate)
             {
                 // A false result keeps these messages and makes RunWorkerCompleted open the
                 // matching page.
@@ -259,14 +259,14 @@ namespace Renriren.Controls
             else if (Type == NotificationType.Rental_Expired)
             {
                 // This one is only for trauma licenses
-                if (AppGlobalsModule.AppLicenseManager.Type < License_Manager.LicenseType.Trauma)
+                if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Trauma)
                 {
                     e.Result = false;
                     return;
                 }
                 e.Result = Device.AcknowledgeNotification(Type, Convert.ToInt32(e.Argument) == 1);
             }
-            else if (Type == NotificationType.Update_Software)
+            else if (Type == NotificationType.SoftwareUpdate)
             {
                 // No result is set, so the message stays and mouse events are enabled again.
                 AppGlobals.OpenUpdateLink();
@@ -292,27 +292,27 @@ namespace Renriren.Controls
                 SuppressMouseEvents = false;
 
             // Navigation runs for any result that did not remove the message.
-            if (Type == NotificationType.BumpCheckRequired)
+            if (Type == NotificationType.BumpDue)
             {
                 if (GoToBumpPage is object)
                     GoToBumpPage(this, null);
             }
-            else if (Type == NotificationType.CalibrationRequired || Type == NotificationType.CalibrationOverdue)
+            else if (Type == NotificationType.CalNag || Type == NotificationType.CalDue)
             {
                 if (GoToCalibrationPage is object)
                     GoToCalibrationPage(this, null);
             }
-            else if (Type == NotificationType.License_Expiring || Type == NotificationType.License_Missing)
+            else if (Type == NotificationType.LicenseExpiry || Type == NotificationType.LicenseInvalid)
             {
                 if (GoToLicensePage is object)
                     GoToLicensePage(this, null);
             }
-            else if (Type == NotificationType.Pump || Type == NotificationType.Battery_Fail || Type == NotificationType.Rental_Expired)
+            else if (Type == NotificationType.Pump || Type == NotificationType.BatteryLow || Type == NotificationType.Rental_Expired)
             {
                 if (GoToStatusPage is object)
                     GoToStatusPage(this, null);
             }
-            else if (Type == NotificationType.Update_Firmware)
+            else if (Type == NotificationType.FirmwareUpdate)
             {
                 if (GoToFirmware is object)
                     GoToFirmware(this, null);

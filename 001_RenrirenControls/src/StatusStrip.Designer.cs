@@ -88,8 +88,8 @@ namespace Renriren.Controls
 			lblSlogan1.Font = new Font("Segoe UI", 12.0f, FontStyle.Bold, GraphicsUnit.Pixel);
 			
 			lblSlogan1.Identifier = "";
-			lblSlogan1.LicenseAction = Renriren.Device.LicenseManager.LicenseAction.None;
-			lblSlogan1.LicenseType = Renriren.Device.LicenseManager.LicenseType.Standard;
+			lblSlogan1.LicenseAction = LicenseManager.LicenseAction.None;
+			lblSlogan1.LicenseType = LicenseManager.LicenseType.Standard;
 			lblSlogan1.Location = new Point(3, 0);
 			lblSlogan1.Name = "lblSlogan1";
 			lblSlogan1.OverrideColor = false;
@@ -107,8 +107,8 @@ namespace Renriren.Controls
 			lblSlogan2.Font = new Font("Segoe UI", 12.0f, FontStyle.Bold, GraphicsUnit.Pixel);
 			
 			lblSlogan2.Identifier = "";
-			lblSlogan2.LicenseAction = Renriren.Device.LicenseManager.LicenseAction.None;
-			lblSlogan2.LicenseType = Renriren.Device.LicenseManager.LicenseType.Standard;
+			lblSlogan2.LicenseAction = LicenseManager.LicenseAction.None;
+			lblSlogan2.LicenseType = LicenseManager.LicenseType.Standard;
 			lblSlogan2.Location = new Point(103, 0);
 			lblSlogan2.Name = "lblSlogan2";
 			lblSlogan2.OverrideColor = false;
@@ -125,8 +125,8 @@ namespace Renriren.Controls
 			lblMessage.Dock = DockStyle.Right;
 			lblMessage.Font = new Font("Segoe UI", 12.0f, FontStyle.Regular, GraphicsUnit.Pixel);
 			lblMessage.Identifier = null;
-			lblMessage.LicenseAction = Renriren.Device.LicenseManager.LicenseAction.None;
-			lblMessage.LicenseType = Renriren.Device.LicenseManager.LicenseType.Standard;
+			lblMessage.LicenseAction = LicenseManager.LicenseAction.None;
+			lblMessage.LicenseType = LicenseManager.LicenseType.Standard;
 			lblMessage.Location = new Point(473, 0);
 			lblMessage.Name = "lblMessage";
 			lblMessage.OverrideColor = true;

@@ -47,24 +47,24 @@ namespace Renriren.Controls
 			// A company with no case here keeps whatever text the labels already hold.
 			switch (AppGlobalsModule.AppLicenseManager.Company)
 			{
-				case Renriren.Device.LicenseManager.CompanyType.Renriren:
-				case Renriren.Device.LicenseManager.CompanyType.RenrirenService:
+				case LicenseManager.CompanyType.Renriren:
+				case LicenseManager.CompanyType.RenrirenService:
 					lblSlogan1.Text = "Detecting Gas";
 					lblSlogan2.Text = "Saving Lives";
 					break;
-				case Renriren.Device.LicenseManager.CompanyType.Cynorel:
+				case LicenseManager.CompanyType.Cynorel:
 					lblSlogan1.Text = "Cynorel";
 					lblSlogan2.Text = "www.marine-partner.example/service";
 					break;
-				case Renriren.Device.LicenseManager.CompanyType.Meldetec:
+				case LicenseManager.CompanyType.Meldetec:
 					lblSlogan1.Text = "Meldetec";
 					lblSlogan2.Text = "www.partner-b.example";
 					break;
-				case Renriren.Device.LicenseManager.CompanyType.RenrirenUSA:
+				case LicenseManager.CompanyType.RenrirenUSA:
 					lblSlogan1.Text = "Renriren";
 					lblSlogan2.Text = "www.distributor-us.example";
 					break;
-				case Renriren.Device.LicenseManager.CompanyType.RALRINOR:
+				case LicenseManager.CompanyType.RALRINOR:
 					lblSlogan1.Text = "RALRINOR Analytical Instruments";
 					lblSlogan2.Text = "The Analyser People";
 					break;

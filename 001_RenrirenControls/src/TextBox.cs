@@ -48,7 +48,7 @@ namespace Renriren.Controls
 		}
 
 		public LicenseManager.LicenseAction LicenseAction { get; set; } = LicenseManager.LicenseAction.None;
-		public LicenseManager.LicenseType LicenseType { get; set; } = LicenseManager.LicenseType.None;
+		public LicenseManager.LicenseType LicenseType { get; set; } = LicenseManager.LicenseType.Standard;
 		public bool IsReadOnly { get; set; } = false;
 
 		bool _IsError = false;

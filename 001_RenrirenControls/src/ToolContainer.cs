@@ -299,7 +299,7 @@ namespace Renriren.Controls
             data.Add(new DatabaseComms.ReadWriteObject("DeviceSerial", AppGlobalsModule.ActiveDevice.Serial, DatabaseComms.ReadWriteObject.FieldType.ftString));
             data.Add(new DatabaseComms.ReadWriteObject("DeviceFirmware", AppGlobalsModule.ActiveDevice.Version, DatabaseComms.ReadWriteObject.FieldType.ftString));
 
-            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.GA)
+            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
             {
                 IQ iq = (IQ)AppGlobalsModule.ActiveDevice;
                 data.Add(new DatabaseComms.ReadWriteObject("DeviceType2", Convert.ToInt32(iq.IQSensor.Type), DatabaseComms.ReadWriteObject.FieldType.ftNumeric));

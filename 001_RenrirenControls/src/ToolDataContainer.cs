@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Renriren.Device.DatabaseComms;
+using static Renriren.Device.DatabaseComms;
 
 namespace Renriren.Controls
 {
@@ -55,6 +55,14 @@ namespace Renriren.Controls
         /// <value>The result.</value>
         /// <remarks>A value of -1 means that the test result has not been set. A value of 0 means that test failed. A value of 1 means that the test passed.</remarks>
         public int Result { get; set; } = -1;
+
+        /// <summary>
+        /// Named values of Result.
+        /// </summary>
+        public static class EventResult
+        {
+            public const int Undefined = -1;
+        }
 
         /// <summary>
         /// Gets or sets the name of the gas.

@@ -113,12 +113,12 @@ namespace Renriren.Controls
             // The [VALUE] key is replaced before [UNIT]. Each Replace works on the text left by
             // the one before, so once a key has been replaced, a second call on the same label
             // finds nothing to change.
-            if (AppGlobalsModule.ActiveDevice.AOutUnit == AOutUnit.Standard)
+            if (AppGlobalsModule.ActiveDevice.AOutUnit == AOutUnit.MilliAmp)
             {
                 // Container must be set before this runs, since its Type chooses the value. In
                 // standard mode an Rtd feature shows 4 and any other shows 20, both in milliamps;
                 // otherwise an Rtd shows 0 and any other shows 100, in millivolts.
-                if (this.Container.Type == FeatureType.Rtd)
+                if (this.Container.Type == FeatureType.AOutZero)
                     lbl.Text = lbl.Text.Replace("[VALUE]", "4");
                 else
                     lbl.Text = lbl.Text.Replace("[VALUE]", "20");
@@ -127,7 +127,7 @@ namespace Renriren.Controls
             }
             else
             {
-                if (this.Container.Type == FeatureType.Rtd)
+                if (this.Container.Type == FeatureType.AOutZero)
                     lbl.Text = lbl.Text.Replace("[VALUE]", "0");
                 else
                     lbl.Text = lbl.Text.Replace("[VALUE]", "100");

@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using Renriren.Device;
+using static Renriren.Device.Command;
 
 namespace Renriren.Controls
 {
@@ -26,7 +27,7 @@ namespace Renriren.Controls
             btnSave.Visible = false;
             btnCancel.Text = "Finish";
             // Replacement text based on configured input range
-            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.DeviceRenrirenGen2)
+            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IREX)
             {
                 // For Gen2 devices the 4mA to 20mA range text becomes 0 to 100 millivolts.
                 lblInfo.Text = lblInfo.Text.Replace("4mA", "0" + AppGlobalsModule.LoadStr("UNITMILLIVOLTS"));

@@ -80,16 +80,16 @@ namespace Renriren.Controls
         protected virtual void bgwData_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             ushort result = System.Convert.ToUInt16(e.Result);
-            if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == Device.DeviceType.DeviceSaphire)
+            if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == Renriren.Device.DeviceType.XgardIQ)
             {
                 var state = (Renriren.Device.IQ.AOUT_CAL_RESULT)result;
                 if (state == Renriren.Device.IQ.AOUT_CAL_RESULT.OK)
                 {
                     // A successful zero step is followed on this page by the value step: the type
                     // is switched and the device is reset to its initial state before moving on.
-                    if (Container.Type == Renriren.Device.FeatureType.AOUT1_VALUE_ZERO)
+                    if (Container.Type == Renriren.Device.FeatureType.AOutZero)
                     {
-                        Container.Type = Renriren.Device.FeatureType.AOUT1_VALUE;
+                        Container.Type = Renriren.Device.FeatureType.AOutCal;
                         if (!bgwSuccess.IsBusy)
                         {
                             bgwSuccess.RunWorkerAsync();

@@ -41,9 +41,9 @@ public partial class ToolPageProg : ToolPage
 	{
 		// If SetProcessState fails, the loop is skipped and 255 is stored as the result.
 		e.Result = 255;
-		if (Container.Type == FeatureType.ZeroCal || Container.Type == FeatureType.AirCal || Container.Type == FeatureType.SpanCal)
+		if (Container.Type == FeatureType.FieldZero || Container.Type == FeatureType.FieldZeroWBG || Container.Type == FeatureType.FieldCal)
 		{
-			((CalDataContainer)Container.Data).PreCal = ((Device.Fixed)AppGlobalsModule.ActiveDevice).Operational.Value;
+			((CalDataContainer)Container.Data).PreCal = ((Renriren.Device.Fixed)AppGlobalsModule.ActiveDevice).Operational.Value;
 		}
 		if (AppGlobalsModule.ActiveDevice.SetProcessState(Container.Type, 1))
 		{
@@ -59,12 +59,12 @@ public partial class ToolPageProg : ToolPage
 		if (Container.Data != null)
 		{
 			Container.Data.Result = Convert.ToInt32(e.Result);
-			if (Container.Type == FeatureType.ZeroCal || Container.Type == FeatureType.AirCal || Container.Type == FeatureType.SpanCal)
+			if (Container.Type == FeatureType.FieldZero || Container.Type == FeatureType.FieldZeroWBG || Container.Type == FeatureType.FieldCal)
 			{
-				((CalDataContainer)Container.Data).PostCal = ((Device.Fixed)AppGlobalsModule.ActiveDevice).Operational.Value;
-				if (((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.AST || ((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.S50)
+				((CalDataContainer)Container.Data).PostCal = ((Renriren.Device.Fixed)AppGlobalsModule.ActiveDevice).Operational.Value;
+				if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQ || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQSensor)
 				{
-					if (((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.AST)
+					if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQ)
 					{
 						((IQ)AppGlobalsModule.ActiveDevice).IQIdentification.ReadFromDevice();
 						((CalDataContainer)Container.Data).CalDue = AppGlobals.CalcDate(((IQ)AppGlobalsModule.ActiveDevice).CalDueDate);
@@ -85,7 +85,7 @@ public partial class ToolPageProg : ToolPage
 						((CalDataContainer)Container.Data).Temperature = ((IQSensor)AppGlobalsModule.ActiveDevice).IQSensorOperational.Temperature;
 					}
 				}
-				else if (((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.CDT || ((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.GasDT || ((Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.S4)
+				else if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.CDT || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.GasDT || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.S4)
 				{
 					// Re-read so the temperature below is current.
 					AppGlobalsModule.ActiveDevice.Operational.ReadFromDevice();

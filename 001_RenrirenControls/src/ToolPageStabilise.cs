@@ -17,7 +17,7 @@ namespace Renriren.Controls
 		public override void Init()
 		{
 			// Peak and automatic calibrations move on at once, so the timer never starts for them.
-			if (Container.Type == Device.FeatureType.PeakCalibration || Container.Type == Device.FeatureType.AutoCalibration)
+			if (Container.Type == Renriren.Device.FeatureType.ProdCalFast || Container.Type == Renriren.Device.FeatureType.ProdCal)
 			{
 				OnNextPage();
 				return;

@@ -19,7 +19,7 @@ namespace Renriren.Controls
 			AppGlobalsModule.LoadStr(lblInfo, ID + "StartInfo");
 			FailStringID = AppGlobalsModule.LoadStr(ID + "StartFail");
 			// For EC devices the 4mA and 20mA wording is shown as 0 and 100 millivolts instead.
-			if (AppGlobalsModule.ActiveDevice.Type == DeviceType.EC)
+			if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IREX)
 			{
 				lblInfo.Text = lblInfo.Text.Replace("4mA", "0" + AppGlobalsModule.LoadStr("UNITMILLIVOLTS"));
 				lblInfo.Text = lblInfo.Text.Replace("20mA", "100" + AppGlobalsModule.LoadStr("UNITMILLIVOLTS"));
@@ -53,7 +53,7 @@ namespace Renriren.Controls
 			btnStart.Enabled = false;
 			prcImage.Visible = true;
 
-			if (Container.Type == Renriren.Device.FeatureType.Calibration || Container.Type == Renriren.Device.FeatureType.MultiPointCalibration || Container.Type == Renriren.Device.FeatureType.PeakCalibration)
+			if (Container.Type == Renriren.Device.FeatureType.FieldCal || Container.Type == Renriren.Device.FeatureType.DualRangeCal || Container.Type == Renriren.Device.FeatureType.ProdCalFast)
 			{
 				DCol = new System.Collections.ObjectModel.Collection<ToolDataContainer>();
 				DContainer = new CalDataContainer();
@@ -69,7 +69,7 @@ namespace Renriren.Controls
 					}
 				}
 			}
-			else if (Container.Type == Renriren.Device.FeatureType.Purge || Container.Type == Renriren.Device.FeatureType.LiveResponseTest || Container.Type == Renriren.Device.FeatureType.BasicResponseTest)
+			else if (Container.Type == Renriren.Device.FeatureType.BumpTest || Container.Type == Renriren.Device.FeatureType.SmartBump || Container.Type == Renriren.Device.FeatureType.SpeedyBump)
 			{
 				DCol = new System.Collections.ObjectModel.Collection<ToolDataContainer>();
 				DContainer = new BumpDataContainer();
@@ -90,34 +90,34 @@ namespace Renriren.Controls
 			{
 				// Except for Harmony and XLS, only the first record gets gas, unit, range and
 				// alarm values; extra channel records keep their defaults.
-				if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IQ)
+				if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
 				{
-					IQInUse dev = (IQInUse)AppGlobalsModule.ActiveDevice;
+					IQ dev = (IQ)AppGlobalsModule.ActiveDevice;
 					DContainer.GasName = AppGlobalsModule.ActiveDevice.GasName;
 					DContainer.GasUnit = AppGlobalsModule.ActiveDevice.Unit;
 					DContainer.Range = dev.IQConfiguration.SignalRange;
 					DContainer.AlarmOne = dev.IQConfiguration.Alarm1OnThreshold;
 					DContainer.AlarmTwo = dev.IQConfiguration.Alarm2OnThreshold;
 				}
-				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IQS)
+				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQSensor)
 				{
-					IQSInUse dev = (IQSInUse)AppGlobalsModule.ActiveDevice;
+					IQSensor dev = (IQSensor)AppGlobalsModule.ActiveDevice;
 					DContainer.GasName = AppGlobalsModule.ActiveDevice.GasName;
 					DContainer.GasUnit = AppGlobalsModule.ActiveDevice.Unit;
 					DContainer.Range = dev.IQSensorIdentification.SensorRange;
 					DContainer.AlarmOne = dev.IQSensorCharacterisation.Alarm1Level;
 					DContainer.AlarmTwo = dev.IQSensorCharacterisation.Alarm2Level;
 				}
-				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IR || AppGlobalsModule.ActiveDevice.Type == DeviceType.EC)
+				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.IRmax || AppGlobalsModule.ActiveDevice.Type == DeviceType.IREX)
 				{
-					IRInUse dev = (IRInUse)AppGlobalsModule.ActiveDevice;
+					IRxx dev = (IRxx)AppGlobalsModule.ActiveDevice;
 					DContainer.GasName = dev.IRxxConfiguration.GasName;
 					DContainer.GasUnit = AppGlobalsModule.ActiveDevice.Unit;
 					DContainer.Range = dev.IRxxIdentification.SensorRange;
 					DContainer.AlarmOne = dev.IRxxConfiguration.Alarm1;
 					DContainer.AlarmTwo = dev.IRxxConfiguration.Alarm2;
 				}
-				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.Harmony || AppGlobalsModule.ActiveDevice.Type == DeviceType.XLS)
+				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.GasPro || AppGlobalsModule.ActiveDevice.Type == DeviceType.T4)
 				{
 					Harmony dev = (Harmony)AppGlobalsModule.ActiveDevice;
 					// Gas name and unit take a 1-based channel number, channel data a 0-based
@@ -146,13 +146,13 @@ namespace Renriren.Controls
 		{
 			// Only zero and span calibrations switch the device state; every other type reports
 			// success straight away.
-			if (Container.Type == FeatureType.ZeroCalibration)
+			if (Container.Type == FeatureType.FieldZero)
 			{
-				e.Result = AppGlobalsModule.ActiveDevice.SetProcessState(FeatureType.ZeroCalibration, 0x1);
+				e.Result = AppGlobalsModule.ActiveDevice.SetProcessState(FeatureType.FieldZero, 0x1);
 			}
-			else if (Container.Type == FeatureType.SpanCalibration)
+			else if (Container.Type == FeatureType.FieldCal)
 			{
-				e.Result = AppGlobalsModule.ActiveDevice.SetProcessState(FeatureType.SpanCalibration, 0x1);
+				e.Result = AppGlobalsModule.ActiveDevice.SetProcessState(FeatureType.FieldCal, 0x1);
 			}
 			else
 				e.Result = true;

@@ -11,7 +11,7 @@ namespace Renriren.Controls
 	/// </summary>
 	public class ToolStripMenuItem : System.Windows.Forms.ToolStripMenuItem,ITranslatable, ILicensable
 	{
-		public Device.Controls.MenuPanel.MenuButtonType MenuButtonType { get; set; } = Device.Controls.MenuPanel.MenuButtonType.Standard;
+		public MenuPanel.MenuButtonType MenuButtonType { get; set; } = MenuPanel.MenuButtonType.Standard;
 
 		public string Identifier { get; set; }
 		public string Prefix { get; set; }
@@ -23,6 +23,6 @@ namespace Renriren.Controls
 		}
 
 		public LicenseManager.LicenseAction LicenseAction { get; set; } = LicenseManager.LicenseAction.None;
-		public LicenseManager.LicenseType LicenseType { get; set; } = LicenseManager.LicenseType.None;
+		public LicenseManager.LicenseType LicenseType { get; set; } = LicenseManager.LicenseType.Standard;
 	}
 }

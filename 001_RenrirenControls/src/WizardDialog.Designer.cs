@@ -1,4 +1,4 @@
-using Renriren.Controls.Properties;
+using Renriren.Controls.My_Project;
 using Microsoft.VisualBasic.CompilerServices;
 using System.ComponentModel;
 using System.Diagnostics;

@@ -87,8 +87,8 @@ namespace Renriren.Controls
 			btnBack.ForeColor = Color.FromArgb(Convert.ToInt32(Convert.ToByte(0)), Convert.ToInt32(Convert.ToByte(82)), Convert.ToInt32(Convert.ToByte(155)));
 			btnBack.Identifier = null;
 			btnBack.Image = null;
-			btnBack.LicenseAction = Renriren.Device.LicenseManager.LicenseAction.None;
-			btnBack.LicenseType = Renriren.Device.LicenseManager.LicenseType.Standard;
+			btnBack.LicenseAction = LicenseManager.LicenseAction.None;
+			btnBack.LicenseType = LicenseManager.LicenseType.Standard;
 			btnBack.Location = new Point(241, 3);
 			btnBack.MenuStyle = false;
 			btnBack.MinimumAutosizeWidth = 20;
@@ -111,8 +111,8 @@ namespace Renriren.Controls
 			btnNext.ForeColor = Color.FromArgb(Convert.ToInt32(Convert.ToByte(0)), Convert.ToInt32(Convert.ToByte(82)), Convert.ToInt32(Convert.ToByte(155)));
 			btnNext.Identifier = null;
 			btnNext.Image = null;
-			btnNext.LicenseAction = Renriren.Device.LicenseManager.LicenseAction.None;
-			btnNext.LicenseType = Renriren.Device.LicenseManager.LicenseType.Standard;
+			btnNext.LicenseAction = LicenseManager.LicenseAction.None;
+			btnNext.LicenseType = LicenseManager.LicenseType.Standard;
 			btnNext.Location = new Point(347, 3);
 			btnNext.MenuStyle = false;
 			btnNext.MinimumAutosizeWidth = 20;

@@ -243,17 +243,17 @@ namespace Renriren.Controls
         {
             InitLanguages();
             int ActiveLanguage = 0;
-            if (Device.Type == Renriren.Device.DeviceType.IQ)
+            if (Device.Type == Renriren.Device.DeviceType.XgardIQ)
             {
                 ActiveLanguage = ((Renriren.Device.IQ)Device).IQDisplay.IQDisplayConfiguration.SelectedLanguage;
-            } else if (Device.Type == Renriren.Device.DeviceType.IQDisplay)
+            } else if (Device.Type == Renriren.Device.DeviceType.XgardIQDisplay)
             {
                 ActiveLanguage = ((Renriren.Device.IQDisplay)Device).IQDisplayConfiguration.SelectedLanguage;
             }
-            else if (Device.Type == Renriren.Device.DeviceType.HarmonyHome || Device.Type == Renriren.Device.DeviceType.Harmony)
+            else if (Device.Type == Renriren.Device.DeviceType.T4 || Device.Type == Renriren.Device.DeviceType.GasPro)
             {
                 ActiveLanguage = ((Renriren.Device.Harmony)Device).HarmonyConfiguration.SelectedLanguage;
-            }else if (Device.Type == Renriren.Device.DeviceType.Tetra || Device.Type == Renriren.Device.DeviceType.TetraBT)
+            }else if (Device.Type == Renriren.Device.DeviceType.Tetra || Device.Type == Renriren.Device.DeviceType.Tetra3)
             {
                 ActiveLanguage = ((Renriren.Device.TetraBase)Device).TetraConfiguration.SelectedLanguage;
             }
@@ -284,28 +284,28 @@ namespace Renriren.Controls
         private void InitLanguages()
         {
             cmbLanguage.Items.Clear();            
-            if(Device.Type == Renriren.Device.DeviceType.IQ)
+            if(Device.Type == Renriren.Device.DeviceType.XgardIQ)
             {
                 DBComms = new Renriren.Device.IQDatabaseComms(null, null);
-            } else if(Device.Type == Renriren.Device.DeviceType.IQDisplay)
+            } else if(Device.Type == Renriren.Device.DeviceType.XgardIQDisplay)
             {
                 DBComms = new Renriren.Device.IQDatabaseComms(null, null);
             }
-            else if (Device.Type == Renriren.Device.DeviceType.Harmony)
+            else if (Device.Type == Renriren.Device.DeviceType.GasPro)
             {
-                DBComms = new Renriren.Device.HarmonyDatabaseComms(Renriren.Device.DeviceType.Harmony, null, null);
+                DBComms = new Renriren.Device.HarmonyDatabaseComms(Renriren.Device.DeviceType.GasPro, null, null);
             }
-            else if (Device.Type == Renriren.Device.DeviceType.HarmonyHome)
+            else if (Device.Type == Renriren.Device.DeviceType.T4)
             {
-                DBComms = new Renriren.Device.HarmonyDatabaseComms(Renriren.Device.DeviceType.HarmonyHome, null, null);
+                DBComms = new Renriren.Device.HarmonyDatabaseComms(Renriren.Device.DeviceType.T4, null, null);
             }
             else if (Device.Type == Renriren.Device.DeviceType.Tetra)
             {
                 DBComms = new Renriren.Device.TetraDatabaseComms(Renriren.Device.DeviceType.Tetra, null, null);
             }
-            else if(Device.Type == Renriren.Device.DeviceType.TetraBT)
+            else if(Device.Type == Renriren.Device.DeviceType.Tetra3)
             {
-                DBComms = new Renriren.Device.TetraDatabaseComms(Renriren.Device.DeviceType.TetraBT, null, null);
+                DBComms = new Renriren.Device.TetraDatabaseComms(Renriren.Device.DeviceType.Tetra3, null, null);
             }
             foreach (var l in DBComms.GetLanguages())
             {
@@ -327,17 +327,17 @@ namespace Renriren.Controls
         /// </summary>
         public override void ToDataStructure()
         {
-            if (Device.Type == Renriren.Device.DeviceType.IQ)
+            if (Device.Type == Renriren.Device.DeviceType.XgardIQ)
             {
                 ((Renriren.Device.IQ)Device).IQDisplay.IQDisplayConfiguration.SelectedLanguage = Convert.ToUInt16(radDefault.Checked ? 0 : 1);
             }
-            else if (Device.Type == Renriren.Device.DeviceType.IQDisplay)
+            else if (Device.Type == Renriren.Device.DeviceType.XgardIQDisplay)
             {
                 ((Renriren.Device.IQDisplay)Device).IQDisplayConfiguration.SelectedLanguage = Convert.ToUInt16(radDefault.Checked ? 0 : 1);
-            } else if (Device.Type == Renriren.Device.DeviceType.Harmony || Device.Type == Renriren.Device.DeviceType.HarmonyHome)
+            } else if (Device.Type == Renriren.Device.DeviceType.GasPro || Device.Type == Renriren.Device.DeviceType.T4)
             {
                 ((Renriren.Device.Harmony)Device).HarmonyConfiguration.SelectedLanguage = Convert.ToInt16(radDefault.Checked ? 0 : 1);
-            }else if (Device.Type == Renriren.Device.DeviceType.Tetra ||  Device.Type == Renriren.Device.DeviceType.TetraBT)
+            }else if (Device.Type == Renriren.Device.DeviceType.Tetra ||  Device.Type == Renriren.Device.DeviceType.Tetra3)
             {
                 ((Renriren.Device.TetraBase)Device).TetraConfiguration.SelectedLanguage = Convert.ToInt16(radDefault.Checked ? 0 : 2);
             }

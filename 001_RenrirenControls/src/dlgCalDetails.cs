@@ -307,7 +307,7 @@ namespace Renriren.Controls
 
             // Runs only after every fitted channel's write has succeeded; the first failed channel
             // write returns early and skips this step, so e.Result stays false.
-            if (!Harmony.SetProcessState(FeatureType.CalibrationUserGain, 1))
+            if (!Harmony.SetProcessState(FeatureType.ForceNVMSave, 1))
                 return;
             e.Result = true;
         }

@@ -812,11 +812,11 @@ namespace Renriren.Controls
 				// Rows beyond ChannelCount are hidden and keep their designer default values.
 				if (i <= Device.ChannelCount)
 				{
-					dtpCalDue.Value = AppGlobals.CalcDate(Device.Channels[i - 1].CalDueDate);
-					dtpBumpDue.Value = AppGlobals.CalcDate(Device.Channels[i - 1].BumpDueDate);
+					dtpCalDue.Value = Renriren.Device.AppGlobals.CalcDate(Device.Channels[i - 1].CalDueDate);
+					dtpBumpDue.Value = Renriren.Device.AppGlobals.CalcDate(Device.Channels[i - 1].BumpDueDate);
 					// The cast to HarmonyChannel assumes every channel of the active device is
 					// one; FirstCalDate is read for all models, though only Vortex shows it.
-					dtpProdCal.Value = AppGlobals.CalcDate(((HarmonyChannel)Device.Channels[i - 1]).FirstCalDate);
+					dtpProdCal.Value = Renriren.Device.AppGlobals.CalcDate(((HarmonyChannel)Device.Channels[i - 1]).FirstCalDate);
 
 					lblGasTxt.Text = Device.Channels[i - 1].Name;
 				}
@@ -888,7 +888,7 @@ namespace Renriren.Controls
 
 			// After every channel is written, StoreAllDates is sent once; if any earlier write
 			// failed, this step never runs.
-			if (!harmony.SetProcessState(FeatureType.Unexpected, (ushort)UnexpectedAction.StoreAllDates))
+			if (!harmony.SetProcessState(FeatureType.ForceNVMSave, 1))
 			{
 				return;
 			}

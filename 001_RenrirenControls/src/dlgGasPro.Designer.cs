@@ -14,7 +14,7 @@ namespace Renriren.Controls
 public class dlgGasPro : Dialog
 {
     private IContainer components;
-    internal PictureBox PictureBox1;
+    internal System.Windows.Forms.PictureBox PictureBox1;
     internal Button btnOK;
     internal Timer tmrGas;
 
@@ -37,7 +37,7 @@ public class dlgGasPro : Dialog
     [DebuggerStepThrough()]
     private void InitializeComponent()
     {
-        components = new Container();
+        components = new System.ComponentModel.Container();
         this.PictureBox1 = new System.Windows.Forms.PictureBox();
         this.btnOK = new Renriren.Controls.Button();
         this.tmrGas = new System.Windows.Forms.Timer(this.components);
@@ -168,21 +168,21 @@ public class dlgGasPro : Dialog
                     int count = 0;
                     for (int s = 0; s <= steps; s++)
                         count += s;
-                    GasPro.Operational[i + 1] = disp + val / 5f / 55f * count;
+                    GasPro.Operational.set_Value(i + 1, disp + val / 5f / 55f * count);
                 }
                 else if (Stabilise[i] < 10)
                 {
-                    GasPro.Operational[i + 1] = Convert.ToSingle(target - 0.05 * val * (Stabilise[i] / 10d));
+                    GasPro.Operational.set_Value(i + 1, Convert.ToSingle(target - 0.05 * val * (Stabilise[i] / 10d)));
                 }
                 else
                 {
                     float exceed = (float)(target - 0.05 * val - (disp + val / 5f));
                     int current = Stabilise[i] - 10;
                     int total = Start[i] - 20;
-                    GasPro.Operational[i + 1] = disp + val / 5f + exceed / total * (total - current);
+                    GasPro.Operational.set_Value(i + 1, disp + val / 5f + exceed / total * (total - current));
                 }
             }
-            GasPro.Operational[i + 1] += Convert.ToSingle((rd.NextDouble() - 0.5) * (val / 50f));
+            GasPro.Operational.set_Value(i + 1, GasPro.Operational.get_Value(i + 1) + Convert.ToSingle((rd.NextDouble() - 0.5) * (val / 50f)));
         }
     }
 }

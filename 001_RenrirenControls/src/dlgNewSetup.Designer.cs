@@ -16,13 +16,13 @@ namespace Renriren.Controls
         #region Windows Form Designer generated code
         private void InitializeComponent()
 		{
-			this.tlpMessage = new System.Windows.Forms.TableLayoutPanel();
-			this.btnXML = new System.Windows.Forms.Button();
-			this.lblName = new System.Windows.Forms.Label();
-			this.cmbType = new System.Windows.Forms.ComboBox();
-			this.lblMessage = new System.Windows.Forms.Label();
-			this.txtName = new System.Windows.Forms.TextBox();
-			this.btnOK = new System.Windows.Forms.Button();
+			this.tlpMessage = new TableLayoutPanel();
+			this.btnXML = new Button();
+			this.lblName = new Label();
+			this.cmbType = new ComboBox();
+			this.lblMessage = new Label();
+			this.txtName = new TextBox();
+			this.btnOK = new Button();
 			this.dlgSave = new System.Windows.Forms.SaveFileDialog();
 			this.pnlDialog.SuspendLayout();
 			this.tlpMessage.SuspendLayout();

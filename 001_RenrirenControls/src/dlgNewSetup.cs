@@ -82,11 +82,11 @@ namespace Renriren.Controls
             switch (AppGlobalsModule.MainForm.Type)
             {
                 case frmMain.AppType.Fixed:
-                    AddComboItem(DeviceType.XgardIq);
+                    AddComboItem(DeviceType.XgardIQ);
                     break;
                 case frmMain.AppType.Portable:
-                    AddComboItem(DeviceType.XgardPlus);
-                    AddComboItem(DeviceType.XgardIR);
+                    AddComboItem(DeviceType.GasPro);
+                    AddComboItem(DeviceType.T4);
                     break;
                 case frmMain.AppType.Panel:
                     AddComboItem(DeviceType.SSID12);
@@ -95,11 +95,11 @@ namespace Renriren.Controls
                     AddComboItem(DeviceType.SSOptical);
                     break;
                 case frmMain.AppType.FGA:
-                    AddComboItem(DeviceType.CrowFGA);
-                    AddComboItem(DeviceType.CrowFGATracer);
+                    AddComboItem(DeviceType.SprintV);
+                    AddComboItem(DeviceType.SprintEVO);
                     break;
                 case frmMain.AppType.ITest:
-                    AddComboItem(DeviceType.IToxiPro);
+                    AddComboItem(DeviceType.ITest);
                     break;
             }
 

@@ -37,7 +37,7 @@ namespace Renriren.Controls
             // Only IQDISPLAY is written; other types do nothing and the dialog still closes.
             switch (Device.Type)
             {
-                case DeviceType.IQDISPLAY:
+                case DeviceType.XgardIQDisplay:
                     var iqd = (IQDisplay)Device;
                     iqd.IQDisplayConfiguration.SerialNumber = iqd.Serial;
                     iqd.IQDisplayConfiguration.WriteToDevice(null, null);

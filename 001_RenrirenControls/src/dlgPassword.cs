@@ -1,5 +1,5 @@
 using Renriren.Device;
-using LicenseManager;
+using static Renriren.Controls.LicenseManager;
 using System;
 
 namespace Renriren.Controls;

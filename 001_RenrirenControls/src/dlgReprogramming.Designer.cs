@@ -3,8 +3,6 @@ using System;
 using System.Drawing;
 using Microsoft.VisualBasic;
 using Renriren.Device;
-using Renriren.Properties;
-using Renriren.Common;
 using Microsoft.VisualBasic.CompilerServices;
 
 namespace Renriren.Controls

@@ -2,9 +2,7 @@ using System.Windows.Forms;
 using System;
 using Microsoft.VisualBasic;
 using Renriren.Device;
-using Renriren.Properties;
 using System.IO;
-using Renriren.Common;
 using Microsoft.VisualBasic.CompilerServices;
 
 namespace Renriren.Controls

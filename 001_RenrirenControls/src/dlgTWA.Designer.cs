@@ -406,7 +406,7 @@ namespace Renriren.Controls
 
 		private void dlgTWA_Load(object sender, System.EventArgs e)
 		{
-			if (AppGlobalsModule.ActiveDevice.Type == DeviceType.DatalogHarmony)
+			if (AppGlobalsModule.ActiveDevice.Type == DeviceType.T4)
 			{
 				lblChannel5.Visible = false;
 				lblSTWA5.Visible = false;

@@ -365,7 +365,8 @@ namespace Renriren.Controls
             }
             else
             {
-                Renriren.Device.AppGlobals.DefaultDBFactory = new OleDatabaseConnectionFactory();
+                // Jet is a Windows component: elsewhere the Access stand-in holds the database.
+                Renriren.Device.AppGlobals.DefaultDBFactory = Environment.OSVersion.Platform == PlatformID.Win32NT ? (IDatabaseConnectionFactory)new OleDatabaseConnectionFactory() : new JetSqlite.JetSqliteConnectionFactory();
 
                 string databaselocation = AppGlobals.AppSettings.DatabaseLocation;
                 // The non-short-circuit Or still calls File.Exists on an empty path, which returns
@@ -375,12 +376,19 @@ namespace Renriren.Controls
                     databaselocation = Application.CommonAppDataPath + @"\RenrirenDevice.mdb";
                     // Authenticated users get Modify rights on the shared data folder, inherited
                     // by its files and subfolders, so the database can be written by every user.
+                    // Where the platform has no ACLs (Mono) the folder keeps its own permissions.
                     DirectoryInfo info = Directory.CreateDirectory(Application.CommonAppDataPath);
-                    var getAccessControl = info.GetAccessControl();
-                    var securityId = new SecurityIdentifier(WellKnownSidType.AuthenticatedUserSid, null);
-                    var accessRule = new FileSystemAccessRule(securityId, FileSystemRights.Modify, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow);
-                    getAccessControl.AddAccessRule(accessRule);
-                    info.SetAccessControl(getAccessControl);
+                    try
+                    {
+                        var getAccessControl = info.GetAccessControl();
+                        var securityId = new SecurityIdentifier(WellKnownSidType.AuthenticatedUserSid, null);
+                        var accessRule = new FileSystemAccessRule(securityId, FileSystemRights.Modify, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow);
+                        getAccessControl.AddAccessRule(accessRule);
+                        info.SetAccessControl(getAccessControl);
+                    }
+                    catch (PlatformNotSupportedException)
+                    {
+                    }
                     AppGlobalsModule.AppSettings.DatabaseLocation = databaselocation;
                     AppGlobalsModule.AppSettings.SaveSettings();
                 }
@@ -940,7 +948,7 @@ namespace Renriren.Controls
                         if (AppGlobals.ActivePage is pgReports)
                         {
                             // Record the active report
-                            ListViewItem selItem = ReportsPage.lvwReports.SelectedItem;
+                            ListViewExItem selItem = ReportsPage.lvwReports.SelectedItem;
                             report = (Device.UserDatabaseComms.ReportInfo)selItem?.Tag;
                             if (report != null)
                                 currentReport = report.Key;
@@ -1203,7 +1211,7 @@ namespace Renriren.Controls
                 return;
             }
 
-            if (!AppGlobalsModule.ActiveDevice.SupportsFeature(FeatureType.FirmwareDownloads))
+            if (!AppGlobalsModule.ActiveDevice.SupportsFeature(FeatureType.Bootloader))
             {
                 AppGlobalsModule.RenrirenMessageBox(AppGlobalsModule.LoadStr("DeviceNotSupported"));
                 return;
@@ -1409,7 +1417,7 @@ namespace Renriren.Controls
             // Shows the registration notice from 7 days before the licence expires, and after
             // that, unless the app is unlicensed; otherwise any such notice without a device is
             // removed.
-            if (AppGlobalsModule.AppLicenseManager.LicenseExpiryDate.AddDays(-7) < DateTime.Now && AppGlobalsModule.AppLicenseManager.Type != LicenseManager.LicenseType.Unlicensed)
+            if (AppGlobalsModule.AppLicenseManager.LicenseExpiryDate.AddDays(-7) < DateTime.Now && AppGlobalsModule.AppLicenseManager.Type != LicenseManager.LicenseType.Standard)
             {
                 AppGlobalsModule.AddSidebarMessage(null, 1, NotificationType.Registration);
             }
@@ -1427,7 +1435,7 @@ namespace Renriren.Controls
 
             if (AppGlobalsModule.NewVersionAvailable())
             {
-                AppGlobalsModule.AddSidebarMessage(null, 1, NotificationType.SoftwareOutOfDate);
+                AppGlobalsModule.AddSidebarMessage(null, 1, NotificationType.SoftwareUpdate);
             }
 
             if (AppGlobalsModule.ActiveDevice == null)

@@ -344,7 +344,7 @@ namespace Renriren.Controls
 				try
 				{
 					e.Result = Device.GetMainOutput();
-					if ((Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellSaver)) && (PellSaverCounter == 0)))
+					if ((Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellistorSaver)) && (PellSaverCounter == 0)))
 					{
 						int value = 0;
 						// Value sent for the power-saving state by device type while the screen is
@@ -353,7 +353,7 @@ namespace Renriren.Controls
 						{
 							value = 1;
 						}
-						else if ((((CommsObject) Device).Type == DeviceType.Gasmaster))
+						else if ((((CommsObject) Device).Type == DeviceType.GasMonitor))
 						{
 							value = 2;
 						}
@@ -361,7 +361,7 @@ namespace Renriren.Controls
 						{
 							value = 1;
 						}
-						Device.SetProcessState(FeatureType.PellSaver, Convert.ToUInt16(value));
+						Device.SetProcessState(FeatureType.PellistorSaver, Convert.ToUInt16(value));
 					}
 				}
 				catch (Exception)
@@ -430,18 +430,18 @@ namespace Renriren.Controls
 			}
 			// Restore values differ from the ones written while the screen is shown: XgardIQ goes
 			// back to 0 and Gasmaster to 1, any other type writes 0.
-			if (Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellSaver)))
+			if (Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellistorSaver)))
 			{
 				int value = 0;
 				if ((((CommsObject) Device).Type == DeviceType.XgardIQ))
 				{
 					value = 0;
 				}
-				else if ((((CommsObject) Device).Type == DeviceType.Gasmaster))
+				else if ((((CommsObject) Device).Type == DeviceType.GasMonitor))
 				{
 					value = 1;
 				}
-				Device.SetProcessState(FeatureType.PellSaver, Convert.ToUInt16(value));
+				Device.SetProcessState(FeatureType.PellistorSaver, Convert.ToUInt16(value));
 			}
 		}
 

@@ -18,13 +18,13 @@ namespace Renriren.Controls
             cmbType.Items.Add(AppGlobalsModule.LoadStr("NoFilter"));
             if (AppGlobalsModule.AppSettings is object)
             {
-                cmbType.AddItem(AppGlobalsModule.LoadEStr(UserDatabaseComms.LogType.Event), UserDatabaseComms.LogType.Event);
-                cmbType.AddItem(AppGlobalsModule.LoadEStr(UserDatabaseComms.LogType.Log), UserDatabaseComms.LogType.Log);
+                cmbType.AddItem(AppGlobalsModule.LoadEStr(UserDatabaseComms.LogType.EVENTS), UserDatabaseComms.LogType.EVENTS);
+                cmbType.AddItem(AppGlobalsModule.LoadEStr(UserDatabaseComms.LogType.DATA), UserDatabaseComms.LogType.DATA);
             }
             else
             {
-                cmbType.AddItem("Data", UserDatabaseComms.LogType.Event);
-                cmbType.AddItem("Events", UserDatabaseComms.LogType.Log);
+                cmbType.AddItem("Data", UserDatabaseComms.LogType.EVENTS);
+                cmbType.AddItem("Events", UserDatabaseComms.LogType.DATA);
             }
 
             // IsInit keeps cmbType_SelectedIndexChanged from rebuilding the list before Init has
@@ -141,8 +141,8 @@ namespace Renriren.Controls
 
         private void AddItem(UserDatabaseComms.LogType logType, DeviceType type, string serial, DateTime firstLog, object tag)
         {
-            // Logs with DeviceType.None are never listed.
-            if (type == DeviceType.None)
+            // Logs with DeviceType.Unknown are never listed.
+            if (type == DeviceType.Unknown)
                 return;
             string deviceFilter = null;
             DeviceType? typeFilter = null;
@@ -190,7 +190,7 @@ namespace Renriren.Controls
             item.SetGroup(group);
             // When collating, Log entries are attached as children of one parent row per log type,
             // device and serial. Parent rows carry a null Tag.
-            if (Collate && logType == UserDatabaseComms.LogType.Log)
+            if (Collate && logType == UserDatabaseComms.LogType.DATA)
             {
                 ListViewExItem parent = null;
                 foreach (ListViewExItem other in lvwReports.Items)
@@ -236,7 +236,7 @@ namespace Renriren.Controls
                 Logging.FullSuspend();
                 Logging.Clear();
                 var firstInfo = (UserDatabaseComms.LogInfo)lvwReports.SelectedItem.Children.First().Tag;
-                if (firstInfo.LogType == UserDatabaseComms.LogType.Log)
+                if (firstInfo.LogType == UserDatabaseComms.LogType.DATA)
                 {
                     foreach (ListViewExItem item in lvwReports.SelectedItem.Children)
                     {
@@ -252,7 +252,7 @@ namespace Renriren.Controls
                 else
                 {
                     List<string> raw = AppGlobals.ActiveDatabaseTool.GetLogsBySerial(firstInfo.Serial);
-                    Logging.ParseRawLogs(((UserDatabaseComms.Info)firstInfo).Type, firstInfo.Serial, raw, "", 0, UserDatabaseComms.LogType.Event, true, isFirst);
+                    Logging.ParseRawLogs(((UserDatabaseComms.Info)firstInfo).Type, firstInfo.Serial, raw, "", 0, UserDatabaseComms.LogType.EVENTS, true, isFirst);
                 }
 
                 Logging.RefreshLog();

@@ -5,8 +5,6 @@ using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using Renriren.Device;
-using Renriren.Device.DataLogger;
-using Renriren.Device.DatabaseTools;
 using Microsoft.VisualBasic.CompilerServices;
 
 namespace Renriren.Controls
@@ -635,14 +633,14 @@ namespace Renriren.Controls
 
         public override void Deinit()
         {
-            if (Device != null && Device.SupportsFeature(FeatureType.Logging) && !bgwDeinit.IsBusy)
+            if (Device != null && Device.SupportsFeature(FeatureType.EventLogging) && !bgwDeinit.IsBusy)
                 bgwDeinit.RunWorkerAsync();
         }
 
         private void bgwDeinit_DoWork(object sender, DoWorkEventArgs e)
         {
             // this may take a while
-            Device.SetProcessState(FeatureType.Logging, 1);
+            Device.SetProcessState(FeatureType.EventLogging, 1);
         }
 
         public virtual void Clear()
@@ -967,7 +965,7 @@ namespace Renriren.Controls
             lvwLogs.ExportToCSV(path);
         }
 
-        public virtual void ParseRawLogs(DeviceType type, string serial, List<string> logs, string unit, ushort expected, UserDatabaseComms.LogType logType = UserDatabaseComms.LogType.StandardLog, bool Collate = false, bool First = false) { }
+        public virtual void ParseRawLogs(DeviceType type, string serial, List<string> logs, string unit, ushort expected, UserDatabaseComms.LogType logType = UserDatabaseComms.LogType.EVENTS, bool Collate = false, bool First = false) { }
 
         public void RefreshDatabaseList()
         {

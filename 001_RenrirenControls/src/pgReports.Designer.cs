@@ -16,7 +16,7 @@ namespace Renriren.Controls
         // Controls
         internal GroupBox grpFilters;
         internal GroupBox grpSelect;
-        internal TableLayoutPanel tlpFilters;
+        internal System.Windows.Forms.TableLayoutPanel tlpFilters;
         internal ListViewExColumn colType;
         internal ListViewExColumn colSerial;
         internal ListViewExColumn colReport;
@@ -30,7 +30,7 @@ namespace Renriren.Controls
         internal ListViewExColumn ListViewExColumn3;
         internal ListViewExColumn ListViewExColumn4;
         internal ListViewExColumn ListViewExColumn5;
-        internal SplitContainer spltReports;
+        internal System.Windows.Forms.SplitContainer spltReports;
         internal Button btnGenerate;
         internal Label lblTo;
         internal Label lblFrom;
@@ -40,13 +40,13 @@ namespace Renriren.Controls
         internal Button btnPrint;
         internal ComboBox cmbZoom;
         internal Panel pnlReportControls;
-        internal FlowLayoutPanel flpControls;
+        internal System.Windows.Forms.FlowLayoutPanel flpControls;
         internal Button btnNextPage;
         internal Label lblPages;
         internal NumericUpDown nudPages;
         internal Button btnPrevPage;
         internal System.Windows.Forms.PictureBox imgZoom;
-        internal TableLayoutPanel tlpReport;
+        internal System.Windows.Forms.TableLayoutPanel tlpReport;
         internal Panel pnlZoom;
         internal Panel pnlExport;
         internal Button btnPageSetup;

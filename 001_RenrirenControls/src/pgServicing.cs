@@ -44,7 +44,7 @@ namespace Renriren.Controls
             btnHome.Enabled = false;
             // Throws before the user and device labels are filled, so the caller must catch this
             // to keep the page from opening.
-            if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Level3)
+            if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.UNUSED_LEVEL_3)
             {
                 throw new UnauthorizedAccessException("Cannot launch servicing tool without rights!!");
             }

@@ -4,10 +4,10 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using Renriren.Device;
-using Renriren.Device.GasmasterEnums;
-using Renriren.Device.Harmony;
-using Renriren.Device.IQ;
-using Renriren.Device.IRxx;
+using static Renriren.Device.GasmasterEnums;
+using static Renriren.Device.Harmony;
+using static Renriren.Device.IQ;
+using static Renriren.Device.IRxx;
 
 namespace Renriren.Controls
 {
@@ -38,7 +38,7 @@ namespace Renriren.Controls
             tmrStatus.Start();
             // The acknowledge button is shown only for devices that report the PositiveSafetyClear
             // feature.
-            btnClearPS.Visible = Device.SupportsFeature(FeatureType.PositiveSafetyClear);
+            btnClearPS.Visible = Device.SupportsFeature(FeatureType.ClearPosSafety);
         }
 
         public override void Deinit()
@@ -62,7 +62,7 @@ namespace Renriren.Controls
             // The order in which groups are added here fixes their index in lvwDetails.Groups.
             // bgwStatus_RunWorkerCompleted picks groups by index, so reordering or inserting a
             // group here moves every status flag of that family into a different group.
-            if (Device.Type == DeviceType.IQ)
+            if (Device.Type == DeviceType.XgardIQ)
             {
                 lvwDetails.AddGroup("General", true);
                 lvwDetails.AddGroup("Log_Event_Status_Aggregated", true);
@@ -71,26 +71,26 @@ namespace Renriren.Controls
                 lvwDetails.AddGroup("Sensor", true);
                 lvwDetails.AddGroup("Display", true);
             }
-            else if (Device.Type == DeviceType.ISeries)
+            else if (Device.Type == DeviceType.XgardIQSensor)
             {
                 lvwDetails.AddGroup("General", true);
                 lvwDetails.AddGroup("PositiveSafety", true);
             }
-            else if (Device.Type == DeviceType.UVLite)
+            else if (Device.Type == DeviceType.XgardIQDisplay)
             {
                 lvwDetails.AddGroup("General", true);
             }
-            else if (Device.Type == DeviceType.IRC || Device.Type == DeviceType.IRM)
+            else if (Device.Type == DeviceType.IREX || Device.Type == DeviceType.IRmax)
             {
                 lvwDetails.AddGroup("Device", true);
                 lvwDetails.AddGroup("Sensor", true);
             }
-            else if (Device.Type == DeviceType.Exo2 || Device.Type == DeviceType.Areon)
+            else if (Device.Type == DeviceType.T4 || Device.Type == DeviceType.GasPro)
             {
                 lvwDetails.AddGroup("PositiveSafety", true);
                 lvwDetails.AddGroup("General", true);
             }
-            else if (Device.Type == DeviceType.Gasmaster)
+            else if (Device.Type == DeviceType.GasMonitor)
             {
                 lvwDetails.AddGroup("Alarms", true);
                 lvwDetails.AddGroup("ChannelFaults", true);
@@ -102,13 +102,13 @@ namespace Renriren.Controls
                 lvwDetails.AddGroup("System", true);
                 lvwDetails.AddGroup("Channel", true);
             }
-            else if (Device.Type == DeviceType.C6 || Device.Type == DeviceType.C6_Catalyst)
+            else if (Device.Type == DeviceType.GasmasterII || Device.Type == DeviceType.GasmasterIII)
             {
                 lvwDetails.AddGroup("Faults", true);
                 lvwDetails.AddGroup("Warnings", true);
                 lvwDetails.AddGroup("Alarms", true);
             }
-            else if (Device.Type == DeviceType.Polaris || Device.Type == DeviceType.Eclipse)
+            else if (Device.Type == DeviceType.Tetra3 || Device.Type == DeviceType.Tetra)
             {
                 lvwDetails.AddGroup("Status", true);
                 lvwDetails.AddGroup("Channel 1", true);
@@ -179,7 +179,7 @@ namespace Renriren.Controls
                 tmrFlash.Stop();
                 lblStatusValue.Visible = true;
             }
-            else if (Device.GetOverallStatus() == Status.NAG)
+            else if (Device.GetOverallStatus() == Status.Nag)
             {
                 lblStatusValue.ForeColor = Color.RoyalBlue;
                 AppGlobalsModule.LoadStr(lblStatusInfo, "STATUS_NAG_INFO", "", "");
@@ -233,9 +233,9 @@ namespace Renriren.Controls
                     {
                         // Display flags share categories between IQ and UVLite. IQ has a sixth
                         // Display group, while UVLite has only General at index 0.
-                        if (Device.Type == DeviceType.IQ)
+                        if (Device.Type == DeviceType.XgardIQ)
                             g = lvwDetails.Groups[5];
-                        else if (Device.Type == DeviceType.UVLite)
+                        else if (Device.Type == DeviceType.XgardIQDisplay)
                             g = lvwDetails.Groups[0];
                     }
                     else if (state.Category == StatusData.StatusCategory.IRHostStatus)
@@ -490,7 +490,7 @@ namespace Renriren.Controls
                 return;
             // Flashing stops itself once the status has dropped back to OK or NAG, leaving the
             // value visible. A full on-and-off blink takes 1 second at the 500 ms interval.
-            if (Device.GetOverallStatus() == Status.OK || Device.GetOverallStatus() == Status.NAG)
+            if (Device.GetOverallStatus() == Status.OK || Device.GetOverallStatus() == Status.Nag)
             {
                 lblStatusValue.Visible = true;
                 tmrFlash.Stop();
@@ -523,7 +523,7 @@ namespace Renriren.Controls
         private void bgwClear_DoWork(object sender, DoWorkEventArgs e)
         {
             // This runs on the worker thread, so the device call does not block the UI.
-            Device.SetProcessState(FeatureType.PositiveSafetyClear, 0x0001);
+            Device.SetProcessState(FeatureType.ClearPosSafety, 0x0001);
         }
 
         private void bgwClear_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)

@@ -49,7 +49,7 @@ namespace Renriren.Controls
 			// A null filter means no restriction: None_Or_Incompatible matches every device type
 			// below.
 			if (Filter == null)
-				Filter = new DeviceType[] { DeviceType.None_Or_Incompatible };
+				Filter = new DeviceType[] { DeviceType.Unknown };
 			
 			foreach (DeviceType f in Filter)
 			{
@@ -57,24 +57,24 @@ namespace Renriren.Controls
 				switch (AppGlobalsModule.MainForm.Type)
 				{
 					case frmMain.AppType.Fixed:
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.IQ_DISPLAY_ISO)
-							pnlDevices.Controls.Add(new ScanOption(DeviceType.IQ_DISPLAY_ISO));
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.IQ_Sensor)
-							pnlDevices.Controls.Add(new ScanOption(DeviceType.IQ_Sensor));
+						if (f == DeviceType.Unknown || f == DeviceType.XgardIQDisplay)
+							pnlDevices.Controls.Add(new ScanOption(DeviceType.XgardIQDisplay));
+						if (f == DeviceType.Unknown || f == DeviceType.XgardIQSensor)
+							pnlDevices.Controls.Add(new ScanOption(DeviceType.XgardIQSensor));
 						// The IQ option is offered when either the sensor or the display is asked
 						// for, because those are listed from a detected IQ in
 						// Scanner_DeviceDetected.
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.IQ || f == DeviceType.IQ_Sensor || f == DeviceType.IQ_DISPLAY_ISO)
-							pnlDevices.Controls.Add(new ScanOption(DeviceType.IQ));
+						if (f == DeviceType.Unknown || f == DeviceType.XgardIQ || f == DeviceType.XgardIQSensor || f == DeviceType.XgardIQDisplay)
+							pnlDevices.Controls.Add(new ScanOption(DeviceType.XgardIQ));
 						break;
 					case frmMain.AppType.Portable:
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.Nexgen)
+						if (f == DeviceType.Unknown || f == DeviceType.Nexgen)
 							pnlDevices.Controls.Add(new ScanOption(DeviceType.Nexgen));
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.nGauge_Smart)
+						if (f == DeviceType.Unknown || f == DeviceType.nGauge_Smart)
 							pnlDevices.Controls.Add(new ScanOption(DeviceType.nGauge_Smart));
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.nGauge_New)
+						if (f == DeviceType.Unknown || f == DeviceType.nGauge_New)
 							pnlDevices.Controls.Add(new ScanOption(DeviceType.nGauge_New));
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.nGauge_Old)
+						if (f == DeviceType.Unknown || f == DeviceType.nGauge_Old)
 							pnlDevices.Controls.Add(new ScanOption(DeviceType.nGauge_Old));
 						break;
 				}
@@ -93,7 +93,7 @@ namespace Renriren.Controls
 				{
 					foreach (Device.Device d in AppGlobalsModule.MainForm.pnlSideBar.Devices)
 					{
-						if (f == DeviceType.None_Or_Incompatible || d.Type == f)
+						if (f == DeviceType.Unknown || d.Type == f)
 						{
 							if (!d.IsVirtual)
 							{
@@ -171,7 +171,7 @@ namespace Renriren.Controls
 			// match.
 			foreach (DeviceType f in Filter)
 			{
-				if (f == DeviceType.None_Or_Incompatible || f == e.Device.Type)
+				if (f == DeviceType.Unknown || f == e.Device.Type)
 				{
 					ListViewExItem i = new ListViewExItem(lvwDevices);
 					i.AddSubItem(AppGlobalsModule.GetFriendlyName(e.Device.Type));
@@ -182,16 +182,16 @@ namespace Renriren.Controls
 					lvwDevices.AddItem(i);
 				}
 				
-				if (e.Device.Type == DeviceType.IQ)
+				if (e.Device.Type == DeviceType.XgardIQ)
 				{
 					IQ iq = (IQ)e.Device;
 					
 					if (iq.IQSensor != null)
 					{
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.IQ_Sensor)
+						if (f == DeviceType.Unknown || f == DeviceType.XgardIQSensor)
 						{
 							ListViewExItem i = new ListViewExItem(lvwDevices);
-							i.AddSubItem(AppGlobalsModule.GetFriendlyName(DeviceType.IQ_Sensor));
+							i.AddSubItem(AppGlobalsModule.GetFriendlyName(DeviceType.XgardIQSensor));
 							i.AddSubItem(iq.IQSensor.Serial);
 							i.AddSubItem(iq.IQSensor.Version);
 							i.Tag = iq.IQSensor;
@@ -202,10 +202,10 @@ namespace Renriren.Controls
 					
 					if (iq.IQDisplay != null)
 					{
-						if (f == DeviceType.None_Or_Incompatible || f == DeviceType.IQ_DISPLAY_ISO)
+						if (f == DeviceType.Unknown || f == DeviceType.XgardIQDisplay)
 						{
 							ListViewExItem i = new ListViewExItem(lvwDevices);
-							i.AddSubItem(AppGlobalsModule.GetFriendlyName(DeviceType.IQ_DISPLAY_ISO));
+							i.AddSubItem(AppGlobalsModule.GetFriendlyName(DeviceType.XgardIQDisplay));
 							i.AddSubItem(iq.IQDisplay.Serial);
 							i.AddSubItem(iq.IQDisplay.Version);
 							i.Tag = iq.IQDisplay;

@@ -21,7 +21,7 @@ public partial class swpFirmwareRecoveryType : ServiceWizardPage
 		lblWarning.ForeColor = AppGlobalsModule.ActiveColourTheme.ErrorText;
 		cmbCOM.Items.Clear();
 		List<string> list = new List<string>();
-		string[] serialPortNames = TheComputer.Computer.Ports.SerialPortNames;
+		var serialPortNames = TheComputer.Computer.Ports.SerialPortNames;
 		foreach (string item in serialPortNames)
 		{
 			list.Add(item);
@@ -40,12 +40,12 @@ public partial class swpFirmwareRecoveryType : ServiceWizardPage
 		switch (AppGlobalsModule.MainForm.Type)
 		{
 		case frmMain.AppType.Fixed:
-			cmbType.AddItem("XgardIQ", DeviceType.XGardIQ);
-			cmbType.AddItem("XgardIQ Sensor", DeviceType.IQSensor);
-			cmbType.AddItem("XgardIQ Display", DeviceType.IQDisplay);
+			cmbType.AddItem("XgardIQ", DeviceType.XgardIQ);
+			cmbType.AddItem("XgardIQ Sensor", DeviceType.XgardIQSensor);
+			cmbType.AddItem("XgardIQ Display", DeviceType.XgardIQDisplay);
 			break;
 		case frmMain.AppType.Portable:
-			cmbType.AddItem(AppGlobalsModule.GetFriendlyName(DeviceType.M40), DeviceType.M40);
+			cmbType.AddItem(AppGlobalsModule.GetFriendlyName(DeviceType.T4), DeviceType.T4);
 			break;
 		}
 		// Assumes the app type added at least one item; any other type leaves the list empty and
@@ -77,7 +77,7 @@ public partial class swpFirmwareRecoveryType : ServiceWizardPage
 			AppGlobalsModule.ActiveDevice = new Renriren.Device.Fixed();
 			break;
 		case frmMain.AppType.Portable:
-			AppGlobalsModule.ActiveDevice = new Renriren.Device.Portable();
+			AppGlobalsModule.ActiveDevice = new Renriren.Device.T4();
 			break;
 		}
 		// Sets the port from the item's Text, the same string that was added as both text and tag;
@@ -86,19 +86,19 @@ public partial class swpFirmwareRecoveryType : ServiceWizardPage
 		ComboBox.ComboBoxItem comboBoxItem = (ComboBox.ComboBoxItem)cmbType.SelectedItem;
 		// Maps the chosen model to the identifier string the device record expects, which is not
 		// always the display text (M40 becomes "T4").
-		if ((DeviceType)comboBoxItem.Tag == DeviceType.XGardIQ)
+		if ((DeviceType)comboBoxItem.Tag == DeviceType.XgardIQ)
 		{
 			AppGlobalsModule.ActiveDevice.Identifier = "XgardIQ";
 		}
-		else if ((DeviceType)comboBoxItem.Tag == DeviceType.IQDisplay)
+		else if ((DeviceType)comboBoxItem.Tag == DeviceType.XgardIQDisplay)
 		{
 			AppGlobalsModule.ActiveDevice.Identifier = "IQ-Display";
 		}
-		else if ((DeviceType)comboBoxItem.Tag == DeviceType.IQSensor)
+		else if ((DeviceType)comboBoxItem.Tag == DeviceType.XgardIQSensor)
 		{
 			AppGlobalsModule.ActiveDevice.Identifier = "IQ-Sensor";
 		}
-		else if ((DeviceType)comboBoxItem.Tag == DeviceType.M40)
+		else if ((DeviceType)comboBoxItem.Tag == DeviceType.T4)
 		{
 			AppGlobalsModule.ActiveDevice.Identifier = "T4";
 		}

@@ -147,7 +147,7 @@ namespace Renriren.Controls
             // the start.
             Progress = 0;
 
-            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.Logosafe_Pro | AppGlobalsModule.ActiveDevice.Type == DeviceType.Gasman_Station)
+            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.GasPro | AppGlobalsModule.ActiveDevice.Type == DeviceType.T4)
             {
                 // Harmony
                 Harmony object_Harmony = (Harmony)AppGlobalsModule.ActiveDevice;
@@ -189,7 +189,7 @@ namespace Renriren.Controls
                         return;
                 }
             }
-            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.Oldham_IQ)
+            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
             {
                 // IQ
                 IQ object_IQ = (IQ)AppGlobalsModule.ActiveDevice;
@@ -444,13 +444,13 @@ namespace Renriren.Controls
 
             Progress = 0;
 
-            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.Logosafe_Pro | AppGlobalsModule.ActiveDevice.Type == DeviceType.Gasman_Station)
+            if (AppGlobalsModule.ActiveDevice.Type == DeviceType.GasPro | AppGlobalsModule.ActiveDevice.Type == DeviceType.T4)
             {
                 // Harmony
                 Harmony object_Harmony = (Harmony)AppGlobalsModule.ActiveDevice;
                 bool blnResult;
 
-                if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.RenrirenService && object_Harmony.CheckID(AppGlobalsModule.ActiveDevice.Serial) == false)
+                if (AppGlobalsModule.AppLicenseManager.Type < LicenseManager.LicenseType.Service && object_Harmony.CheckID(AppGlobalsModule.ActiveDevice.Serial) == false)
                 {
                     return;
                 }
@@ -490,8 +490,8 @@ namespace Renriren.Controls
                     ReportProgress(AppGlobalsModule.LoadStr("Channel") + " #" + object_Channel.Index, false);
 
                     // Save cal and bump date from firmware update
-                    DateTime dtBumpOld = AppGlobals.CalcDate(object_Channel.BumpDueDate);
-                    DateTime dtCalOld = AppGlobals.CalcDate(object_Channel.CalDueDate);
+                    DateTime dtBumpOld = Renriren.Device.AppGlobals.CalcDate(object_Channel.BumpDueDate);
+                    DateTime dtCalOld = Renriren.Device.AppGlobals.CalcDate(object_Channel.CalDueDate);
 
                     blnResult = object_Channel.Characterisation.WriteToDevice(null, null);
                     if (!blnResult)
@@ -523,7 +523,7 @@ namespace Renriren.Controls
 
                 object_Harmony.SetDateTime(dtNewTime);
             }
-            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.Oldham_IQ)
+            else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
             {
                 // IQ
                 IQ object_IQ = (IQ)AppGlobalsModule.ActiveDevice;

@@ -6,7 +6,7 @@ using Microsoft.VisualBasic.CompilerServices;
 using Renriren.Device;
 using System.Windows.Forms;
 using System.Drawing;
-using Renriren.Controls.Properties;
+using Renriren.Controls.My_Project;
 using System.Threading;
 using System.Runtime.CompilerServices;
 

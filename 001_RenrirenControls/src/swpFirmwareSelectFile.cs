@@ -109,7 +109,7 @@ namespace Renriren.Controls
                     // Parse loads the file's details into the shared Reprogrammer, and FileDevice
                     // and FileVersion are read from it immediately. After the scan, the
                     // Reprogrammer holds whichever file was parsed last.
-                    if (Reprogrammer.Parse(file.FullName, "") == Device.Reprogrammer.ReprogResult.Okay)
+                    if (Reprogrammer.Parse(file.FullName, "") == Renriren.Device.Reprogrammer.ReprogResult.Okay)
                     {
                         // A file is listed if its device matches either the friendly type name or
                         // the identifier of the connected device.

@@ -75,14 +75,14 @@ namespace Renriren.Controls
             e.Result = false;
             if (AppGlobalsModule.ActiveDevice.GetIDData())
             {
-                if (AppGlobalsModule.ActiveDevice.Type == DeviceType.iQ)
+                if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
                 {
                     var cd = (IQ)AppGlobalsModule.ActiveDevice;
                     var sel = new System.Collections.Generic.List<int> { Convert.ToInt32(IQ.ConfigurationData.SectionID.Header) };
                     cd.IQConfiguration.ProdSerial = Serial;
                     e.Result = cd.IQConfiguration.WriteToDevice(sel);
                 }
-                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.iQSensorType)
+                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQSensor)
                 {
                     var cd = (IQSensor)AppGlobalsModule.ActiveDevice;
                     // Only the Header section is written back, so the configuration is read first
@@ -92,7 +92,7 @@ namespace Renriren.Controls
                     cd.IQSensorConfiguration.SerialNumber = Serial;
                     e.Result = cd.IQSensorConfiguration.WriteToDevice(sel);
                 }
-                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.iQDisplayType)
+                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQDisplay)
                 {
                     var cd = (IQDisplay)AppGlobalsModule.ActiveDevice;
                     cd.IQDisplayConfiguration.ReadFromDevice();
@@ -100,7 +100,7 @@ namespace Renriren.Controls
                     cd.IQDisplayConfiguration.SerialNumber = Serial;
                     e.Result = cd.IQDisplayConfiguration.WriteToDevice(sel);
                 }
-                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.CRC1type || AppGlobalsModule.ActiveDevice.Type == DeviceType.Xgard1type)
+                else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.CRC1type || AppGlobalsModule.ActiveDevice.Type == DeviceType.Xgard)
                 {
                     // These types get no device write here; the serial is only stored in the
                     // wizard data and counted as a success.

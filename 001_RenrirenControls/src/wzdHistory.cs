@@ -456,7 +456,7 @@ namespace Renriren.Controls
 		public override void Init()
 		{
 			base.Init();
-			IDBFactory Factory = AppGlobals.DefaultDBFactory;
+			IDatabaseConnectionFactory Factory = Renriren.Device.AppGlobals.DefaultDBFactory;
 			var DBComms = new UserDatabaseComms(Factory, null);
 
 			// Setup List
@@ -471,7 +471,7 @@ namespace Renriren.Controls
 
 			// Fill in arrays from DB
 			Events = DBComms.GetServiceEvents();
-			Reports = DBComms.GetReportInfos();
+			Reports = DBComms.GetReportInfos().ConvertAll(i => (ReportInfo)i);
 
 			// Build combos
 			foreach (ServiceEvent evt in Events)

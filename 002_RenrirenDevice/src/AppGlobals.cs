@@ -298,7 +298,7 @@ namespace Renriren.Device
             //Ignore if max uinteger
             if (secs > Convert.ToUInt32(Int32.MaxValue))
             {
-                return CalcDateS(Convert.ToInt32(secs));
+                return CalcDateS(unchecked((int)secs));
             }
 
             return BaseDate.AddSeconds(secs);

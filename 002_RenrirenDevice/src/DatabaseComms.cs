@@ -790,7 +790,7 @@ namespace Renriren.Device
 		// cell (column name) is read or written to on the database
 		public class ReadWriteObject
 		{
-			public enum FieldType { StringType, NumberType, BooleanType };
+			public enum FieldType { StringType, NumberType, BooleanType, ftString = StringType, ftNumeric = NumberType, ftBool = BooleanType, Text = StringType, Number = NumberType, Int = NumberType, String = StringType };
 			public string Field { get; set; }
 			public object Value { get; set; }
 			public FieldType Type { get; set; }

@@ -38,6 +38,9 @@ namespace Renriren.Device
         Gain_Low,
         Gain_High,
         NOTTESTED = -1,
+        CS_TETRA_CAL_RESULT_COMPLETED_NO_RESULT = 9,
+        CS_TETRA_CAL_RESULT_SIGMA_TEST_FAST_PASSED,
+        CS_TETRA_CAL_RESULT_SIGMA_TEST_SLOW_PASSED,
     }
     public enum TetraChannelStatus
     {

@@ -50,11 +50,13 @@ namespace Renriren.Device
         DueReporting,
         ServiceReporting,
         BumpTest,
+        ResetDevice,
+        HB_FEATURE_LOWBATTERY,
         /// <summary>
         /// Minimum shares 0 with ChangeLanguage; the range starts at the first feature.
         /// </summary>
         Minimum = 0, //IO: ZeroTrim, EvtLog, DatLog, 4-20, AOutZero, AOutCal, Ramp, AlarmRelay(with global inhibit), FaultRelay
         // Mimimum T4: SpanAdjust,
-        Maximum = BumpTest
+        Maximum = HB_FEATURE_LOWBATTERY,
     }
 }

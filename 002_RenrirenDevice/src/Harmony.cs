@@ -4748,6 +4748,7 @@ namespace Renriren.Device
             AUTOZERO_NEVER = 0,
             AUTOZERO_CONFIRM,
             AUTOZERO_ALWAYS,
+            START = AUTOZERO_ALWAYS,
         }
 
         //Event Log ResumeShift Event Data
@@ -4897,7 +4898,36 @@ namespace Renriren.Device
             OVERRANGE_CH1,
             OVERRANGE_CH2,
             OVERRANGE_CH3,
-            OVERRANGE_CH4
+            OVERRANGE_CH4,
+            HW_TEC_CONTROL_1,
+            HW_TEC_CONTROL_2,
+            HW_TEC_CONTROL_3,
+            HW_TEC_CONTROL_4,
+            HW_TEC_CONTROL_5,
+            INVALID_SENSOR_to_IR_1,
+            INVALID_NarrowBandData_NoCompensation_1,
+            INVALID_SENSOR_META_1,
+            INVALID_LightLevelFault_1,
+            INVALID_SENSOR_to_IR_2,
+            INVALID_NarrowBandData_NoCompensation_2,
+            INVALID_SENSOR_META_2,
+            INVALID_LightLevelFault_2,
+            INVALID_SENSOR_to_IR_3,
+            INVALID_NarrowBandData_NoCompensation_3,
+            INVALID_SENSOR_META_3,
+            INVALID_LightLevelFault_3,
+            INVALID_SENSOR_to_IR_4,
+            INVALID_NarrowBandData_NoCompensation_4,
+            INVALID_SENSOR_META_4,
+            INVALID_LightLevelFault_4,
+            INVALID_SENSOR_to_IR_5,
+            INVALID_NarrowBandData_NoCompensation_5,
+            INVALID_SENSOR_META_5,
+            INVALID_LightLevelFault_5,
+            INVALID_SENSOR_TemperatureStatus,
+            INVALID_MemoryTestFailed,
+            INVALID_TypeRegister,
+            INVALID_HardwareFailure
         }
 
         //Morpheus Configuration Setting Result Codes

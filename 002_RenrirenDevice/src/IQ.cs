@@ -793,7 +793,9 @@ namespace Renriren.Device
 				Display =		8,
 				Language =		9,
 				UID =			10,
-				PCBTrace =		11
+				PCBTrace =		11,
+				Header = Production, Section_Operation = Misc, Section_Information = Misc, Section_Fault = AnalogueOut,
+				Section_Channel_WEL = Alarm, Section_Channel_LEL = Alarm, Section_Channel_TOX = Alarm, Section_Channel_O2 = Alarm, Section_Channel_CO2 = Alarm
 			}
 
 			public override string TableName
@@ -2177,7 +2179,21 @@ namespace Renriren.Device
 			/// <summary>
 			/// Results are small sequential codes, except that the internal error is fixed at 255.
 			/// </summary>
-			INTERNAL_ERROR = 255
+			INTERNAL_ERROR = 255,
+			OK = SUCCESS,
+			SPAN_LOW = DVM_TOO_LOW,
+			SPAN_HIGH = DVM_TOO_HIGH,
+			FEEDBACK_ERROR = FEEDBACK_GAIN_ERROR,
+			TIMEOUT = TIMED_OUT,
+			NO_ZERO = ZERO_NOT_PERFORMED_FIRST,
+			COMMS = INTERNAL_ERROR
+		}
+
+		// State written to start (INITIAL) or close (END) an analogue output calibration step
+		public enum AOUT_CAL_STATE
+		{
+			INITIAL,
+			END
 		}
 
 		//XgardIQ CONST 7

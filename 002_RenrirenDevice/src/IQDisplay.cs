@@ -101,7 +101,8 @@ namespace Renriren.Device
                 Production,
                 Config,
                 Language,
-                PCBTrace
+                PCBTrace,
+                Header = Production
             }
 
             public override string TableName

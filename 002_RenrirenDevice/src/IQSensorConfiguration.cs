@@ -36,7 +36,7 @@ namespace Renriren.Device
             /// <summary>
             /// The enum values are what the section lists hold, as ints.
             /// </summary>
-            public enum SectionID { Production, Config, PCBTrace }
+            public enum SectionID { Production, Config, PCBTrace, Header = Production }
             #endregion
             #region Public Methods
 

@@ -30,6 +30,10 @@ namespace Renriren.Device
     /// <summary>
     /// MAX_VALUE is a count and range bound, not a notification. New entries go before it.
     /// </summary>
-    MAX_VALUE,      // (021) 
+    Pump,           // (021) Pump fault
+    Rental_Expired, // (022) The rental period of the instrument has ended
+    Registration,   // (023) The software licence needs registering
+    SIL3,           // (024) SIL3 notice
+    MAX_VALUE,      // (025) 
   };
 }

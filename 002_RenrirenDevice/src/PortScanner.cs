@@ -53,7 +53,14 @@ namespace Renriren.Device
             FGA,
             T4Only,
             SprintV1,
-            Basic
+            Basic,
+            Gas = Portable,
+            TX = Fixed,
+            FireDetection = Panel,
+            FGAFleet = FGA,
+            Sprint = FGA,
+            RS422 = Fixed,
+            USBSerial = Portable
         }
 
         #region events

@@ -41,6 +41,8 @@ namespace Renriren.Device
             Fail,               // Flash write failed
             Recovery,           // Device needs recovery to complete flash burning
             Bricked,            // Device won't communicate - needs factory fix
+            Okay = OK, IsValid = OK, FileCorrupted = Corrupted, Complete = Success, TimeoutError = Fail, CommFail = Fail, WantBootloader = Fail,
+            RecoveryRequired = Recovery, Brick = Recovery, WantRecovery = Recovery, Unrecoverable = Bricked, Abort = Bricked, WantAbort = Bricked,
         }
         #endregion
 

@@ -92,7 +92,8 @@ namespace Renriren.Device
             {
                 Configuration = 0,
                 Headers = 1,
-                Fuels = 2
+                Fuels = 2,
+                MenuProgramming = Headers
             }
 
             /// <summary>

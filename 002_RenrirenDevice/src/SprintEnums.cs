@@ -24,7 +24,6 @@ namespace Renriren.Device
             AMBIENTAIRMONITOR,
             USER,
             WORKSAFE,
-            NoReport = BLANK
         }
 
         public enum SprintSensorType

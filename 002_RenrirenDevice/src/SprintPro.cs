@@ -11,13 +11,5 @@ namespace Renriren.Device
         public SprintPro(SprintProDevice dev) : base(dev)
         {
         }
-
-        /// <summary>
-        /// The configuration data reads its fuel names from this database.
-        /// </summary>
-        protected override GasDatabaseComms InitGasDB()
-        {
-            return new SprintProDatabaseComms(DBComms.DBFactory, null);
-        }
     }
 }

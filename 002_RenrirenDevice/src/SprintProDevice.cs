@@ -113,6 +113,14 @@ namespace Renriren.Device
             }
         }
 
+        /// <summary>
+        /// The configuration data reads its fuel names from this database.
+        /// </summary>
+        protected override GasDatabaseComms InitGasDB()
+        {
+            return new SprintProDatabaseComms(DBComms.DBFactory, null);
+        }
+
         protected override void InitData(Device de)
         {
 
@@ -1263,7 +1271,7 @@ namespace Renriren.Device
 
                         ++PointsToDraw;
                         // Entries whose type is NoReport are counted for progress but not kept.
-                        if (Log.GetSprintType() != SprintEnums.SprintLogType.NoReport)
+                        if (Log.GetSprintType() != SprintEnums.SprintLogType.BLANK)
                         {
                             Reports.Add(Log);
                         }

@@ -8,6 +8,11 @@ namespace Renriren.Device
         ReadError,
         WriteError,
         ReadFailed = ReadError,
-        WriteFailed = WriteError
+        WriteFailed = WriteError,
+        Disabled = None,
+        RxRx = Read,
+        TxTx = Write,
+        RxTx = ReadError,
+        TxRx = WriteError
     }
 }

@@ -32,7 +32,7 @@ Partial Class FuelItem
         Me.chkSelected.Identifier = Nothing
         Me.chkSelected.IsChanged = False
         Me.chkSelected.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkSelected.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkSelected.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkSelected.Location = New System.Drawing.Point(20, 12)
         Me.chkSelected.Name = "chkSelected"
         Me.chkSelected.PartnerLabel = Me.lblName
@@ -49,7 +49,7 @@ Partial Class FuelItem
         Me.lblName.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel)
         Me.lblName.Identifier = Nothing
         Me.lblName.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblName.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblName.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblName.Location = New System.Drawing.Point(41, 11)
         Me.lblName.Name = "lblName"
         Me.lblName.OverrideColor = True

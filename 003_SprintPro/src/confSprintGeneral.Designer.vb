@@ -84,7 +84,7 @@ Partial Class confSprintGeneral
         Me.cmbCOAlarm.FormattingEnabled = True
         Me.cmbCOAlarm.IsChanged = False
         Me.cmbCOAlarm.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbCOAlarm.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbCOAlarm.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbCOAlarm.Location = New System.Drawing.Point(203, 122)
         Me.cmbCOAlarm.Name = "cmbCOAlarm"
         Me.cmbCOAlarm.Size = New System.Drawing.Size(144, 24)
@@ -99,7 +99,7 @@ Partial Class confSprintGeneral
         Me.cmbEfficiency.FormattingEnabled = True
         Me.cmbEfficiency.IsChanged = False
         Me.cmbEfficiency.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbEfficiency.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbEfficiency.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbEfficiency.Location = New System.Drawing.Point(203, 92)
         Me.cmbEfficiency.Name = "cmbEfficiency"
         Me.cmbEfficiency.Size = New System.Drawing.Size(144, 24)
@@ -114,7 +114,7 @@ Partial Class confSprintGeneral
         Me.cmbBacklight.FormattingEnabled = True
         Me.cmbBacklight.IsChanged = False
         Me.cmbBacklight.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbBacklight.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbBacklight.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbBacklight.Location = New System.Drawing.Point(203, 33)
         Me.cmbBacklight.Name = "cmbBacklight"
         Me.cmbBacklight.Size = New System.Drawing.Size(144, 24)
@@ -127,7 +127,7 @@ Partial Class confSprintGeneral
         Me.lblFuelSelection.AutoSize = True
         Me.lblFuelSelection.Identifier = "SelectedFuel"
         Me.lblFuelSelection.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblFuelSelection.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblFuelSelection.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblFuelSelection.Location = New System.Drawing.Point(109, 7)
         Me.lblFuelSelection.Name = "lblFuelSelection"
         Me.lblFuelSelection.OverrideColor = True
@@ -143,7 +143,7 @@ Partial Class confSprintGeneral
         Me.lblBacklight.AutoSize = True
         Me.lblBacklight.Identifier = "BacklightControl"
         Me.lblBacklight.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblBacklight.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblBacklight.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblBacklight.Location = New System.Drawing.Point(90, 37)
         Me.lblBacklight.Name = "lblBacklight"
         Me.lblBacklight.OverrideColor = True
@@ -159,7 +159,7 @@ Partial Class confSprintGeneral
         Me.lblTimeout.AutoSize = True
         Me.lblTimeout.Identifier = "AutoOffTimeout"
         Me.lblTimeout.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblTimeout.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblTimeout.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblTimeout.Location = New System.Drawing.Point(86, 67)
         Me.lblTimeout.Name = "lblTimeout"
         Me.lblTimeout.OverrideColor = True
@@ -175,7 +175,7 @@ Partial Class confSprintGeneral
         Me.lblEfficiency.AutoSize = True
         Me.lblEfficiency.Identifier = "Efficiency"
         Me.lblEfficiency.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblEfficiency.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblEfficiency.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblEfficiency.Location = New System.Drawing.Point(131, 96)
         Me.lblEfficiency.Name = "lblEfficiency"
         Me.lblEfficiency.OverrideColor = True
@@ -191,7 +191,7 @@ Partial Class confSprintGeneral
         Me.lblCOAlarm.AutoSize = True
         Me.lblCOAlarm.Identifier = "COAlarm"
         Me.lblCOAlarm.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblCOAlarm.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblCOAlarm.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblCOAlarm.Location = New System.Drawing.Point(130, 126)
         Me.lblCOAlarm.Name = "lblCOAlarm"
         Me.lblCOAlarm.OverrideColor = True
@@ -209,7 +209,7 @@ Partial Class confSprintGeneral
         Me.cmbFuelSelection.FormattingEnabled = True
         Me.cmbFuelSelection.IsChanged = False
         Me.cmbFuelSelection.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbFuelSelection.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbFuelSelection.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbFuelSelection.Location = New System.Drawing.Point(203, 3)
         Me.cmbFuelSelection.Name = "cmbFuelSelection"
         Me.cmbFuelSelection.Size = New System.Drawing.Size(144, 24)
@@ -225,7 +225,7 @@ Partial Class confSprintGeneral
         Me.nudTimeout.InError = False
         Me.nudTimeout.IsChanged = False
         Me.nudTimeout.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.nudTimeout.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.nudTimeout.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.nudTimeout.Location = New System.Drawing.Point(203, 63)
         Me.nudTimeout.Maximum = New Decimal(New Integer() {300, 0, 0, 0})
         Me.nudTimeout.Name = "nudTimeout"
@@ -266,7 +266,7 @@ Partial Class confSprintGeneral
         Me.lblContrast.AutoSize = True
         Me.lblContrast.Identifier = "Contrast"
         Me.lblContrast.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblContrast.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblContrast.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblContrast.Location = New System.Drawing.Point(137, 87)
         Me.lblContrast.Name = "lblContrast"
         Me.lblContrast.OverrideColor = True
@@ -282,7 +282,7 @@ Partial Class confSprintGeneral
         Me.lblPressure.AutoSize = True
         Me.lblPressure.Identifier = "PressureUnits"
         Me.lblPressure.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblPressure.Location = New System.Drawing.Point(138, 7)
         Me.lblPressure.Name = "lblPressure"
         Me.lblPressure.OverrideColor = True
@@ -298,7 +298,7 @@ Partial Class confSprintGeneral
         Me.lblTemperature.AutoSize = True
         Me.lblTemperature.Identifier = "TemperatureUnits"
         Me.lblTemperature.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblTemperature.Location = New System.Drawing.Point(114, 37)
         Me.lblTemperature.Name = "lblTemperature"
         Me.lblTemperature.OverrideColor = True
@@ -314,7 +314,7 @@ Partial Class confSprintGeneral
         Me.lblClick.AutoSize = True
         Me.lblClick.Identifier = "ClickDisabled"
         Me.lblClick.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.lblClick.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.lblClick.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblClick.Location = New System.Drawing.Point(108, 62)
         Me.lblClick.Name = "lblClick"
         Me.lblClick.OverrideColor = True
@@ -332,7 +332,7 @@ Partial Class confSprintGeneral
         Me.cmbPressure.FormattingEnabled = True
         Me.cmbPressure.IsChanged = False
         Me.cmbPressure.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbPressure.Location = New System.Drawing.Point(203, 3)
         Me.cmbPressure.Name = "cmbPressure"
         Me.cmbPressure.Size = New System.Drawing.Size(144, 24)
@@ -347,7 +347,7 @@ Partial Class confSprintGeneral
         Me.cmbTemperature.FormattingEnabled = True
         Me.cmbTemperature.IsChanged = False
         Me.cmbTemperature.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.cmbTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.cmbTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbTemperature.Location = New System.Drawing.Point(203, 33)
         Me.cmbTemperature.Name = "cmbTemperature"
         Me.cmbTemperature.Size = New System.Drawing.Size(144, 24)
@@ -361,7 +361,7 @@ Partial Class confSprintGeneral
         Me.chkClick.Identifier = Nothing
         Me.chkClick.IsChanged = False
         Me.chkClick.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.NoAccess
-        Me.chkClick.LicenseType = Renriren.Controls.LicenseManager.LicenseType.SensorPath
+        Me.chkClick.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkClick.Location = New System.Drawing.Point(203, 63)
         Me.chkClick.Name = "chkClick"
         Me.chkClick.PartnerLabel = Nothing

@@ -44,10 +44,10 @@ Public Class confSprintGeneral
             trkContrast.Value = .DisplayContrast
 
             ' Contrast and auto-off timeout are shown only on a SprintPID.
-            Me.lblContrast.Visible = (Device.Type = DeviceType.SprintPID)
-            Me.trkContrast.Visible = Device.Type = DeviceType.SprintPID
-            Me.lblTimeout.Visible = (Device.Type = DeviceType.SprintPID)
-            Me.nudTimeout.Visible = (Device.Type = DeviceType.SprintPID)
+            Me.lblContrast.Visible = (Device.Type = DeviceType.SprintV)
+            Me.trkContrast.Visible = Device.Type = DeviceType.SprintV
+            Me.lblTimeout.Visible = (Device.Type = DeviceType.SprintV)
+            Me.nudTimeout.Visible = (Device.Type = DeviceType.SprintV)
 
             ' A negative pressure unit hides the pressure row.
             Me.lblPressure.Visible = (.PressureUnit >= 0)
@@ -71,7 +71,7 @@ Public Class confSprintGeneral
             .AddItem("50%", 1)
             .AddItem("100%", 2)
             ' Only a SprintPID gets the Controlled backlight level.
-            If Me.Device.Type = DeviceType.SprintPID Then
+            If Me.Device.Type = DeviceType.SprintV Then
                 .AddItem("Controlled", 3)
             End If
         End With

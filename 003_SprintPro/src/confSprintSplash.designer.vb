@@ -61,7 +61,7 @@ Partial Class confSprintSplash
         Me.txtLineTwo.IsError = False
         Me.txtLineTwo.IsReadOnly = False
         Me.txtLineTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtLineTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtLineTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtLineTwo.Location = New System.Drawing.Point(203, 32)
         Me.txtLineTwo.MaxLength = 24
         Me.txtLineTwo.Name = "txtLineTwo"
@@ -76,7 +76,7 @@ Partial Class confSprintSplash
         Me.lblLineOne.AutoSize = True
         Me.lblLineOne.Identifier = "LineOne"
         Me.lblLineOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblLineOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblLineOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblLineOne.Location = New System.Drawing.Point(138, 7)
         Me.lblLineOne.Name = "lblLineOne"
         Me.lblLineOne.OverrideColor = True
@@ -92,7 +92,7 @@ Partial Class confSprintSplash
         Me.lblLineTwo.AutoSize = True
         Me.lblLineTwo.Identifier = "LineTwo"
         Me.lblLineTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblLineTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblLineTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblLineTwo.Location = New System.Drawing.Point(137, 36)
         Me.lblLineTwo.Name = "lblLineTwo"
         Me.lblLineTwo.OverrideColor = True
@@ -111,7 +111,7 @@ Partial Class confSprintSplash
         Me.txtLineOne.IsError = False
         Me.txtLineOne.IsReadOnly = False
         Me.txtLineOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtLineOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtLineOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtLineOne.Location = New System.Drawing.Point(203, 3)
         Me.txtLineOne.MaxLength = 24
         Me.txtLineOne.Name = "txtLineOne"

@@ -117,7 +117,7 @@ Partial Class dlgSettings
         Me.txtOutput.IsError = False
         Me.txtOutput.IsReadOnly = False
         Me.txtOutput.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtOutput.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtOutput.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtOutput.Location = New System.Drawing.Point(23, 36)
         Me.txtOutput.Name = "txtOutput"
         Me.txtOutput.Prefix = Nothing
@@ -136,7 +136,7 @@ Partial Class dlgSettings
         Me.btnOutput.Identifier = Nothing
         Me.btnOutput.Image = Nothing
         Me.btnOutput.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.btnOutput.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.btnOutput.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.btnOutput.Location = New System.Drawing.Point(384, 36)
         Me.btnOutput.MenuStyle = False
         Me.btnOutput.MinimumAutosizeWidth = 20
@@ -158,7 +158,7 @@ Partial Class dlgSettings
         Me.cmbLanguage.FormattingEnabled = True
         Me.cmbLanguage.IsChanged = False
         Me.cmbLanguage.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.cmbLanguage.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.cmbLanguage.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbLanguage.Location = New System.Drawing.Point(23, 36)
         Me.cmbLanguage.Name = "cmbLanguage"
         Me.cmbLanguage.Size = New System.Drawing.Size(234, 23)
@@ -176,7 +176,7 @@ Partial Class dlgSettings
         Me.btnCancel.Identifier = "Cancel"
         Me.btnCancel.Image = Nothing
         Me.btnCancel.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.btnCancel.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.btnCancel.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.btnCancel.Location = New System.Drawing.Point(399, 420)
         Me.btnCancel.MenuStyle = False
         Me.btnCancel.MinimumAutosizeWidth = 20
@@ -201,7 +201,7 @@ Partial Class dlgSettings
         Me.btnOK.Identifier = "OK"
         Me.btnOK.Image = Nothing
         Me.btnOK.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.btnOK.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.btnOK.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.btnOK.Location = New System.Drawing.Point(485, 420)
         Me.btnOK.MenuStyle = False
         Me.btnOK.MinimumAutosizeWidth = 20
@@ -222,7 +222,7 @@ Partial Class dlgSettings
         Me.chkDontShow.Identifier = "DontShowInfo"
         Me.chkDontShow.IsChanged = False
         Me.chkDontShow.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkDontShow.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkDontShow.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkDontShow.Location = New System.Drawing.Point(23, 156)
         Me.chkDontShow.Name = "chkDontShow"
         Me.chkDontShow.PartnerLabel = Nothing
@@ -241,7 +241,7 @@ Partial Class dlgSettings
         Me.chkDisableTransitions.Identifier = "DisableTransitionsInfo"
         Me.chkDisableTransitions.IsChanged = False
         Me.chkDisableTransitions.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkDisableTransitions.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkDisableTransitions.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkDisableTransitions.Location = New System.Drawing.Point(23, 115)
         Me.chkDisableTransitions.Margin = New System.Windows.Forms.Padding(3, 13, 3, 3)
         Me.chkDisableTransitions.Name = "chkDisableTransitions"
@@ -331,7 +331,7 @@ Partial Class dlgSettings
         Me.lblLogs.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblLogs.Identifier = "LogFolder"
         Me.lblLogs.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblLogs.Location = New System.Drawing.Point(23, 20)
         Me.lblLogs.Name = "lblLogs"
         Me.lblLogs.OverrideColor = True
@@ -348,7 +348,7 @@ Partial Class dlgSettings
         Me.lblMaxLogs.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblMaxLogs.Identifier = "MaxLogsCount"
         Me.lblMaxLogs.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblMaxLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblMaxLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblMaxLogs.Location = New System.Drawing.Point(23, 61)
         Me.lblMaxLogs.Name = "lblMaxLogs"
         Me.lblMaxLogs.OverrideColor = True
@@ -367,7 +367,7 @@ Partial Class dlgSettings
         Me.nudMaxLogs.InError = False
         Me.nudMaxLogs.IsChanged = False
         Me.nudMaxLogs.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.nudMaxLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.nudMaxLogs.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.nudMaxLogs.Location = New System.Drawing.Point(23, 77)
         Me.nudMaxLogs.Maximum = New Decimal(New Integer() {500, 0, 0, 0})
         Me.nudMaxLogs.Minimum = New Decimal(New Integer() {50, 0, 0, 0})
@@ -385,7 +385,7 @@ Partial Class dlgSettings
         Me.chkKeepAlive.Identifier = "KeepAliveInfo"
         Me.chkKeepAlive.IsChanged = False
         Me.chkKeepAlive.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkKeepAlive.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkKeepAlive.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkKeepAlive.Location = New System.Drawing.Point(23, 197)
         Me.chkKeepAlive.Name = "chkKeepAlive"
         Me.chkKeepAlive.PartnerLabel = Nothing
@@ -403,7 +403,7 @@ Partial Class dlgSettings
         Me.lblTheme.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblTheme.Identifier = "ColourTheme"
         Me.lblTheme.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblTheme.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblTheme.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblTheme.Location = New System.Drawing.Point(23, 235)
         Me.lblTheme.Name = "lblTheme"
         Me.lblTheme.OverrideColor = True
@@ -422,7 +422,7 @@ Partial Class dlgSettings
         Me.cmbTheme.IsChanged = False
         Me.cmbTheme.Items.AddRange(New Object() {"Deutsch", "English", "Español", "Español Latinoamericano", "Français", "Italiano", "Nederlands", "Polski", "Português Brasileiro"})
         Me.cmbTheme.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.cmbTheme.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.cmbTheme.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbTheme.Location = New System.Drawing.Point(23, 251)
         Me.cmbTheme.Name = "cmbTheme"
         Me.cmbTheme.Size = New System.Drawing.Size(147, 23)
@@ -506,7 +506,7 @@ Partial Class dlgSettings
         Me.chkScanOnStartup.Identifier = "StartupScanInfo"
         Me.chkScanOnStartup.IsChanged = False
         Me.chkScanOnStartup.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkScanOnStartup.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkScanOnStartup.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkScanOnStartup.Location = New System.Drawing.Point(3, 3)
         Me.chkScanOnStartup.Name = "chkScanOnStartup"
         Me.chkScanOnStartup.Padding = New System.Windows.Forms.Padding(0, 5, 0, 5)
@@ -526,7 +526,7 @@ Partial Class dlgSettings
         Me.chkAutoFirst.Identifier = "AutoFirstInfo"
         Me.chkAutoFirst.IsChanged = False
         Me.chkAutoFirst.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkAutoFirst.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkAutoFirst.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkAutoFirst.Location = New System.Drawing.Point(3, 91)
         Me.chkAutoFirst.Name = "chkAutoFirst"
         Me.chkAutoFirst.Padding = New System.Windows.Forms.Padding(0, 5, 0, 5)
@@ -546,7 +546,7 @@ Partial Class dlgSettings
         Me.chkStopScan.Identifier = "StopScanInfo"
         Me.chkStopScan.IsChanged = False
         Me.chkStopScan.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkStopScan.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkStopScan.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkStopScan.Location = New System.Drawing.Point(3, 47)
         Me.chkStopScan.Name = "chkStopScan"
         Me.chkStopScan.Padding = New System.Windows.Forms.Padding(0, 5, 0, 5)
@@ -600,7 +600,7 @@ Partial Class dlgSettings
         Me.chkAllCOM.Identifier = "AllCOMInfo"
         Me.chkAllCOM.IsChanged = False
         Me.chkAllCOM.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkAllCOM.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkAllCOM.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkAllCOM.Location = New System.Drawing.Point(3, 3)
         Me.chkAllCOM.Name = "chkAllCOM"
         Me.chkAllCOM.PartnerLabel = Nothing
@@ -677,7 +677,7 @@ Partial Class dlgSettings
         Me.cmbTemperature.FormattingEnabled = True
         Me.cmbTemperature.IsChanged = False
         Me.cmbTemperature.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.cmbTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.cmbTemperature.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbTemperature.Location = New System.Drawing.Point(23, 88)
         Me.cmbTemperature.Name = "cmbTemperature"
         Me.cmbTemperature.Size = New System.Drawing.Size(234, 23)
@@ -690,7 +690,7 @@ Partial Class dlgSettings
         Me.lblPressure.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblPressure.Identifier = "ShowPressure"
         Me.lblPressure.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblPressure.Location = New System.Drawing.Point(23, 122)
         Me.lblPressure.Margin = New System.Windows.Forms.Padding(3, 10, 3, 0)
         Me.lblPressure.Name = "lblPressure"
@@ -707,7 +707,7 @@ Partial Class dlgSettings
         Me.lblLanguage.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblLanguage.Identifier = "SelectLanguage"
         Me.lblLanguage.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblLanguage.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblLanguage.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblLanguage.Location = New System.Drawing.Point(23, 20)
         Me.lblLanguage.Name = "lblLanguage"
         Me.lblLanguage.OverrideColor = True
@@ -723,7 +723,7 @@ Partial Class dlgSettings
         Me.lblTemp.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblTemp.Identifier = "ShowTemperature"
         Me.lblTemp.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblTemp.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblTemp.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblTemp.Location = New System.Drawing.Point(23, 72)
         Me.lblTemp.Margin = New System.Windows.Forms.Padding(3, 10, 3, 0)
         Me.lblTemp.Name = "lblTemp"
@@ -741,7 +741,7 @@ Partial Class dlgSettings
         Me.cmbPressure.FormattingEnabled = True
         Me.cmbPressure.IsChanged = False
         Me.cmbPressure.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.cmbPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.cmbPressure.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.cmbPressure.Location = New System.Drawing.Point(23, 138)
         Me.cmbPressure.Name = "cmbPressure"
         Me.cmbPressure.Size = New System.Drawing.Size(234, 23)
@@ -813,7 +813,7 @@ Partial Class dlgSettings
         Me.txtLogo.IsError = False
         Me.txtLogo.IsReadOnly = False
         Me.txtLogo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtLogo.Location = New System.Drawing.Point(123, 222)
         Me.txtLogo.Name = "txtLogo"
         Me.txtLogo.Prefix = Nothing
@@ -827,7 +827,7 @@ Partial Class dlgSettings
         Me.lblLogo.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblLogo.Identifier = "ReportLogo"
         Me.lblLogo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblLogo.Location = New System.Drawing.Point(23, 224)
         Me.lblLogo.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblLogo.Name = "lblLogo"
@@ -845,7 +845,7 @@ Partial Class dlgSettings
         Me.lblWebsite.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblWebsite.Identifier = "ReportWebsite"
         Me.lblWebsite.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblWebsite.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblWebsite.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblWebsite.Location = New System.Drawing.Point(23, 196)
         Me.lblWebsite.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblWebsite.Name = "lblWebsite"
@@ -867,7 +867,7 @@ Partial Class dlgSettings
         Me.txtAddress.IsError = False
         Me.txtAddress.IsReadOnly = False
         Me.txtAddress.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtAddress.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtAddress.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtAddress.Location = New System.Drawing.Point(123, 51)
         Me.txtAddress.Multiline = True
         Me.txtAddress.Name = "txtAddress"
@@ -882,7 +882,7 @@ Partial Class dlgSettings
         Me.lblAddress.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblAddress.Identifier = "ReportAddress"
         Me.lblAddress.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblAddress.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblAddress.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblAddress.Location = New System.Drawing.Point(23, 53)
         Me.lblAddress.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblAddress.Name = "lblAddress"
@@ -900,7 +900,7 @@ Partial Class dlgSettings
         Me.lblCompany.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblCompany.Identifier = "ReportCompany"
         Me.lblCompany.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblCompany.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblCompany.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblCompany.Location = New System.Drawing.Point(23, 25)
         Me.lblCompany.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblCompany.Name = "lblCompany"
@@ -922,7 +922,7 @@ Partial Class dlgSettings
         Me.txtCompany.IsError = False
         Me.txtCompany.IsReadOnly = False
         Me.txtCompany.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtCompany.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtCompany.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtCompany.Location = New System.Drawing.Point(123, 23)
         Me.txtCompany.Name = "txtCompany"
         Me.txtCompany.Prefix = Nothing
@@ -936,7 +936,7 @@ Partial Class dlgSettings
         Me.lblPhone.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblPhone.Identifier = "ReportTelephone"
         Me.lblPhone.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblPhone.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblPhone.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblPhone.Location = New System.Drawing.Point(23, 140)
         Me.lblPhone.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblPhone.Name = "lblPhone"
@@ -958,7 +958,7 @@ Partial Class dlgSettings
         Me.txtPhone.IsError = False
         Me.txtPhone.IsReadOnly = False
         Me.txtPhone.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtPhone.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtPhone.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtPhone.Location = New System.Drawing.Point(123, 138)
         Me.txtPhone.Name = "txtPhone"
         Me.txtPhone.Prefix = Nothing
@@ -972,7 +972,7 @@ Partial Class dlgSettings
         Me.lblEmail.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblEmail.Identifier = "ReportEmail"
         Me.lblEmail.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblEmail.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblEmail.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblEmail.Location = New System.Drawing.Point(23, 168)
         Me.lblEmail.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblEmail.Name = "lblEmail"
@@ -994,7 +994,7 @@ Partial Class dlgSettings
         Me.txtEmail.IsError = False
         Me.txtEmail.IsReadOnly = False
         Me.txtEmail.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtEmail.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtEmail.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtEmail.Location = New System.Drawing.Point(123, 166)
         Me.txtEmail.Name = "txtEmail"
         Me.txtEmail.Prefix = Nothing
@@ -1012,7 +1012,7 @@ Partial Class dlgSettings
         Me.txtWebsite.IsError = False
         Me.txtWebsite.IsReadOnly = False
         Me.txtWebsite.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtWebsite.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtWebsite.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtWebsite.Location = New System.Drawing.Point(123, 194)
         Me.txtWebsite.Name = "txtWebsite"
         Me.txtWebsite.Prefix = Nothing
@@ -1030,7 +1030,7 @@ Partial Class dlgSettings
         Me.btnLogo.Identifier = Nothing
         Me.btnLogo.Image = Nothing
         Me.btnLogo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.btnLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.btnLogo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.btnLogo.Location = New System.Drawing.Point(396, 222)
         Me.btnLogo.MenuStyle = False
         Me.btnLogo.MinimumAutosizeWidth = 20
@@ -1058,7 +1058,7 @@ Partial Class dlgSettings
         Me.lblAutoExport.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblAutoExport.Identifier = "AutoExportReports"
         Me.lblAutoExport.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblAutoExport.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblAutoExport.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblAutoExport.Location = New System.Drawing.Point(23, 252)
         Me.lblAutoExport.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblAutoExport.Name = "lblAutoExport"
@@ -1077,7 +1077,7 @@ Partial Class dlgSettings
         Me.chkAutoExport.Identifier = Nothing
         Me.chkAutoExport.IsChanged = False
         Me.chkAutoExport.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.chkAutoExport.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.chkAutoExport.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.chkAutoExport.Location = New System.Drawing.Point(123, 255)
         Me.chkAutoExport.Name = "chkAutoExport"
         Me.chkAutoExport.PartnerLabel = Nothing
@@ -1094,7 +1094,7 @@ Partial Class dlgSettings
         Me.lblExportFolder.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblExportFolder.Identifier = "AutoExportFolder"
         Me.lblExportFolder.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.lblExportFolder.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.lblExportFolder.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblExportFolder.Location = New System.Drawing.Point(23, 283)
         Me.lblExportFolder.Margin = New System.Windows.Forms.Padding(3, 5, 3, 0)
         Me.lblExportFolder.Name = "lblExportFolder"
@@ -1115,7 +1115,7 @@ Partial Class dlgSettings
         Me.txtPDFFolder.IsError = False
         Me.txtPDFFolder.IsReadOnly = False
         Me.txtPDFFolder.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.txtPDFFolder.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.txtPDFFolder.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.txtPDFFolder.Location = New System.Drawing.Point(123, 281)
         Me.txtPDFFolder.Name = "txtPDFFolder"
         Me.txtPDFFolder.Prefix = Nothing
@@ -1133,7 +1133,7 @@ Partial Class dlgSettings
         Me.btnPDFPath.Identifier = Nothing
         Me.btnPDFPath.Image = Nothing
         Me.btnPDFPath.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Enable
-        Me.btnPDFPath.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
+        Me.btnPDFPath.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.btnPDFPath.Location = New System.Drawing.Point(396, 281)
         Me.btnPDFPath.MenuStyle = False
         Me.btnPDFPath.MinimumAutosizeWidth = 20

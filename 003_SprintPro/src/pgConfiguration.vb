@@ -10,8 +10,8 @@ Partial Public Class pgConfiguration
         ' This runs only once, and later Init calls leave the built page in place.
         If First Then
             Select Case Device.Type
-                Case DeviceType.Sprint4,
-                     DeviceType.Sprint4Conc
+                Case DeviceType.SprintEVO,
+                     DeviceType.SprintV
                     ActiveConfigPage = New pgSprintConfiguration
             End Select
 

@@ -140,7 +140,7 @@ Partial Class pgHome
         Me.lblWelcome.Font = New System.Drawing.Font("Segoe UI", 16.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel)
         Me.lblWelcome.Identifier = Nothing
         Me.lblWelcome.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Locked
-        Me.lblWelcome.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Plus
+        Me.lblWelcome.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblWelcome.Location = New System.Drawing.Point(20, 10)
         Me.lblWelcome.Margin = New System.Windows.Forms.Padding(20, 10, 20, 0)
         Me.lblWelcome.Name = "lblWelcome"
@@ -194,7 +194,7 @@ Partial Class pgHome
         Me.lblStart1.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
         Me.lblStart1.Identifier = "StartInfo1"
         Me.lblStart1.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Locked
-        Me.lblStart1.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Plus
+        Me.lblStart1.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblStart1.Location = New System.Drawing.Point(102, 10)
         Me.lblStart1.Margin = New System.Windows.Forms.Padding(10, 10, 20, 0)
         Me.lblStart1.Name = "lblStart1"
@@ -213,7 +213,7 @@ Partial Class pgHome
         Me.lblStart3.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
         Me.lblStart3.Identifier = "StartInfo3"
         Me.lblStart3.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.Locked
-        Me.lblStart3.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Plus
+        Me.lblStart3.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblStart3.Location = New System.Drawing.Point(102, 50)
         Me.lblStart3.Margin = New System.Windows.Forms.Padding(10, 10, 20, 0)
         Me.lblStart3.Name = "lblStart3"

@@ -43,7 +43,7 @@ Partial Class pgSprintConfiguration
         Me.General.Identifier = "General"
         Me.General.IsChanged = False
         Me.General.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
-        Me.General.LicenseType = Renriren.Controls.LicenseManager.LicenseType.NONE
+        Me.General.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.General.Location = New System.Drawing.Point(0, 0)
         Me.General.Margin = New System.Windows.Forms.Padding(100, 10, 10, 10)
         Me.General.Name = "General"
@@ -67,7 +67,7 @@ Partial Class pgSprintConfiguration
         Me.Splash.Identifier = "SplashScreen"
         Me.Splash.IsChanged = False
         Me.Splash.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
-        Me.Splash.LicenseType = Renriren.Controls.LicenseManager.LicenseType.NONE
+        Me.Splash.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.Splash.Location = New System.Drawing.Point(0, 288)
         Me.Splash.Margin = New System.Windows.Forms.Padding(100, 10, 10, 10)
         Me.Splash.Name = "Splash"
@@ -90,7 +90,7 @@ Partial Class pgSprintConfiguration
         Me.Fuels.Identifier = "Fuels"
         Me.Fuels.IsChanged = False
         Me.Fuels.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
-        Me.Fuels.LicenseType = Renriren.Controls.LicenseManager.LicenseType.NONE
+        Me.Fuels.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.Fuels.Location = New System.Drawing.Point(0, 376)
         Me.Fuels.Margin = New System.Windows.Forms.Padding(100, 10, 10, 10)
         Me.Fuels.Name = "Fuels"

@@ -20,8 +20,8 @@ Public Class pgSprintConfiguration
         Fuels.SectionID = 2
 
         'Greyout Fuel config for non-Conc devices
-        Fuels.Visible = ((Device.Type = DeviceType.Sprint4Conc And Not Device.IsVirtual) Or
-                        (AppLicenseManager.Type = LicenseManager.LicenseType.QL4))
+        Fuels.Visible = ((Device.Type = DeviceType.SprintV And Not Device.IsVirtual) Or
+                        (AppLicenseManager.Type = LicenseManager.LicenseType.CalTech))
 
 
         ' RunWorkerAsync throws while busy, so a repeated Init starts no second read.

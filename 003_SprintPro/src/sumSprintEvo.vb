@@ -13,7 +13,7 @@ Public Class sumSprintEvo
 
 
         ' Only SPRINTV01 gets the sprintv picture; every other type gets sprintevo.
-        If Sprint.Type = DeviceType.SPRINTV01 Then
+        If Sprint.Type = DeviceType.SprintV Then
             imgSprint.Image = My.Resources.sprintv
         Else
             imgSprint.Image = My.Resources.sprintevo

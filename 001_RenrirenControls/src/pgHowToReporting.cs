@@ -1,0 +1,15 @@
+using System.Windows.Forms;
+
+namespace Renriren.Controls
+{
+    public partial class pgHowToReporting : WizardPage
+    {
+        /// <summary>
+        /// A text page of the first-run tutorial: the text row fills the page above the prompt row.
+        /// </summary>
+        public pgHowToReporting()
+        {
+            InitializeComponent();
+        }
+    }
+}
