@@ -24,7 +24,7 @@ Public Class Main
         Me.pnlSideBar.btnService.Page = Me.ServicePage
         Me.pnlSideBar.btnReports.Page = Me.ReportsPage
 
-        AppGlobals.Menubar.SetSetupsAvailable(False)
+        Renriren.Controls.AppGlobals.Menubar.SetSetupsAvailable(False)
         Me.Icon = My.Resources.FGA
     End Sub
 
@@ -40,11 +40,11 @@ Public Class Main
 
     Public Overrides ReadOnly Property Type As frmMain.AppType
         Get
-            Return frmMain.AppType.SprintV
+            Return frmMain.AppType.FGA
         End Get
     End Property
 
-    Protected Overrides Sub SetUpPages(ByVal dev As Device.Device)
+    Protected Overrides Sub SetUpPages(ByVal dev As Renriren.Device.Device)
 
         Me.pnlSideBar.btnCalibration.Page = CalibratePages.GetOrCreate(Of Renriren.Controls.pgCalibrate)(dev)
         Me.pnlSideBar.btnConfiguration.Page = ConfigurationPages.GetOrCreate(Of pgConfiguration)(dev)
@@ -52,7 +52,7 @@ Public Class Main
         ' Summary pages are created by hand the first time a device is seen and reused on later
         ' calls.
         If SummaryPages.ContainsKey(dev) = False Then
-            SummaryPages.Add(dev, New pgSummary)
+            SummaryPages.Add(dev, New sumSprintEvo)
         End If
 
         Me.pnlSideBar.btnSummary.Page = SummaryPages(dev)
@@ -65,7 +65,7 @@ Public Class Main
         SummaryPages(dev).SetDevice(dev)
     End Sub
 
-    Protected Overrides Sub SelectDevice(ByVal dev As Device.Device)
+    Protected Overrides Sub SelectDevice(ByVal dev As Renriren.Device.Device)
         Me.Device = dev
         ' DirectCast passes Nothing through but throws if a non-null device is not an FGA.
         ActiveDevice = DirectCast(dev, FGA)
@@ -76,7 +76,7 @@ Public Class Main
 
         ' While the service page is open, changing device keeps that page and starts no time
         ' check.
-        If AppGlobals.ActivePage IsNot ServicePage Then
+        If Renriren.Controls.AppGlobals.ActivePage IsNot ServicePage Then
             If dev Is Nothing Then
                 Me.SetActivePage(Me.HomePage)
             Else

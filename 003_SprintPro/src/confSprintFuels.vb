@@ -34,7 +34,7 @@ Public Class confSprintFuels
     Private Function SprintContainsFuel(ByVal fuel As Renriren.Device.FuelData) As Boolean
         ' The instrument holds ten fuel slots, indexes 0 to 9.
         For index = 0 To 9
-            Dim SprintFuel As Renriren.Device.FuelData = Sprint.SprintConfiguration.FuelData(index)
+            Dim SprintFuel As Renriren.Device.FuelData = Sprint.SprintConfiguration.get_FuelData(index)
             If fuel.ID = SprintFuel.ID Then
                 Return True
             End If
@@ -63,21 +63,21 @@ Public Class confSprintFuels
         ' All ten slots are emptied first. With 3 selections, slots 0 to 2 are filled in panel
         ' order and 3 to 9 stay Nothing.
         For index = 0 To 9
-            Sprint.SprintConfiguration.FuelData(index) = Nothing
+            Sprint.SprintConfiguration.set_FuelData(index, Nothing)
         Next
 
         Dim Index1 As Integer = 0
         'loop through flowpanel checking for checked items and adding to sprint fuels
         For Each Item As FuelItem In flpFuels.Controls
             If Item.Selected Then
-                Sprint.SprintConfiguration.FuelData(Index1) = DirectCast(Item.Tag, FuelData)
+                Sprint.SprintConfiguration.set_FuelData(Index1, DirectCast(Item.Tag, FuelData))
                 Index1 += 1
             End If
         Next
 
     End Sub
 
-    Public Overrides Sub LoadConfig(ByVal dev As Device.Device)
+    Public Overrides Sub LoadConfig(ByVal dev As Renriren.Device.Device)
 
     End Sub
 

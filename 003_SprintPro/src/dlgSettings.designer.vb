@@ -621,7 +621,7 @@ Partial Class dlgSettings
         Me.lstCOMPorts.CheckBoxes = True
         Me.lstCOMPorts.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lstCOMPorts.Location = New System.Drawing.Point(3, 26)
-        Me.lstCOMPorts.Mode = Renriren.Controls.ListViewEx.ListMode.List
+        Me.lstCOMPorts.Mode = Renriren.Controls.ListViewEx.ListMode.ClassicList
         Me.lstCOMPorts.Name = "lstCOMPorts"
         Me.lstCOMPorts.SelectedItem = Nothing
         Me.lstCOMPorts.Size = New System.Drawing.Size(111, 117)

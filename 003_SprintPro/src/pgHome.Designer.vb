@@ -61,7 +61,7 @@ Partial Class pgHome
         'pnlBottom
         '
         Me.pnlBottom.BackColor = System.Drawing.Color.MidnightBlue
-        Me.pnlBottom.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.Element
+        Me.pnlBottom.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.Standard
         Me.pnlBottom.BorderBottom = True
         Me.pnlBottom.BorderLeft = True
         Me.pnlBottom.BorderRight = True
@@ -79,7 +79,7 @@ Partial Class pgHome
         Me.pnlHeader.AutoSize = True
         Me.pnlHeader.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.pnlHeader.BackColor = System.Drawing.Color.FromArgb(CType(CType(150, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.pnlHeader.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.Clear
+        Me.pnlHeader.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.None
         Me.pnlHeader.BorderBottom = False
         Me.pnlHeader.BorderLeft = False
         Me.pnlHeader.BorderRight = False
@@ -228,7 +228,7 @@ Partial Class pgHome
         'pnlTop
         '
         Me.pnlTop.BackColor = System.Drawing.Color.SteelBlue
-        Me.pnlTop.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.Element
+        Me.pnlTop.BackgroundStyle = Renriren.Controls.Panel.PanelBackgroundStyle.Standard
         Me.pnlTop.BorderBottom = False
         Me.pnlTop.BorderLeft = True
         Me.pnlTop.BorderRight = True

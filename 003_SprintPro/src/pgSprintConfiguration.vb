@@ -104,7 +104,7 @@ Public Class pgSprintConfiguration
         If Device.Configuration.WriteToDevice(Sections, bgwWrite) Then
             bgwWrite.ReportProgress(0, "Verifying")
             ' Success needs both the write and the process-state call to return True.
-            If Device.SetProcessState(FeatureType.System, 1) Then e.Result = True
+            If Device.SetProcessState(FeatureType.ForceNVMSave, 1) Then e.Result = True
         End If
     End Sub
 

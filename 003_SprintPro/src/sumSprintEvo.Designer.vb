@@ -110,8 +110,8 @@ Partial Class sumSprintEvo
         Me.lblSensorThree.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorThree.AutoSize = True
         Me.lblSensorThree.Identifier = "Sensor"
-        Me.lblSensorThree.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorThree.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorThree.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThree.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorThree.Location = New System.Drawing.Point(25, 135)
         Me.lblSensorThree.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThree.Name = "lblSensorThree"
@@ -129,8 +129,8 @@ Partial Class sumSprintEvo
         Me.tlpValues.SetColumnSpan(Me.lblType, 2)
         Me.lblType.Font = New System.Drawing.Font("Segoe UI", 16.0!, System.Drawing.FontStyle.Bold)
         Me.lblType.Identifier = Nothing
-        Me.lblType.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblType.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblType.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblType.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblType.Location = New System.Drawing.Point(27, 0)
         Me.lblType.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblType.Name = "lblType"
@@ -146,8 +146,8 @@ Partial Class sumSprintEvo
         Me.lblSerial.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSerial.AutoSize = True
         Me.lblSerial.Identifier = "Serial"
-        Me.lblSerial.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSerial.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSerial.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerial.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSerial.Location = New System.Drawing.Point(27, 30)
         Me.lblSerial.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerial.Name = "lblSerial"
@@ -163,8 +163,8 @@ Partial Class sumSprintEvo
         Me.lblVersion.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblVersion.AutoSize = True
         Me.lblVersion.Identifier = "Version"
-        Me.lblVersion.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblVersion.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblVersion.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersion.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblVersion.Location = New System.Drawing.Point(4, 51)
         Me.lblVersion.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersion.Name = "lblVersion"
@@ -180,8 +180,8 @@ Partial Class sumSprintEvo
         Me.lblCalDue.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblCalDue.AutoSize = True
         Me.lblCalDue.Identifier = "CalibrationDue"
-        Me.lblCalDue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblCalDue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblCalDue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblCalDue.Location = New System.Drawing.Point(8, 72)
         Me.lblCalDue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDue.Name = "lblCalDue"
@@ -197,8 +197,8 @@ Partial Class sumSprintEvo
         Me.lblSensorOne.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorOne.AutoSize = True
         Me.lblSensorOne.Identifier = "Sensor"
-        Me.lblSensorOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorOne.Location = New System.Drawing.Point(35, 93)
         Me.lblSensorOne.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOne.Name = "lblSensorOne"
@@ -214,8 +214,8 @@ Partial Class sumSprintEvo
         Me.lblSensorTwo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorTwo.AutoSize = True
         Me.lblSensorTwo.Identifier = "Sensor"
-        Me.lblSensorTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorTwo.Location = New System.Drawing.Point(35, 114)
         Me.lblSensorTwo.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwo.Name = "lblSensorTwo"
@@ -230,8 +230,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSerialValue.AutoSize = True
         Me.lblSerialValue.Identifier = ""
-        Me.lblSerialValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSerialValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSerialValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerialValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSerialValue.Location = New System.Drawing.Point(140, 30)
         Me.lblSerialValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerialValue.Name = "lblSerialValue"
@@ -246,8 +246,8 @@ Partial Class sumSprintEvo
         '
         Me.lblVersionValue.AutoSize = True
         Me.lblVersionValue.Identifier = ""
-        Me.lblVersionValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblVersionValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblVersionValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersionValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblVersionValue.Location = New System.Drawing.Point(140, 51)
         Me.lblVersionValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersionValue.Name = "lblVersionValue"
@@ -262,8 +262,8 @@ Partial Class sumSprintEvo
         '
         Me.lblCalDueValue.AutoSize = True
         Me.lblCalDueValue.Identifier = ""
-        Me.lblCalDueValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblCalDueValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblCalDueValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDueValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblCalDueValue.Location = New System.Drawing.Point(140, 72)
         Me.lblCalDueValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDueValue.Name = "lblCalDueValue"
@@ -278,8 +278,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorOneValue.AutoSize = True
         Me.lblSensorOneValue.Identifier = ""
-        Me.lblSensorOneValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorOneValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorOneValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOneValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorOneValue.Location = New System.Drawing.Point(140, 93)
         Me.lblSensorOneValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOneValue.Name = "lblSensorOneValue"
@@ -294,8 +294,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorTwoValue.AutoSize = True
         Me.lblSensorTwoValue.Identifier = ""
-        Me.lblSensorTwoValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorTwoValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorTwoValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwoValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorTwoValue.Location = New System.Drawing.Point(140, 114)
         Me.lblSensorTwoValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwoValue.Name = "lblSensorTwoValue"
@@ -310,8 +310,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorThreeValue.AutoSize = True
         Me.lblSensorThreeValue.Identifier = ""
-        Me.lblSensorThreeValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.[Default]
-        Me.lblSensorThreeValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.[Default]
+        Me.lblSensorThreeValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThreeValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.Standard
         Me.lblSensorThreeValue.Location = New System.Drawing.Point(140, 135)
         Me.lblSensorThreeValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThreeValue.Name = "lblSensorThreeValue"

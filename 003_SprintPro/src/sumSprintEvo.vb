@@ -30,10 +30,10 @@ Public Class sumSprintEvo
         Me.lblSensorTwoValue.Text = Me.Sprint.Sensor2Type.ToString
         Me.lblSensorThreeValue.Text = Me.Sprint.Sensor3Type.ToString
         ' Sensor one is always shown; only rows two and three hide when no sensor is fitted.
-        Me.lblSensorTwo.Visible = Not Me.Sprint.Sensor2Type = CRFBasicTypes.SensorType.None
-        Me.lblSensorTwoValue.Visible = Not Me.Sprint.Sensor2Type = CRFBasicTypes.SensorType.None
-        Me.lblSensorThree.Visible = Not Me.Sprint.Sensor3Type = CRFBasicTypes.SensorType.None
-        Me.lblSensorThreeValue.Visible = Not Me.Sprint.Sensor3Type = CRFBasicTypes.SensorType.None
+        Me.lblSensorTwo.Visible = Not Me.Sprint.Sensor2Type = SprintEnums.SprintSensorType.None
+        Me.lblSensorTwoValue.Visible = Not Me.Sprint.Sensor2Type = SprintEnums.SprintSensorType.None
+        Me.lblSensorThree.Visible = Not Me.Sprint.Sensor3Type = SprintEnums.SprintSensorType.None
+        Me.lblSensorThreeValue.Visible = Not Me.Sprint.Sensor3Type = SprintEnums.SprintSensorType.None
     End Sub
 
 
