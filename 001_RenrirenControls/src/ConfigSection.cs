@@ -464,7 +464,22 @@ namespace Renriren.Controls
         {
         }
         [DllImport("user32", EntryPoint = "SendMessageA", CharSet = CharSet.Ansi, SetLastError = true, ExactSpelling = true)]
-        private static extern int SendMessage(int hWnd, int wMsg, int wParam, int lParam);
+        private static extern int SendMessageA(int hWnd, int wMsg, int wParam, int lParam);
+
+        /// <summary>
+        /// user32 is not there under Mono: there the window just keeps repainting.
+        /// </summary>
+        private static int SendMessage(int hWnd, int wMsg, int wParam, int lParam)
+        {
+            try
+            {
+                return SendMessageA(hWnd, wMsg, wParam, lParam);
+            }
+            catch (EntryPointNotFoundException)
+            {
+                return 0;
+            }
+        }
 
         private bool ResizeFlag;
         private const int WM_SETREDRAW = 11;

@@ -82,7 +82,14 @@ namespace Renriren.Controls
 
         public void OnResize(IntPtr handle)
         {
-            RedrawWindow(handle, IntPtr.Zero, IntPtr.Zero, RedrawWindowFlags.Invalidate | RedrawWindowFlags.UpdateNow | RedrawWindowFlags.Frame);
+            // user32 is not there under Mono, which redraws the frame itself.
+            try
+            {
+                RedrawWindow(handle, IntPtr.Zero, IntPtr.Zero, RedrawWindowFlags.Invalidate | RedrawWindowFlags.UpdateNow | RedrawWindowFlags.Frame);
+            }
+            catch (EntryPointNotFoundException)
+            {
+            }
         }
 
         public bool PreHandleMessage(ref Message m)
@@ -106,7 +113,16 @@ namespace Renriren.Controls
 
         public void WndProc(ref Message m, bool bChanged, Control ctrl, bool bError = false)
         {
-            IntPtr hDC = GetWindowDC(m.HWnd);
+            IntPtr hDC;
+            // user32 is not there under Mono: the border is then left as drawn.
+            try
+            {
+                hDC = GetWindowDC(m.HWnd);
+            }
+            catch (EntryPointNotFoundException)
+            {
+                return;
+            }
             using (Graphics g = Graphics.FromHdc(hDC))
             {
                 // Change the border if there's an error

@@ -50,16 +50,17 @@ namespace Renriren.Controls
             this.DoubleBuffered = true;
             this.BorderStyle = BorderStyle.FixedSingle;
 
-            // These fields are private to the framework's NumericUpDown and are found by
-            // reflection. The constructor throws if either is missing.
-            _textbox = GetPrivateField<System.Windows.Forms.TextBox>(this, "upDownEdit");
+            // These fields are private to the framework's UpDownBase and are found by
+            // reflection (Mono names them txtView and spnSpinner). The constructor throws if
+            // either is missing.
+            _textbox = GetPrivateField<System.Windows.Forms.TextBox>(this, "upDownEdit") ?? GetPrivateField<System.Windows.Forms.TextBox>(this, "txtView");
             if (_textbox == null)
             {
                 throw new ArgumentNullException(
                     GetType().FullName + ": Can't find internal TextBox field.");
             }
 
-            _upDownButtons = GetPrivateField<System.Windows.Forms.Control>(this, "upDownButtons");
+            _upDownButtons = GetPrivateField<System.Windows.Forms.Control>(this, "upDownButtons") ?? GetPrivateField<System.Windows.Forms.Control>(this, "spnSpinner");
             if (_upDownButtons == null)
             {
                 throw new ArgumentNullException(
@@ -163,7 +164,7 @@ namespace Renriren.Controls
 
         protected internal static T GetPrivateField<T>(NumericUpDown ctrl, string fieldName) where T : Control
         {
-            FieldInfo fieldInfo = typeof(NumericUpDown).GetField(
+            FieldInfo fieldInfo = typeof(UpDownBase).GetField(
                 fieldName,
                                 BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.FlattenHierarchy);
 

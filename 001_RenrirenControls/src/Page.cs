@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Runtime.InteropServices;
@@ -77,7 +78,22 @@ namespace Renriren.Controls
         }
 
         [DllImport("user32", EntryPoint = "SendMessageA", CharSet = CharSet.Ansi, SetLastError = true, ExactSpelling = true)]
-        private static extern int SendMessage(int hWnd, int wMsg, int wParam, int lParam);
+        private static extern int SendMessageA(int hWnd, int wMsg, int wParam, int lParam);
+
+        /// <summary>
+        /// user32 is not there under Mono: there the window just keeps repainting.
+        /// </summary>
+        private static int SendMessage(int hWnd, int wMsg, int wParam, int lParam)
+        {
+            try
+            {
+                return SendMessageA(hWnd, wMsg, wParam, lParam);
+            }
+            catch (EntryPointNotFoundException)
+            {
+                return 0;
+            }
+        }
 
         private const int WM_SETREDRAW = 11;
         private List<Control> SuspendedControls = new List<Control>();
