@@ -1,4 +1,5 @@
 using System;
+using System.Text.RegularExpressions;
 using System.Collections.Generic;
 using System.Linq;
 using System.ComponentModel;
@@ -261,7 +262,7 @@ namespace Renriren.Device
 
                 if (COMPortsAlreadyScanned.Contains(port))
                 {
-                    Worker.ReportProgress(int.Parse(port.Replace("COM", "")), "Already Scanned");
+                    Worker.ReportProgress(int.Parse(Regex.Match(port, @"\d+$").Value), "Already Scanned");
                     Thread.Sleep(100);
                     continue;
                 }
@@ -269,7 +270,7 @@ namespace Renriren.Device
                 if (Worker.CancellationPending)
                     return;
 
-                int pIdx = int.Parse(port.Replace("COM", ""));
+                int pIdx = int.Parse(Regex.Match(port, @"\d+$").Value);
 
                 try
                 {
@@ -570,7 +571,7 @@ namespace Renriren.Device
         protected virtual void ScanPort(string port, int addr, int rate = 9600)
         {
             Device dev = Factory.GetDevice(port, addr, rate);
-            int pIdx = int.Parse(port.Replace("COM", ""));
+            int pIdx = int.Parse(Regex.Match(port, @"\d+$").Value);
             object l_device = "No Data";
             int i = 0;
 
@@ -718,7 +719,7 @@ namespace Renriren.Device
             dev.COMPort = port;
             dev.BaudRate = rate;
 
-            int pIdx = int.Parse(port.Replace("COM", ""));
+            int pIdx = int.Parse(Regex.Match(port, @"\d+$").Value);
             object l_device = "No Data";
 
             try
