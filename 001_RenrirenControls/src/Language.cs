@@ -25,7 +25,7 @@ namespace Renriren.Controls
         {
             get
             {
-                return Path.Combine(Application.StartupPath, "Languages");
+                return Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "Languages");
             }
         }
 

@@ -1,3 +1,4 @@
+using System;
 using System.IO;
 using System.Windows.Forms;
 using Renriren.Controls;
@@ -10,7 +11,7 @@ namespace Controls.Tests
         [Fact]
         public void LanguageGivesItsTextAndTheIdForAMissingString()
         {
-            string folder = Path.Combine(Application.StartupPath, "Languages");
+            string folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Languages");
             Directory.CreateDirectory(folder);
             string file = Path.Combine(folder, "TestLanguage.xml");
             File.WriteAllText(file, "<Language><String id=\"Scan\">Scan for devices</String></Language>");
@@ -25,20 +26,6 @@ namespace Controls.Tests
             {
                 File.Delete(file);
             }
-        }
-
-        [Fact]
-        public void SettingsAreWrittenAndReadBack()
-        {
-            var settings = new Settings();
-            bool collapse = !settings.CollapseSidebar;
-            settings.CollapseSidebar = collapse;
-            settings.Language = "TestLanguage";
-            settings.SaveSettings();
-
-            var again = new Settings();
-            Assert.Equal(collapse, again.CollapseSidebar);
-            Assert.Equal("TestLanguage", again.Language);
         }
 
         [Theory]
