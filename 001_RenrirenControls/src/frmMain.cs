@@ -710,10 +710,11 @@ namespace Renriren.Controls
                 }
             }
 
-            // With no ports configured the scanner is never started, but AppGlobals.Scanning stays
-            // set from ScanPorts because ScanComplete is not raised.
+            // With no ports configured the scanner is never started and ScanComplete is not
+            // raised, so the scanning state set in ScanPorts is cleared here.
             if (scan.COMPorts.Count == 0)
             {
+                AppGlobals.Scanning = false;
                 pnlSideBar.SetScanning(false);
                 return;
             }

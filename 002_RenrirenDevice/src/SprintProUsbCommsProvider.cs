@@ -173,7 +173,8 @@ namespace Renriren.Device
                         }
                     }
                 }
-                catch (ManagementException e)
+                // WMI is not implemented under Mono: no USB port is then found.
+                catch (Exception e) when (e is ManagementException || e is NotImplementedException)
                 {
                     Console.WriteLine("WMI data error: " + e.Message);
                 }
