@@ -494,7 +494,15 @@ namespace Renriren.Controls
                 pcs.StartInfo.FileName = file;
                 pcs.StartInfo.UseShellExecute = true;
                 pcs.StartInfo.RedirectStandardOutput = false;
-                pcs.Start();
+                // Under Mono with no mail or web handler installed the shell finds nothing to
+                // run; the program then goes on without it.
+                try
+                {
+                    pcs.Start();
+                }
+                catch (Win32Exception)
+                {
+                }
             }
         }
 

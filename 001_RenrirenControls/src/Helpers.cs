@@ -449,7 +449,7 @@ namespace Renriren.Controls
 
             this.DatabaseLocation = Convert.ToString(GetSetting("Settings", "DatabaseLocation", ""));
 
-            this.DeviceDatabaseFolder = Convert.ToString(GetSetting("Settings", "DeviceDatabaseFolder", Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + @"\Renriren\Databases"));
+            this.DeviceDatabaseFolder = Convert.ToString(GetSetting("Settings", "DeviceDatabaseFolder", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Databases")));
 
             this.LicenseKey = Convert.ToString(GetSetting("Licensing", "Key", ""));
 

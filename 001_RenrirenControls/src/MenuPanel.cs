@@ -135,8 +135,9 @@ namespace Renriren.Controls
             mnuDemo.Visible = false;
 
             // Horizontal whatever the docking, and docked left so the panel sizes to the menus.
-            mnuMain.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow;
+            // Setting Dock resets LayoutStyle (Left gives a vertical stack), so the style goes after.
             mnuMain.Dock = DockStyle.Left;
+            mnuMain.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow;
             mnuMain.AutoSize = true;
             mnuMain.BackColor = Color.Transparent;
             mnuMain.GripStyle = ToolStripGripStyle.Hidden;

@@ -224,6 +224,12 @@ public class ReportHandler
     this.rptViewer.SetDisplayMode(DisplayMode.PrintLayout);
     // Paper size and margins are in hundredths of an inch. The report body is 738 wide.
     PageSettings defaultPageSettings = new PrintDocument().DefaultPageSettings;
+    // With no printer installed (Mono) every page setting throws, so the viewer keeps its own.
+    if (!defaultPageSettings.PrinterSettings.IsValid)
+    {
+      this.rptViewer.RefreshReport();
+      return;
+    }
     int paperWidth = defaultPageSettings.PaperSize.Width;
     int reportWidth = 738;
     // On A4 (827 wide), (827 - 738) / 2 = 44.5, and Convert.ToInt32 rounds half to even, giving

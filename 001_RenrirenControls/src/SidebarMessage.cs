@@ -248,7 +248,7 @@ namespace Renriren.Controls
                 return;
 
             // No attempt can be made to process these messages here.
-            if (Type == NotificationType.BumpDue || Type == NotificationType.CalNag || Type == NotificationType.CalDue || Type == NotificationType.LicenseExpiry || Type == NotificationType.LicenseInvalid || Type == NotificationType.BatteryLow || Type == NotificationType.Pump ||
+            if (Type == NotificationType.BumpDue || Type == NotificationType.CalibrationRequired || Type == NotificationType.CalibrationOverdue || Type == NotificationType.LicenseExpiry || Type == NotificationType.LicenseInvalid || Type == NotificationType.BatteryLow || Type == NotificationType.Pump ||
                 Type == NotificationType.FirmwareUpdate)
             {
                 // A false result keeps these messages and makes RunWorkerCompleted open the
@@ -297,7 +297,7 @@ namespace Renriren.Controls
                 if (GoToBumpPage is object)
                     GoToBumpPage(this, null);
             }
-            else if (Type == NotificationType.CalNag || Type == NotificationType.CalDue)
+            else if (Type == NotificationType.CalibrationRequired || Type == NotificationType.CalibrationOverdue)
             {
                 if (GoToCalibrationPage is object)
                     GoToCalibrationPage(this, null);

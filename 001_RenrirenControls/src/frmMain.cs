@@ -667,7 +667,21 @@ namespace Renriren.Controls
 
             // The device has to be set before Init so the page builds for the current device.
             pg.SetDevice(AppGlobalsModule.ActiveDevice);
-            pg.Init();
+            try
+            {
+                pg.Init();
+            }
+            catch (UnauthorizedAccessException ex)
+            {
+                // A page the licence does not allow (pgServicing) refuses in Init: it is not
+                // opened, and the page shown before comes back.
+                AppGlobalsModule.OutMsg(ex.Message);
+                Page previous = AppGlobals.ActivePage;
+                AppGlobals.ActivePage = null;
+                if (previous != null)
+                    SetActivePage(previous);
+                return;
+            }
             pg.Dock = DockStyle.Fill;
             pnlPage.Controls.Add(pg);
             AppGlobals.ActivePage = pg;
@@ -911,9 +925,8 @@ namespace Renriren.Controls
 
                 case MenuPanel.MenuButtonType.Help_FirstRun:
                     {
-                        // FirstRun is never set in this class, so this expects another part of the
-                        // program to have created it.
-                        if (FirstRun.IsDisposed)
+                        // Made on first use, and again once a closed one has been disposed.
+                        if (FirstRun == null || FirstRun.IsDisposed)
                             FirstRun = new dlgFirstRun();
 
                         FirstRun.Show();

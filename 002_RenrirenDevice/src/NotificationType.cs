@@ -34,6 +34,8 @@ namespace Renriren.Device
     Rental_Expired, // (022) The rental period of the instrument has ended
     Registration,   // (023) The software licence needs registering
     SIL3,           // (024) SIL3 notice
-    MAX_VALUE,      // (025) 
+    CalibrationRequired, // (025) Calibration is required (handled on the calibration page)
+    CalibrationOverdue,  // (026) Calibration is overdue (handled on the calibration page)
+    MAX_VALUE,      // (027) 
   };
 }

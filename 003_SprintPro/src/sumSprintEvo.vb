@@ -25,7 +25,7 @@ Public Class sumSprintEvo
         Me.lblType.Text = Me.Sprint.Identifier
         Me.lblSerialValue.Text = Me.Sprint.Serial
         Me.lblVersionValue.Text = Me.Sprint.Version
-        Me.lblCalDueValue.Text = AppGlobals.CalcDate(CInt(Sprint.CalibrationDue)).ToString("dd/MMM/yyyy")
+        Me.lblCalDueValue.Text = AppGlobals.CalcDate(Sprint.CalibrationDue).ToString("dd/MMM/yyyy")
         Me.lblSensorOneValue.Text = Me.Sprint.Sensor1Type.ToString
         Me.lblSensorTwoValue.Text = Me.Sprint.Sensor2Type.ToString
         Me.lblSensorThreeValue.Text = Me.Sprint.Sensor3Type.ToString

@@ -1,9 +1,10 @@
 // Stand-in for the flue-gas analyser on its serial port: a Modbus RTU slave (address 1) that
 // answers function 0x03 (read holding registers) and 0x10 (write multiple registers) from the
 // register bank a seed file fills. It runs on the instrument end of a socat pty pair; the
-// program opens the other end as its serial port.
+// program opens the other end as its serial port. Seed files load in order, later values over
+// earlier ones (seed-evo.txt after seed.txt gives a SprintEVO).
 //
-//   mono Instrument.exe <device-path> <seed-file>
+//   mono Instrument.exe <device-path> <seed-file>...
 using System;
 using System.Collections.Concurrent;
 using System.Collections.Generic;
@@ -21,14 +22,15 @@ namespace Instrument
 
         public static int Main(string[] args)
         {
-            if (args.Length != 2)
+            if (args.Length < 2)
             {
-                Console.Error.WriteLine("usage: mono Instrument.exe <device-path> <seed-file>");
+                Console.Error.WriteLine("usage: mono Instrument.exe <device-path> <seed-file>...");
                 return 2;
             }
 
             RegisterBank bank = new RegisterBank();
-            bank.LoadSeed(args[1]);
+            for (int i = 1; i < args.Length; i++)
+                bank.LoadSeed(args[i]);
 
             using (FileStream input = new FileStream(args[0], FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1))
             using (FileStream output = new FileStream(args[0], FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1))

@@ -1,0 +1,272 @@
+Imports System.Data.Common
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports System.Threading
+Imports Renriren.Device
+Imports Xunit
+
+''' <summary>
+''' The instrument stand-in on its own pty pair (socat), seeded from stubs/Instrument/seed.txt
+''' with its two stored reports, and the program running with a SprintV on that port as its
+''' active device. The Reports page's Read has copied the two reports into the user database.
+''' </summary>
+Public Class ReportsFixture
+    Implements IDisposable
+
+    Public Const Port As String = "/dev/ttyUSB96"
+    Public ReadOnly Host As ProgramHost
+    Private ReadOnly Socat As Process
+    Private ReadOnly Instrument As Process
+
+    Public Sub New()
+        Dim root As String = Path.GetDirectoryName(GetType(ReportsFixture).Assembly.Location)
+        While Not Directory.Exists(Path.Combine(root, "stubs"))
+            root = Path.GetDirectoryName(root)
+        End While
+        Dim link As String = Path.Combine(Path.GetTempPath(), "records-instrument")
+        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & link & ",mode=666") With {.UseShellExecute = False})
+        WaitFor(Function() File.Exists(Port) AndAlso File.Exists(link))
+        Instrument = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/Instrument/bin/Debug/net48/Instrument.exe") & """ " & link & " """ & Path.Combine(root, "stubs/Instrument/seed.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Instrument.StandardOutput.ReadLine()
+
+        Host = New ProgramHost()
+        Assert.Equal("pgReports", Host.Evaluate(AddressOf ReportsTests.ReadFromInstrument))
+        WaitFor(Function() CBool(Host.Evaluate(AddressOf ReportsTests.ReadDone)))
+    End Sub
+
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
+        Dim giveUp As DateTime = DateTime.Now.AddSeconds(60)
+        While Not condition()
+            If DateTime.Now > giveUp Then Throw New TimeoutException()
+            Thread.Sleep(200)
+        End While
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.Dispose()
+        Instrument.Kill()
+        Socat.Kill()
+        Instrument.WaitForExit()
+        Socat.WaitForExit()
+    End Sub
+
+End Class
+
+Public Class ReportsTests
+    Implements IClassFixture(Of ReportsFixture)
+
+    Private ReadOnly Host As ProgramHost
+
+    Public Sub New(ByVal fixture As ReportsFixture)
+        Host = fixture.Host
+    End Sub
+
+    ' ---- Run inside the program's domain -------------------------------------------------------
+
+    Private Shared ReadOnly Property Db As UserDatabaseComms
+        Get
+            Return Renriren.Controls.AppGlobals.ActiveDatabaseTool
+        End Get
+    End Property
+
+    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
+        Dim t As Type = obj.GetType()
+        While t IsNot Nothing
+            Dim f = t.GetField(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            If f IsNot Nothing Then Return f.GetValue(obj)
+            t = t.BaseType
+        End While
+        Throw New MissingFieldException(name)
+    End Function
+
+    Private Shared ReadOnly Property ReportsPage As Renriren.Controls.pgReports
+        Get
+            Return DirectCast(Renriren.Controls.AppGlobals.Sidebar.btnReports.Page, Renriren.Controls.pgReports)
+        End Get
+    End Property
+
+    Private Shared Function Listed(ByVal list As Object) As List(Of Renriren.Controls.ListViewExItem)
+        Return DirectCast(list, Renriren.Controls.ListViewEx).Items
+    End Function
+
+    ''' <summary>
+    ''' The stored reports the Reports page lists, once each (a report can be listed once per
+    ''' device it names).
+    ''' </summary>
+    Private Shared Function ListedReports() As List(Of UserDatabaseComms.ReportInfo)
+        Return Listed(Member(ReportsPage, "lvwReports")).Select(Function(i) DirectCast(i.Tag, UserDatabaseComms.ReportInfo)).Distinct().ToList()
+    End Function
+
+    Private Shared Function SeedReport(ByVal type As Renriren.Controls.ReportHandler.ReportType) As UserDatabaseComms.ReportInfo
+        Return Db.GetReportInfos().Cast(Of UserDatabaseComms.ReportInfo)().Last(Function(r) r.Serial = "SV2-0042107" AndAlso r.Report = type)
+    End Function
+
+    ''' <summary>
+    ''' The gas database gives the fuel name a flue report stores; it holds the seed's fuel ID 1.
+    ''' </summary>
+    Private Shared Sub MakeGasDatabase()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "records-gas")
+        Directory.CreateDirectory(folder)
+        Dim file As String = Path.Combine(folder, "SprintV V1.0.mdb")
+        IO.File.WriteAllBytes(file, New Byte() {})
+        Dim sql As New List(Of String) From {"CREATE TABLE Fuels", "ALTER TABLE Fuels ADD [ID] Long", "ALTER TABLE Fuels ADD [Name] Text(50)"}
+        For i As Integer = 0 To 7
+            sql.Add("ALTER TABLE Fuels ADD [Constant" & i & "] Single")
+        Next
+        sql.Add("ALTER TABLE Fuels ADD [Category] Integer")
+        sql.Add("ALTER TABLE Fuels ADD [RegionCode] Long")
+        sql.Add("INSERT INTO Fuels VALUES (1, 'Natural Gas', 11.7, 0.35, 0.39, 9.0, 20.9, 38.7, 34.9, 0, 0, 1)")
+        Using conn As DbConnection = Renriren.Device.AppGlobals.DefaultDBFactory.GetConnection(file)
+            conn.Open()
+            For Each s In sql
+                Using cmd = conn.CreateCommand()
+                    cmd.CommandText = s
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        GasDatabaseComms.FolderPath = folder
+    End Sub
+
+    ''' <summary>
+    ''' As a user does once the analyser is found: it becomes the active device, the Reports page
+    ''' opens from the sidebar and Read is clicked.
+    ''' </summary>
+    Public Shared Function ReadFromInstrument() As Object
+        MakeGasDatabase()
+        Renriren.Controls.AppGlobalsModule.ActiveDevice = New DeviceFactory().GetDevice(Of SprintV)(ReportsFixture.Port, 1, 9600)
+        Renriren.Controls.AppGlobals.MainForm.SetActivePage(ReportsPage)
+        Dim read = GetType(Renriren.Controls.pgReports).GetMethod("btnRead_Click", BindingFlags.Instance Or BindingFlags.NonPublic)
+        read.Invoke(ReportsPage, New Object() {Nothing, EventArgs.Empty})
+        Return ReportsPage.GetType().Name
+    End Function
+
+    Public Shared Function ReadDone() As Object
+        Return DirectCast(Member(ReportsPage, "btnRead"), Control).Enabled
+    End Function
+
+    Public Shared Function ReadResult() As Object
+        Dim flue = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_FLUE)
+        Dim data As New List(Of DatabaseComms.ReadWriteObject) From {New DatabaseComms.ReadWriteObject("Data0"), New DatabaseComms.ReadWriteObject("Data1"), New DatabaseComms.ReadWriteObject("Data8")}
+        Db.GetValuesFromTable("ReportFGA_Data", data, flue.Key.ToString(), "ReportKey")
+        Dim listed = ListedReports()
+        Return String.Join("|", flue.Serial2, flue.Firmware2, flue.Created.ToString("yyyy-MM-dd HH:mm:ss"),
+                           String.Join(",", data.Select(Function(d) Convert.ToInt32(d.Value))),
+                           listed.Any(Function(r) r.Key = flue.Key), listed.Any(Function(r) r.Key = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_PRESSURE).Key))
+    End Function
+
+    Public Shared Function ReadAgainAddsNone() As Object
+        Dim before As Integer = Db.GetReportInfos().Count
+        Dim dev = DirectCast(Renriren.Controls.AppGlobalsModule.ActiveDevice, Sprint)
+        Return dev.Logging.ReadFromDevice() AndAlso Db.GetReportInfos().Count = before
+    End Function
+
+    Public Shared Function SaveCustomer() As Object
+        Dim flue = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_FLUE)
+        Renriren.Controls.dlgFGACustomer.Updated = False
+        Using dlg As New Renriren.Controls.dlgFGACustomer(flue.Key, "", "", "", "", "")
+            DirectCast(Member(dlg, "txtName"), Control).Text = "A O'Brien"
+            DirectCast(Member(dlg, "txtAddress"), Control).Text = "1 High St" & Environment.NewLine & "Leeds"
+            DirectCast(Member(dlg, "txtPhone"), Control).Text = "0113 496 0000"
+            DirectCast(Member(dlg, "txtLocation"), Control).Text = "Kitchen"
+            DirectCast(Member(dlg, "txtReference"), Control).Text = "JOB-101"
+            GetType(Renriren.Controls.dlgFGACustomer).GetMethod("btnSave_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, New Object() {Nothing, EventArgs.Empty})
+        End Using
+        Dim rd As New List(Of DatabaseComms.ReadWriteObject) From {
+            New DatabaseComms.ReadWriteObject("CustomerName"), New DatabaseComms.ReadWriteObject("CustomerAddress"),
+            New DatabaseComms.ReadWriteObject("CustomerPhone"), New DatabaseComms.ReadWriteObject("Location"), New DatabaseComms.ReadWriteObject("Reference")}
+        Db.GetValuesFromTable("ReportFGA_Data", rd, flue.Key.ToString(), "ReportKey")
+        Return Renriren.Controls.dlgFGACustomer.Updated.ToString() & "|" & String.Join("|", rd.Select(Function(r) Convert.ToString(r.Value)))
+    End Function
+
+    ''' <summary>
+    ''' Gives the keys listed after choosing the report type filter (by its name) and a serial.
+    ''' </summary>
+    Public Shared Function FilterReports() As Object
+        Dim page = ReportsPage
+        Dim cmbReport = DirectCast(Member(page, "cmbReport"), Renriren.Controls.ComboBox)
+        Dim txtSerial = DirectCast(Member(page, "txtSerial"), Control)
+        Dim result As New List(Of String)
+        For i As Integer = 0 To cmbReport.Items.Count - 1
+            If cmbReport.Items(i).ToString() = "Pressure" Then cmbReport.SelectedIndex = i
+        Next
+        result.Add(String.Join(",", ListedReports().Select(Function(r) CType(r.Report, Renriren.Controls.ReportHandler.ReportType).ToString()).Distinct()))
+        txtSerial.Text = "no such serial"
+        result.Add(ListedReports().Count.ToString())
+        txtSerial.Text = "sv2-004"
+        result.Add(String.Join(",", ListedReports().Select(Function(r) r.Serial).Distinct()))
+        page.Init()
+        Return String.Join("|", result)
+    End Function
+
+    Public Shared Function ExportSelected() As Object
+        Dim page = ReportsPage
+        page.Init()
+        Dim lvw = DirectCast(Member(page, "lvwReports"), Renriren.Controls.ListViewEx)
+        Dim pressure = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_PRESSURE)
+        lvw.SelectedItem = lvw.Items.First(Function(i) DirectCast(i.Tag, UserDatabaseComms.ReportInfo).Key = pressure.Key)
+        Dim viewer = DirectCast(Member(page, "rptViewer"), Microsoft.Reporting.WinForms.ReportViewer)
+        Return Encoding.ASCII.GetString(viewer.LocalReport.Render("PDF"))
+    End Function
+
+    ''' <summary>
+    ''' Stores an events log and a data log for the same analyser, opens Event Logging, and gives
+    ''' the serials listed with no filter and then with the log type filter on its data entry.
+    ''' </summary>
+    Public Shared Function ListLogs() As Object
+        For Each logType In {UserDatabaseComms.LogType.EVENTS, UserDatabaseComms.LogType.DATA}
+            Dim id As String = "0"
+            Db.WriteValuesToTable("Logs", New List(Of DatabaseComms.ReadWriteObject) From {
+                New DatabaseComms.ReadWriteObject("[Type]", CInt(logType), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+                New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+                New DatabaseComms.ReadWriteObject("DeviceSerial", "LOG-" & logType.ToString(), DatabaseComms.ReadWriteObject.FieldType.StringType),
+                New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+        Next
+        Dim logging = Renriren.Controls.AppGlobals.Sidebar.btnEventLogging.Page
+        Renriren.Controls.AppGlobals.MainForm.SetActivePage(logging)
+        Dim database = DirectCast(Member(logging, "DatabasePage"), Renriren.Controls.pgLogDatabase)
+        Dim serials = Function() String.Join(",", DirectCast(Member(database, "lvwReports"), Renriren.Controls.ListViewEx).Items.Select(Function(i) i.SubItems(2).Text).Where(Function(s) s.StartsWith("LOG-")).Distinct())
+        Dim all As String = serials()
+        DirectCast(Member(database, "cmbType"), Renriren.Controls.ComboBox).SelectedIndex = 2
+        Return all & "|" & serials()
+    End Function
+
+    ' ---- Tests ---------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub ReadingFromTheInstrumentStoresItsTwoReportsAndListsThem()
+        ' The flue report names its fuel from the gas database and keeps its number; its data
+        ' words are stored as read (word 0 the fuel ID, word 1 O2, word 8 the CO/CO2 ratio).
+        Assert.Equal("Natural Gas|1|2026-12-10 10:15:00|1,420,38|True|True", Host.Evaluate(AddressOf ReadResult))
+    End Sub
+
+    <Fact>
+    Public Sub ReadingTheSameReportsAgainStoresNoCopies()
+        Assert.Equal(True, Host.Evaluate(AddressOf ReadAgainAddsNone))
+    End Sub
+
+    <Fact>
+    Public Sub TheCustomerDetailsAreSavedWithTheReport()
+        Assert.Equal("True|A O'Brien|1 High St\nLeeds|0113 496 0000|Kitchen|JOB-101", Host.Evaluate(AddressOf SaveCustomer))
+    End Sub
+
+    <Fact>
+    Public Sub TheReportListFollowsTheTypeAndSerialFilters()
+        Assert.Equal("FGA_PRESSURE|0|SV2-0042107", Host.Evaluate(AddressOf FilterReports))
+    End Sub
+
+    <Fact>
+    Public Sub ThePdfOfTheSelectedReportCarriesItsDetails()
+        Dim pdf = CStr(Host.Evaluate(AddressOf ExportSelected))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("DeviceSerial: SV2-0042107", pdf)
+        Assert.Contains("ReportType: FGA_PRESSURE", pdf)
+    End Sub
+
+    <Fact>
+    Public Sub StoredLogsAreListedAndFilteredByType()
+        Assert.Equal("LOG-EVENTS,LOG-DATA|LOG-DATA", Host.Evaluate(AddressOf ListLogs))
+    End Sub
+
+End Class
