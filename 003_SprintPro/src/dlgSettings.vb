@@ -119,7 +119,9 @@ Public Class dlgSettings
         cmbLanguage.Items.Clear()
         ' Load later clears cmbLanguage and refills it from Language.GetLanguages, so this folder
         ' list is replaced on first load.
-        Dim folder As String = Application.StartupPath & "\Languages"
+        ' The program's own folder, where Language reads the files too (the application base,
+        ' which is the start-up folder unless the program runs in a domain of its own).
+        Dim folder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Languages")
         Dim langdir As New IO.DirectoryInfo(folder)
 
         ' GetFiles throws if the Languages folder does not exist.

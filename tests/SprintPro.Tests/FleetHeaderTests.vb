@@ -7,7 +7,7 @@ Imports Xunit
 
 Public Class FleetHeaderTests
 
-    Private Const Port As String = "/dev/ttyUSB96"
+    Private Const Port As String = "/dev/ttyUSB92"
 
     ''' <summary>
     ''' The instrument stand-in on its own socat pty pair, the program end linked as Port; the
@@ -78,7 +78,13 @@ Public Class FleetHeaderTests
         Return True
     End Function
 
+    ''' <summary>
+    ''' Also closes any dialog a failed step left open, so the program can close.
+    ''' </summary>
     Private Shared Function RestoreScanSettings() As Object
+        For Each dialog In Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+            dialog.DialogResult = DialogResult.Cancel
+        Next
         Renriren.Controls.AppGlobals.AppSettings.ScanAllPorts = SavedScanAllPorts
         Renriren.Controls.AppGlobals.AppSettings.COMPorts.Clear()
         Renriren.Controls.AppGlobals.AppSettings.COMPorts.AddRange(SavedCOMPorts)
@@ -100,7 +106,7 @@ Public Class FleetHeaderTests
     ''' The name of the modal window on top, if any.
     ''' </summary>
     Private Shared Function TopDialog() As Object
-        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)?.GetType().Name
+        Return Application.OpenForms.Cast(Of System.Windows.Forms.Form)().LastOrDefault(Function(f) f.Modal)?.GetType().Name
     End Function
 
     Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
@@ -149,11 +155,6 @@ Public Class FleetHeaderTests
         Return Application.OpenForms.OfType(Of dlgFGAFleet)().First().Enabled
     End Function
 
-    Private Shared Function CloseFleetDialog() As Object
-        Application.OpenForms.OfType(Of dlgFGAFleet)().First().DialogResult = DialogResult.Cancel
-        Return True
-    End Function
-
     ''' <summary>
     ''' The stand-in's two header lines, registers 350..373, read afresh.
     ''' </summary>
@@ -194,8 +195,6 @@ Public Class FleetHeaderTests
                 Assert.Equal("Success", program.Evaluate(AddressOf AcknowledgeMessage))
                 Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf FleetDialogEnabled)), 10))
                 Assert.Equal(New String() {"ACME", "Tel 01632 960777"}, program.Evaluate(AddressOf InstrumentHeaders))
-
-                program.Evaluate(AddressOf CloseFleetDialog)
             Finally
                 program.Evaluate(AddressOf RestoreScanSettings)
             End Try

@@ -1,6 +1,8 @@
 Imports System.IO
 Imports System.Threading
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs SprintPro.exe from its own start (My.Application, OnCreateMainForm) in an application
 ''' domain of its own, where it is the entry assembly as when a user starts it, and runs code

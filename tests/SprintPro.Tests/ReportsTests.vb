@@ -14,24 +14,26 @@ Imports Xunit
 Public Class ReportsFixture
     Implements IDisposable
 
-    Public Const Port As String = "/dev/ttyUSB96"
+    Public Const Port As String = "/dev/ttyUSB91"
     Public ReadOnly Host As ProgramHost
     Private ReadOnly Socat As Process
     Private ReadOnly Instrument As Process
+    Private ReadOnly Link As String = Path.Combine(Path.GetTempPath(), "instrument-" & Guid.NewGuid().ToString())
 
     Public Sub New()
         Dim root As String = Path.GetDirectoryName(GetType(ReportsFixture).Assembly.Location)
         While Not Directory.Exists(Path.Combine(root, "stubs"))
             root = Path.GetDirectoryName(root)
         End While
-        Dim link As String = Path.Combine(Path.GetTempPath(), "records-instrument")
-        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & link & ",mode=666") With {.UseShellExecute = False})
-        WaitFor(Function() File.Exists(Port) AndAlso File.Exists(link))
-        Instrument = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/Instrument/bin/Debug/net48/Instrument.exe") & """ " & link & " """ & Path.Combine(root, "stubs/Instrument/seed.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        ' A link left by an earlier run would be taken for the new one.
+        File.Delete(Port)
+        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & Link & ",mode=666") With {.UseShellExecute = False})
+        WaitFor(Function() File.Exists(Port) AndAlso File.Exists(Link))
+        Instrument = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/Instrument/bin/Debug/net48/Instrument.exe") & """ " & Link & " """ & Path.Combine(root, "stubs/Instrument/seed.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Instrument.StandardOutput.ReadLine()
 
         Host = New ProgramHost()
-        Assert.Equal("pgReports", Host.Evaluate(AddressOf ReportsTests.ReadFromInstrument))
+        Assert.Equal("SprintPro.pgReports", Host.Evaluate(AddressOf ReportsTests.ReadFromInstrument))
         WaitFor(Function() CBool(Host.Evaluate(AddressOf ReportsTests.ReadDone)))
     End Sub
 
@@ -49,6 +51,9 @@ Public Class ReportsFixture
         Socat.Kill()
         Instrument.WaitForExit()
         Socat.WaitForExit()
+        ' A killed socat leaves its links behind.
+        File.Delete(Port)
+        File.Delete(Link)
     End Sub
 
 End Class
@@ -139,7 +144,7 @@ Public Class ReportsTests
         Renriren.Controls.AppGlobals.MainForm.SetActivePage(ReportsPage)
         Dim read = GetType(Renriren.Controls.pgReports).GetMethod("btnRead_Click", BindingFlags.Instance Or BindingFlags.NonPublic)
         read.Invoke(ReportsPage, New Object() {Nothing, EventArgs.Empty})
-        Return ReportsPage.GetType().Name
+        Return ReportsPage.GetType().FullName
     End Function
 
     Public Shared Function ReadDone() As Object
