@@ -441,8 +441,8 @@ namespace Renriren.Controls
 
         protected override void OnFormClosing(FormClosingEventArgs e)
         {
-            // Check for clean up
-            if (AppGlobals.GetUILock())
+            // Check for clean up: the program is busy while the interface is locked or a scan runs.
+            if (AppGlobals.GetUILock() || AppGlobals.Scanning)
             {
                 if (AppGlobalsModule.RenrirenMessageBox(AppGlobalsModule.LoadStr("SoftwareBusyConfirm"), AppGlobalsModule.LoadStr("Confirm"), MessageBoxButtons.YesNo) == DialogResult.No)
                 {
