@@ -1,8 +1,4 @@
 using System;
-using System.Diagnostics;
-using System.IO;
-using System.Security.Cryptography;
-using System.Threading;
 using Renriren.Device;
 using Xunit;
 
@@ -11,72 +7,6 @@ namespace Device.Tests
     public class ConfigurationTests
     {
         private const string Port = "/dev/ttyUSB93";
-
-        /// <summary>
-        /// The instrument stand-in on its own socat pty pair: the program end is linked as the given
-        /// /dev/ttyUSB port, the stand-in answers from the seed in the repository.
-        /// </summary>
-        private sealed class StandIn : IDisposable
-        {
-            private readonly Process socat;
-            private readonly Process instrument;
-            private readonly string folder;
-            private readonly string port;
-
-            public StandIn(string port)
-            {
-                string root = Path.GetDirectoryName(typeof(ConfigurationTests).Assembly.Location);
-                while (!File.Exists(Path.Combine(root, "Renriren.sln")))
-                    root = Path.GetDirectoryName(root);
-
-                folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
-                Directory.CreateDirectory(folder);
-                string end = Path.Combine(folder, "instrument");
-                this.port = port;
-                // A link left by an earlier run would be taken for the new one.
-                File.Delete(port);
-
-                socat = Process.Start(new ProcessStartInfo("socat", "pty,raw,echo=0,link=" + port + ",mode=666 pty,raw,echo=0,link=" + end + ",mode=666") { UseShellExecute = false });
-                DateTime giveUp = DateTime.Now.AddSeconds(10);
-                while (!(File.Exists(port) && File.Exists(end)))
-                {
-                    if (DateTime.Now > giveUp) throw new TimeoutException("socat made no pty pair.");
-                    Thread.Sleep(50);
-                }
-
-                string exe = Path.Combine(root, "stubs", "Instrument", "bin", "Debug", "net48", "Instrument.exe");
-                string seed = Path.Combine(root, "stubs", "Instrument", "seed.txt");
-                instrument = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" " + end + " \"" + seed + "\"") { UseShellExecute = false, RedirectStandardOutput = true });
-                // It prints one line once it listens.
-                instrument.StandardOutput.ReadLine();
-            }
-
-            public void Dispose()
-            {
-                instrument.Kill();
-                instrument.WaitForExit();
-                socat.Kill();
-                socat.WaitForExit();
-                // A killed socat leaves its links behind.
-                File.Delete(port);
-                Directory.Delete(folder, true);
-            }
-        }
-
-        /// <summary>
-        /// The Modbus link asks for the program's handshake, made from the product name as the
-        /// program makes it.
-        /// </summary>
-        private static void HandShake()
-        {
-            object app = typeof(HandShakeObject).Assembly.GetType("Renriren.Device.My.TheApplication").GetProperty("Application").GetValue(null);
-            object info = app.GetType().GetProperty("Info").GetValue(app);
-            string product = (string)info.GetType().GetProperty("ProductName").GetValue(info);
-            using (SHA1CryptoServiceProvider sha1 = new SHA1CryptoServiceProvider())
-            {
-                new HandShakeObject(Convert.ToBase64String(sha1.ComputeHash(BitConverter.GetBytes(product.GetHashCode()))));
-            }
-        }
 
         private static SprintV Connect()
         {
@@ -88,8 +18,7 @@ namespace Device.Tests
         [Fact]
         public void EveryConfigurationFieldIsReadWrittenAndReadBackFromTheInstrument()
         {
-            HandShake();
-            using (new StandIn(Port))
+            using (new StandIn(Port, "seed.txt"))
             {
                 // Identification reads the configuration as well.
                 SprintV dev = Connect();

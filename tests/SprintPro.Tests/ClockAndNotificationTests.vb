@@ -1,5 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
 Imports System.Reflection
 Imports System.Threading
 Imports Renriren.Controls
@@ -7,47 +5,15 @@ Imports Renriren.Device
 Imports Xunit
 
 ''' <summary>
-''' The instrument stand-in (seed.txt) on its own pty pair (socat) and the program running.
+''' The instrument stand-in (seed.txt) on its own pty pair and the program running.
 ''' </summary>
 Public Class ClockFixture
-    Implements IDisposable
+    Inherits ProgramWithStandIn
 
     Public Const Port As String = "/dev/ttyUSB95"
-    Public ReadOnly Host As ProgramHost
-    Private ReadOnly Socat As Process
-    Private ReadOnly Instrument As Process
-    Private ReadOnly Link As String = Path.Combine(Path.GetTempPath(), "clock-instrument")
 
     Public Sub New()
-        Dim root As String = Path.GetDirectoryName(GetType(ClockFixture).Assembly.Location)
-        While Not File.Exists(Path.Combine(root, "Renriren.sln"))
-            root = Path.GetDirectoryName(root)
-        End While
-        File.Delete(Port)
-        File.Delete(Link)
-        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & Link & ",mode=666") With {.UseShellExecute = False})
-        WaitFor(Function() File.Exists(Port) AndAlso File.Exists(Link))
-        Instrument = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/Instrument/bin/Debug/net48/Instrument.exe") & """ " & Link & " """ & Path.Combine(root, "stubs/Instrument/seed.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Instrument.StandardOutput.ReadLine()
-        Host = New ProgramHost()
-    End Sub
-
-    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
-        Dim giveUp As DateTime = DateTime.Now.AddSeconds(60)
-        While Not condition()
-            If DateTime.Now > giveUp Then Throw New TimeoutException()
-            Thread.Sleep(200)
-        End While
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.Dispose()
-        Instrument.Kill()
-        Socat.Kill()
-        Instrument.WaitForExit()
-        Socat.WaitForExit()
-        File.Delete(Port)
-        File.Delete(Link)
+        MyBase.New(Port)
     End Sub
 
 End Class
@@ -67,14 +33,18 @@ Public Class ClockAndNotificationTests
 
     ''' <summary>
     ''' Sets the instrument's clock 20 seconds or three hours behind the PC, then selects it as
-    ''' a user does, which starts the clock check.
+    ''' a user does, which starts the clock check. Runs on the test's thread.
     ''' </summary>
     Private Shared Function SelectWithClock(ByVal hoursBehind As Integer) As Object
         If Dev Is Nothing Then Dev = New DeviceFactory().GetDevice(Of SprintV)(ClockFixture.Port, 1, 9600)
         Assert.True(Dev.SetDateTime(DateTime.Now.AddSeconds(-20).AddHours(-hoursBehind)))
-        Renriren.Controls.AppGlobals.MainForm.SetActiveDevice(Dev)
+        Renriren.Controls.AppGlobals.MainForm.Invoke(New MethodInvoker(AddressOf SelectDev))
         Return True
     End Function
+
+    Private Shared Sub SelectDev()
+        Renriren.Controls.AppGlobals.MainForm.SetActiveDevice(Dev)
+    End Sub
 
     Private Shared Function SelectInSync() As Object
         Return SelectWithClock(0)
@@ -110,17 +80,17 @@ Public Class ClockAndNotificationTests
     ''' </summary>
     <Fact>
     Public Sub AClockMoreThanTenMinutesOffIsSetToThePCsTimeOnYes()
-        Host.Evaluate(AddressOf SelectInSync)
-        ClockFixture.WaitFor(Function() CBool(Host.Evaluate(AddressOf TimeCheckDone)))
+        Host.Evaluate(AddressOf SelectInSync, False)
+        Assert.True(WaitFor(Function() CBool(Host.Evaluate(AddressOf TimeCheckDone))))
         Thread.Sleep(500)
         Assert.False(CBool(Host.Evaluate(AddressOf QuestionAsked)))
 
-        Host.Evaluate(AddressOf SelectThreeHoursBehind)
-        ClockFixture.WaitFor(Function() CBool(Host.Evaluate(AddressOf QuestionAsked)))
-        Assert.InRange(CDbl(Host.Evaluate(AddressOf InstrumentClockMinutesOff)), 179.0, 181.0)
+        Host.Evaluate(AddressOf SelectThreeHoursBehind, False)
+        Assert.True(WaitFor(Function() CBool(Host.Evaluate(AddressOf QuestionAsked))))
+        Assert.InRange(CDbl(Host.Evaluate(AddressOf InstrumentClockMinutesOff, False)), 179.0, 181.0)
 
         Host.Evaluate(AddressOf AnswerYes)
-        ClockFixture.WaitFor(Function() CDbl(Host.Evaluate(AddressOf InstrumentClockMinutesOff)) < 1.0)
+        Assert.True(WaitFor(Function() CDbl(Host.Evaluate(AddressOf InstrumentClockMinutesOff, False)) < 1.0))
     End Sub
 
     ''' <summary>

@@ -1,60 +1,10 @@
-Imports System.Diagnostics
 Imports System.IO
-Imports System.Threading
 Imports Renriren.Device
 Imports Xunit
 
 Public Class ConfigurationPageTests
 
     Private Const Port As String = "/dev/ttyUSB94"
-
-    ''' <summary>
-    ''' The instrument stand-in on its own socat pty pair, the program end linked as Port.
-    ''' </summary>
-    Private NotInheritable Class StandIn
-        Implements IDisposable
-
-        Private ReadOnly Socat As Process
-        Private ReadOnly Instrument As Process
-        Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-
-        Public Sub New()
-            Dim root As String = AppDomain.CurrentDomain.BaseDirectory
-            While Not File.Exists(Path.Combine(root, "Renriren.sln"))
-                root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
-            End While
-            Directory.CreateDirectory(Folder)
-            Dim instrumentEnd As String = Path.Combine(Folder, "instrument")
-            ' A link left by an earlier run would be taken for the new one.
-            File.Delete(Port)
-            Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & instrumentEnd & ",mode=666") With {.UseShellExecute = False})
-            WaitFor(Function() File.Exists(Port) AndAlso File.Exists(instrumentEnd), 10)
-            Dim exe As String = Path.Combine(root, "stubs", "Instrument", "bin", "Debug", "net48", "Instrument.exe")
-            Dim seed As String = Path.Combine(root, "stubs", "Instrument", "seed.txt")
-            Instrument = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & instrumentEnd & " """ & seed & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            ' It prints one line once it listens.
-            Instrument.StandardOutput.ReadLine()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Instrument.Kill()
-            Instrument.WaitForExit()
-            Socat.Kill()
-            Socat.WaitForExit()
-            ' A killed socat leaves its links behind.
-            File.Delete(Port)
-            Directory.Delete(Folder, True)
-        End Sub
-    End Class
-
-    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer) As Boolean
-        Dim giveUp As DateTime = DateTime.Now.AddSeconds(seconds)
-        While Not condition()
-            If DateTime.Now > giveUp Then Return False
-            Thread.Sleep(250)
-        End While
-        Return True
-    End Function
 
     ' What follows runs inside the program's domain, through ProgramHost.Evaluate.
 
@@ -74,14 +24,6 @@ Public Class ConfigurationPageTests
         ConfigPage = DirectCast(Renriren.Controls.AppGlobals.Sidebar.btnConfiguration.Page, Renriren.Controls.pgConfiguration)
         Renriren.Controls.AppGlobals.MainForm.SetActivePage(ConfigPage)
         Return True
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return DirectCast(parent.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Shared Function ModalDialog() As Object
-        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)?.GetType().Name
     End Function
 
     Private Shared Function AnswerNo() As Object
@@ -120,14 +62,9 @@ Public Class ConfigurationPageTests
         Return True
     End Function
 
-    Private Shared Function ClickLater(ByVal name As String) As Object
-        Dim button = Find(Of Renriren.Controls.Button)(ConfigPage, name)
-        Renriren.Controls.AppGlobals.MainForm.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
-        Return True
-    End Function
-
     Private Shared Function ClickSaveLater() As Object
-        Return ClickLater("btnSave")
+        Later(AddressOf Find(Of Renriren.Controls.Button)(ConfigPage, "btnSave").PerformClick)
+        Return True
     End Function
 
     Private Shared Function ClickUndo() As Object
@@ -136,28 +73,13 @@ Public Class ConfigurationPageTests
     End Function
 
     Private Shared Function CloseProgramLater() As Object
-        Renriren.Controls.AppGlobals.MainForm.BeginInvoke(New MethodInvoker(AddressOf Renriren.Controls.AppGlobals.MainForm.Close))
+        Later(AddressOf Renriren.Controls.AppGlobals.MainForm.Close)
         Return True
     End Function
 
     Private Shared Function CancelPassword() As Object
         Application.OpenForms.OfType(Of Renriren.Controls.dlgPassword)().First().DialogResult = DialogResult.Cancel
         Return True
-    End Function
-
-    Private Shared Function EnterPassword(ByVal password As String) As Object
-        Dim dialog = Application.OpenForms.OfType(Of Renriren.Controls.dlgPassword)().First()
-        Find(Of Control)(dialog, "txtPassword").Text = password
-        Find(Of Renriren.Controls.Button)(dialog, "btnOK").PerformClick()
-        Return True
-    End Function
-
-    Private Shared Function EnterWrongPassword() As Object
-        Return EnterPassword("0000")
-    End Function
-
-    Private Shared Function EnterRightPassword() As Object
-        Return EnterPassword("1234")
     End Function
 
     ''' <summary>
@@ -199,10 +121,10 @@ Public Class ConfigurationPageTests
     ''' </summary>
     <Fact>
     Public Sub TheConfigurationIsReadChangedAndWrittenBehindThePassword()
-        Using instrument As New StandIn(), program As New ProgramHost()
+        Using instrument As New StandIn(Port), program As New ProgramHost()
             program.Evaluate(AddressOf SelectInstrument)
             ' The instrument's clock is far from the PC's: the program offers to set it.
-            If WaitFor(Function() program.Evaluate(AddressOf ModalDialog) IsNot Nothing, 10) Then program.Evaluate(AddressOf AnswerNo)
+            If WaitFor(Function() program.Evaluate(AddressOf TopDialog) IsNot Nothing, 10) Then program.Evaluate(AddressOf AnswerNo)
             program.Evaluate(AddressOf OpenConfiguration)
             Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf Loaded)), 30))
             Assert.Equal(New String() {"100%", "Tel 01632 960123", "1,2,3,4,5", "False"}, program.Evaluate(AddressOf Shown))
@@ -211,16 +133,16 @@ Public Class ConfigurationPageTests
 
             ' Cancelled, then a wrong password: nothing is written.
             program.Evaluate(AddressOf ClickSaveLater)
-            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf ModalDialog)), 10))
+            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf TopDialog)), 10))
             program.Evaluate(AddressOf CancelPassword)
             program.Evaluate(AddressOf ClickSaveLater)
-            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf ModalDialog)), 10))
+            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf TopDialog)), 10))
             program.Evaluate(AddressOf EnterWrongPassword)
-            Assert.True(WaitFor(Function() program.Evaluate(AddressOf ModalDialog) Is Nothing, 10))
-            Assert.Equal(New String() {"2", "Tel 01632 960123", "-1"}, program.Evaluate(AddressOf InstrumentHolds))
+            Assert.True(WaitFor(Function() program.Evaluate(AddressOf TopDialog) Is Nothing, 10))
+            Assert.Equal(New String() {"2", "Tel 01632 960123", "-1"}, program.Evaluate(AddressOf InstrumentHolds, False))
 
             program.Evaluate(AddressOf ClickSaveLater)
-            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf ModalDialog)), 10))
+            Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf TopDialog)), 10))
             program.Evaluate(AddressOf EnterRightPassword)
             Assert.True(WaitFor(Function() program.Evaluate(AddressOf ProgressResult) IsNot Nothing, 60))
             Assert.Equal("Completed", program.Evaluate(AddressOf ProgressResult))
@@ -229,14 +151,14 @@ Public Class ConfigurationPageTests
             ' The page reads the configuration back.
             Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf Loaded)), 30))
             Assert.Equal(New String() {"50%", "Tel 01632 960999", "1,2,3,4,5,6", "False"}, program.Evaluate(AddressOf Shown))
-            Assert.Equal(New String() {"1", "Tel 01632 960999", "6"}, program.Evaluate(AddressOf InstrumentHolds))
+            Assert.Equal(New String() {"1", "Tel 01632 960999", "6"}, program.Evaluate(AddressOf InstrumentHolds, False))
 
             ' Leaving with an unsaved change asks first; No stays.
             program.Evaluate(AddressOf ChangeBacklightAgain)
             program.Evaluate(AddressOf CloseProgramLater)
-            Assert.True(WaitFor(Function() "MessageDialog".Equals(program.Evaluate(AddressOf ModalDialog)), 10))
+            Assert.True(WaitFor(Function() "MessageDialog".Equals(program.Evaluate(AddressOf TopDialog)), 10))
             program.Evaluate(AddressOf AnswerNo)
-            Assert.True(WaitFor(Function() program.Evaluate(AddressOf ModalDialog) Is Nothing, 10))
+            Assert.True(WaitFor(Function() program.Evaluate(AddressOf TopDialog) Is Nothing, 10))
             Assert.True(CBool(program.Evaluate(AddressOf StillOpen)))
 
             ' Undo restores the values read.

@@ -1,15 +1,9 @@
 Imports System.IO
-Imports System.Threading
 Imports System.Xml.Linq
 Imports Renriren.Controls
 Imports Xunit
 
 Public Class ExitTests
-
-    ''' <summary>
-    ''' The program's settings file, where TidyUp records whether it last closed cleanly.
-    ''' </summary>
-    Private Shared ReadOnly SettingsFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Renriren", "Settings", "SprintPro.xml")
 
     Private Shared ReadOnly LogsFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Renriren", "Logs")
 
@@ -21,24 +15,10 @@ Public Class ExitTests
         Return New DirectoryInfo(LogsFolder).GetFiles("*.log").OrderBy(Function(f) f.LastWriteTime).Last().FullName
     End Function
 
-    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer) As Boolean
-        Dim giveUp As DateTime = DateTime.Now.AddSeconds(seconds)
-        While Not condition()
-            If DateTime.Now > giveUp Then Return False
-            Thread.Sleep(250)
-        End While
-        Return True
-    End Function
-
     ' What follows runs inside the program's domain, through ProgramHost.Evaluate.
 
-    ''' <summary>
-    ''' File, Close, as a click on the menu bar's item, once this call has returned.
-    ''' </summary>
     Private Shared Function ChooseFileCloseLater() As Object
-        Dim strip = AppGlobals.Menubar.Controls.OfType(Of MenuStrip)().First()
-        Dim item = strip.Items.OfType(Of Renriren.Controls.ToolStripMenuItem)().SelectMany(Function(m) m.DropDownItems.OfType(Of Renriren.Controls.ToolStripMenuItem)()).First(Function(i) i.MenuButtonType = MenuPanel.MenuButtonType.File_Close)
-        AppGlobals.MainForm.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick))
+        ChooseLater(MenuPanel.MenuButtonType.File_Close)
         Return True
     End Function
 

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Threading
+Imports System.Xml.Linq
 
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -15,10 +16,23 @@ Public Class ProgramHost
     Private ReadOnly Runner As Thread
 
     Public Sub New()
+        ' A killed run leaves TidyUp False, and the program would ask about it before anything else.
+        If File.Exists(SettingsFile) Then
+            Dim settings = XDocument.Load(SettingsFile)
+            settings.Root.Element("Settings").SetElementValue("TidyUp", "True")
+            settings.Save(SettingsFile)
+        End If
         Dim folder As String = Path.GetDirectoryName(GetType(ProgramHost).Assembly.Location)
         Domain = AppDomain.CreateDomain("SprintPro", Nothing, New AppDomainSetup With {.ApplicationBase = folder})
-        Runner = New Thread(Sub() Domain.ExecuteAssembly(Path.Combine(folder, "SprintPro.exe")))
+        Runner = New Thread(Sub()
+                                Try
+                                    Domain.ExecuteAssembly(Path.Combine(folder, "SprintPro.exe"))
+                                Catch ex As AppDomainUnloadedException
+                                    ' A program that would not close ends with the test run.
+                                End Try
+                            End Sub)
         Runner.SetApartmentState(ApartmentState.STA)
+        Runner.IsBackground = True
         Runner.Start()
         ' The main window is up once the program has made its active page.
         Dim giveUp As DateTime = DateTime.Now.AddSeconds(60)
@@ -30,10 +44,13 @@ Public Class ProgramHost
 
     ''' <summary>
     ''' Runs a shared function of the test assembly inside the program's domain and gives back
-    ''' what it returned (a serialisable value).
+    ''' what it returned (a serialisable value): on the program's UI thread, or with
+    ''' onProgramThread False on the test's own, for a function that talks to the selected
+    ''' instrument (the program's workers wait for the UI thread while they hold the link).
     ''' </summary>
-    Public Function Evaluate(ByVal fn As Func(Of Object)) As Object
+    Public Function Evaluate(ByVal fn As Func(Of Object), Optional ByVal onProgramThread As Boolean = True) As Object
         Domain.SetData("Function", fn)
+        Domain.SetData("OnProgramThread", onProgramThread)
         Domain.DoCallBack(AddressOf EvaluateInDomain)
         Return Domain.GetData("Result")
     End Function
@@ -42,7 +59,9 @@ Public Class ProgramHost
         Dim fn = DirectCast(AppDomain.CurrentDomain.GetData("Function"), Func(Of Object))
         Dim result As Object = Nothing
         Dim main = Renriren.Controls.AppGlobals.MainForm
-        If main IsNot Nothing AndAlso main.IsHandleCreated Then
+        If Not CBool(AppDomain.CurrentDomain.GetData("OnProgramThread")) Then
+            result = fn()
+        ElseIf main IsNot Nothing AndAlso main.IsHandleCreated Then
             result = main.Invoke(fn)
         End If
         AppDomain.CurrentDomain.SetData("Result", result)
@@ -52,15 +71,20 @@ Public Class ProgramHost
         Return Renriren.Controls.AppGlobals.ActivePage?.GetType().Name
     End Function
 
+    ''' <summary>
+    ''' Closes what a test left open (dialogs first), then the main window.
+    ''' </summary>
     Private Shared Function CloseProgram() As Object
-        Renriren.Controls.AppGlobals.MainForm.Close()
+        For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            form.Close()
+        Next
         Return True
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Evaluate(AddressOf CloseProgram)
-        Runner.Join(TimeSpan.FromSeconds(30))
-        AppDomain.Unload(Domain)
+        ' A program that will not close is left to end with the test run.
+        If Runner.Join(TimeSpan.FromSeconds(30)) Then AppDomain.Unload(Domain)
     End Sub
 
 End Class

@@ -2,7 +2,6 @@ Imports System.Data.Common
 Imports System.IO
 Imports System.Reflection
 Imports System.Text
-Imports System.Threading
 Imports Renriren.Device
 Imports Xunit
 
@@ -12,48 +11,19 @@ Imports Xunit
 ''' active device. The Reports page's Read has copied the two reports into the user database.
 ''' </summary>
 Public Class ReportsFixture
-    Implements IDisposable
+    Inherits ProgramWithStandIn
 
     Public Const Port As String = "/dev/ttyUSB91"
-    Public ReadOnly Host As ProgramHost
-    Private ReadOnly Socat As Process
-    Private ReadOnly Instrument As Process
-    Private ReadOnly Link As String = Path.Combine(Path.GetTempPath(), "instrument-" & Guid.NewGuid().ToString())
 
     Public Sub New()
-        Dim root As String = Path.GetDirectoryName(GetType(ReportsFixture).Assembly.Location)
-        While Not Directory.Exists(Path.Combine(root, "stubs"))
-            root = Path.GetDirectoryName(root)
-        End While
-        ' A link left by an earlier run would be taken for the new one.
-        File.Delete(Port)
-        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & ",mode=666 pty,raw,echo=0,link=" & Link & ",mode=666") With {.UseShellExecute = False})
-        WaitFor(Function() File.Exists(Port) AndAlso File.Exists(Link))
-        Instrument = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/Instrument/bin/Debug/net48/Instrument.exe") & """ " & Link & " """ & Path.Combine(root, "stubs/Instrument/seed.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Instrument.StandardOutput.ReadLine()
-
-        Host = New ProgramHost()
-        Assert.Equal("SprintPro.pgReports", Host.Evaluate(AddressOf ReportsTests.ReadFromInstrument))
-        WaitFor(Function() CBool(Host.Evaluate(AddressOf ReportsTests.ReadDone)))
-    End Sub
-
-    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
-        Dim giveUp As DateTime = DateTime.Now.AddSeconds(60)
-        While Not condition()
-            If DateTime.Now > giveUp Then Throw New TimeoutException()
-            Thread.Sleep(200)
-        End While
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.Dispose()
-        Instrument.Kill()
-        Socat.Kill()
-        Instrument.WaitForExit()
-        Socat.WaitForExit()
-        ' A killed socat leaves its links behind.
-        File.Delete(Port)
-        File.Delete(Link)
+        MyBase.New(Port)
+        Try
+            Assert.Equal("SprintPro.pgReports", Host.Evaluate(AddressOf ReportsTests.ReadFromInstrument))
+            Assert.True(WaitFor(Function() CBool(Host.Evaluate(AddressOf ReportsTests.ReadDone))))
+        Catch
+            Dispose()
+            Throw
+        End Try
     End Sub
 
 End Class

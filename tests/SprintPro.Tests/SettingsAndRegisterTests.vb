@@ -1,15 +1,8 @@
-Imports System.IO
-Imports System.Threading
 Imports System.Xml.Linq
 Imports Renriren.Controls
 Imports Xunit
 
 Public Class SettingsAndRegisterTests
-
-    ''' <summary>
-    ''' The program's settings file, read back from disk after the program saved it.
-    ''' </summary>
-    Private Shared ReadOnly SettingsFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Renriren", "Settings", "SprintPro.xml")
 
     ''' <summary>
     ''' A key of the right form (20 characters, dashes at 8 and 15) that was never made for this
@@ -21,52 +14,7 @@ Public Class SettingsAndRegisterTests
         Return XDocument.Load(SettingsFile).Root.Element(category).Element(name).Value
     End Function
 
-    Private Shared Function WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer) As Boolean
-        Dim giveUp As DateTime = DateTime.Now.AddSeconds(seconds)
-        While Not condition()
-            If DateTime.Now > giveUp Then Return False
-            Thread.Sleep(250)
-        End While
-        Return True
-    End Function
-
-    ''' <summary>
-    ''' Runs a test with the program up, and puts the settings file back as it was afterwards, so
-    ''' the settings changed here do not reach the other tests.
-    ''' </summary>
-    Private Shared Sub WithProgram(ByVal test As Action(Of ProgramHost))
-        Dim before As Byte() = If(File.Exists(SettingsFile), File.ReadAllBytes(SettingsFile), Nothing)
-        Try
-            Using program As New ProgramHost()
-                test(program)
-            End Using
-        Finally
-            If before Is Nothing Then
-                File.Delete(SettingsFile)
-            Else
-                File.WriteAllBytes(SettingsFile, before)
-            End If
-        End Try
-    End Sub
-
     ' What follows runs inside the program's domain, through ProgramHost.Evaluate.
-
-    Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Descendants(c)))
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return DirectCast(parent.Controls.Find(name, True).First(), T)
-    End Function
-
-    ''' <summary>
-    ''' Clicks a menu bar item, once this call has returned (the item opens a modal window).
-    ''' </summary>
-    Private Shared Sub ChooseLater(ByVal type As MenuPanel.MenuButtonType)
-        Dim strip = AppGlobals.Menubar.Controls.OfType(Of MenuStrip)().First()
-        Dim item = strip.Items.OfType(Of Renriren.Controls.ToolStripMenuItem)().SelectMany(Function(m) m.DropDownItems.OfType(Of Renriren.Controls.ToolStripMenuItem)()).First(Function(i) i.MenuButtonType = type)
-        AppGlobals.MainForm.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick))
-    End Sub
 
     Private Shared Function OpenSettings() As Object
         ChooseLater(MenuPanel.MenuButtonType.Tools_Settings)
@@ -135,8 +83,12 @@ Public Class SettingsAndRegisterTests
         Return True
     End Function
 
+    ''' <summary>
+    ''' The Register dialog is up and not sliding a page in (a click during the slide is lost).
+    ''' </summary>
     Private Shared Function RegisterOpen() As Object
-        Return Application.OpenForms.OfType(Of dlgRegister)().Any(Function(f) f.Visible)
+        Dim slide = GetType(WizardDialog).GetField("FadeWorker", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Return Application.OpenForms.OfType(Of dlgRegister)().Any(Function(f) f.Visible AndAlso Not DirectCast(slide.GetValue(f), ComponentModel.BackgroundWorker).IsBusy)
     End Function
 
     Private Shared Function WizardPageOf(Of T As WizardPage)() As T
