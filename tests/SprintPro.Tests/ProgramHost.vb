@@ -62,7 +62,10 @@ Public Class ProgramHost
         If Not CBool(AppDomain.CurrentDomain.GetData("OnProgramThread")) Then
             result = fn()
         ElseIf main IsNot Nothing AndAlso main.IsHandleCreated Then
-            result = main.Invoke(fn)
+            ' A program whose window stops answering fails the test rather than holding up the run.
+            Dim pending = main.BeginInvoke(fn)
+            If Not pending.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("The program did not answer.")
+            result = main.EndInvoke(pending)
         End If
         AppDomain.CurrentDomain.SetData("Result", result)
     End Sub
@@ -72,14 +75,24 @@ Public Class ProgramHost
     End Function
 
     ''' <summary>
-    ''' Closes what a test left open (dialogs first), then the main window.
+    ''' Closes what a test left open (dialogs first), then the main window once the dialogs' own
+    ''' message loops have ended (a main window closed from inside one leaves the program running).
     ''' </summary>
     Private Shared Function CloseProgram() As Object
-        For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+        For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).Reverse().ToList()
             form.Close()
         Next
+        Later(AddressOf CloseMainWindow)
         Return True
     End Function
+
+    Private Shared Sub CloseMainWindow()
+        If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then
+            Later(AddressOf CloseMainWindow)
+        Else
+            Renriren.Controls.AppGlobals.MainForm.Close()
+        End If
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Evaluate(AddressOf CloseProgram)
