@@ -98,7 +98,7 @@ namespace Renriren.Controls
             this.tlpFilters.Controls.Add(this.lblSerial, 0, 1);
             this.tlpFilters.Controls.Add(this.cmbDevice, 0, 4);
             this.tlpFilters.Controls.Add(this.lblDevice, 0, 3);
-            this.tlpFilters.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.tlpFilters.Dock = System.Windows.Forms.DockStyle.Top;
             this.tlpFilters.Location = new System.Drawing.Point(3, 22);
             this.tlpFilters.Name = "tlpFilters";
             this.tlpFilters.RowCount = 10;
@@ -206,7 +206,7 @@ namespace Renriren.Controls
             // lblTo
             // 
             this.lblTo.AutoSize = true;
-            this.tlpFilters.SetColumnSpan(this.lblTo, 2);
+            this.tlpFilters.SetColumnSpan(this.lblTo, 1);
             this.lblTo.Dock = System.Windows.Forms.DockStyle.Fill;
             this.lblTo.Font = new System.Drawing.Font("Segoe UI", 12F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel);
             this.lblTo.Identifier = "To";
@@ -226,7 +226,7 @@ namespace Renriren.Controls
             // lblFrom
             // 
             this.lblFrom.AutoSize = true;
-            this.tlpFilters.SetColumnSpan(this.lblFrom, 2);
+            this.tlpFilters.SetColumnSpan(this.lblFrom, 1);
             this.lblFrom.Dock = System.Windows.Forms.DockStyle.Fill;
             this.lblFrom.Font = new System.Drawing.Font("Segoe UI", 12F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel);
             this.lblFrom.Identifier = "From";
