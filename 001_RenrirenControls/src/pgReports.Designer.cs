@@ -255,7 +255,7 @@ namespace Renriren.Controls
             this.tlpFilters.Controls.Add(this.lblDevice, 0, 3);
             this.tlpFilters.Controls.Add(this.cmbReport, 0, 6);
             this.tlpFilters.Controls.Add(this.dtpFrom, 2, 8);
-            this.tlpFilters.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.tlpFilters.Dock = System.Windows.Forms.DockStyle.Top;
             this.tlpFilters.Location = new System.Drawing.Point(3, 22);
             this.tlpFilters.Name = "tlpFilters";
             this.tlpFilters.RowCount = 10;

@@ -207,6 +207,52 @@ Public Class ReportsTests
         Return all & "|" & serials()
     End Function
 
+    ''' <summary>
+    ''' Stores a data log, opens Event Logging, where it is listed, and from the Reports page chooses
+    ''' Tools, Database.
+    ''' </summary>
+    Public Shared Function OpenDatabaseManagementLater() As Object
+        Dim id As String = "0"
+        Db.WriteValuesToTable("Logs", New List(Of DatabaseComms.ReadWriteObject) From {
+            New DatabaseComms.ReadWriteObject("[Type]", CInt(UserDatabaseComms.LogType.DATA), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+            New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+            New DatabaseComms.ReadWriteObject("DeviceSerial", "GONE-1", DatabaseComms.ReadWriteObject.FieldType.StringType),
+            New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+        Renriren.Controls.AppGlobals.MainForm.SetActivePage(Renriren.Controls.AppGlobals.Sidebar.btnEventLogging.Page)
+        Dim listed = LogListed()
+        Renriren.Controls.AppGlobals.MainForm.SetActivePage(ReportsPage)
+        ChooseLater(Renriren.Controls.MenuPanel.MenuButtonType.Tools_Database)
+        Return listed
+    End Function
+
+    Public Shared Function LogListed() As Object
+        Dim database = Member(Renriren.Controls.AppGlobals.Sidebar.btnEventLogging.Page, "DatabasePage")
+        Return Listed(Member(database, "lvwReports")).Any(Function(i) i.SubItems(2).Text = "GONE-1")
+    End Function
+
+    ''' <summary>
+    ''' In the database dialog: shows the logs, ticks the stored one and clicks Delete.
+    ''' </summary>
+    Public Shared Function DeleteLogLater() As Object
+        Dim dlg = Application.OpenForms.OfType(Of Renriren.Controls.dlgDatabaseManagement)().First()
+        Find(Of Renriren.Controls.ComboBox)(dlg, "cmbType").SelectedIndex = 1
+        Find(Of Renriren.Controls.ListViewEx)(dlg, "lvwRecords").Items.First(Function(i) i.SubItems(0).Text = "GONE-1").Checked = True
+        Dim delete = GetType(Renriren.Controls.dlgDatabaseManagement).GetMethod("btnDelete_Click", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Later(Sub() delete.Invoke(dlg, New Object() {Nothing, EventArgs.Empty}))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Answers Yes to the delete question, then closes the database dialog.
+    ''' </summary>
+    Public Shared Function ConfirmAndClose() As Object
+        Dim question = Application.OpenForms.OfType(Of Renriren.Controls.MessageDialog)().FirstOrDefault()
+        If question Is Nothing Then Return False
+        question.DialogResult = DialogResult.Yes
+        Later(AddressOf Application.OpenForms.OfType(Of Renriren.Controls.dlgDatabaseManagement)().First().Close)
+        Return True
+    End Function
+
     ' ---- Tests ---------------------------------------------------------------------------------
 
     <Fact>
@@ -242,6 +288,19 @@ Public Class ReportsTests
     <Fact>
     Public Sub StoredLogsAreListedAndFilteredByType()
         Assert.Equal("LOG-EVENTS,LOG-DATA|LOG-DATA", Host.Evaluate(AddressOf ListLogs))
+    End Sub
+
+    ''' <summary>
+    ''' A log deleted in Tools, Database leaves the Event Logging list once the dialog closes.
+    ''' </summary>
+    <Fact>
+    Public Sub ALogDeletedInDatabaseManagementLeavesTheLoggingList()
+        Assert.Equal(True, Host.Evaluate(AddressOf OpenDatabaseManagementLater))
+        Assert.True(WaitFor(Function() CStr(Host.Evaluate(AddressOf TopDialog)) = "dlgDatabaseManagement"))
+        Host.Evaluate(AddressOf DeleteLogLater)
+        Assert.True(WaitFor(Function() CBool(Host.Evaluate(AddressOf ConfirmAndClose))))
+        Assert.True(WaitFor(Function() Host.Evaluate(AddressOf TopDialog) Is Nothing))
+        Assert.Equal(False, Host.Evaluate(AddressOf LogListed))
     End Sub
 
 End Class
