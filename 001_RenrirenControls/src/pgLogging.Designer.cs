@@ -266,7 +266,7 @@ namespace Renriren.Controls
             tlpDateTime.Controls.Add(lblTo, 0, 1);
             tlpDateTime.Controls.Add(dtpFrom, 1, 0);
             tlpDateTime.Controls.Add(dtpTo, 1, 1);
-            tlpDateTime.Dock = DockStyle.Fill;
+            tlpDateTime.Dock = DockStyle.Top;
             tlpDateTime.Location = new Point(2, 18);
             tlpDateTime.Name = "tlpDateTime";
             tlpDateTime.RowCount = 2;
@@ -368,7 +368,7 @@ namespace Renriren.Controls
             tlpCategories.Controls.Add(chkColour, 0, 0);
             tlpCategories.Controls.Add(cmbHighlight, 0, 2);
             tlpCategories.Controls.Add(chkPowerOn, 0, 1);
-            tlpCategories.Dock = DockStyle.Fill;
+            tlpCategories.Dock = DockStyle.Top;
             tlpCategories.Location = new Point(3, 22);
             tlpCategories.Margin = new Padding(0, 0, 0, 0);
             tlpCategories.Name = "tlpCategories";
