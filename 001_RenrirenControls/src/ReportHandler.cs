@@ -604,9 +604,9 @@ public class ReportHandler
     }
     else
     {
-      // Auto export happens only when the setting is enabled and the application is not running as
-      // FGA.
-      if (!(AppGlobalsModule.AppSettings.AutoExportPDF && AppGlobalsModule.MainForm.Type != frmMain.AppType.FGA))
+      // Auto export happens only when the setting is enabled and the application is running as
+      // FGA, whose settings offer it.
+      if (!(AppGlobalsModule.AppSettings.AutoExportPDF && AppGlobalsModule.MainForm.Type == frmMain.AppType.FGA))
         return;
       string reportName = ((ReportHandler.ReportType) this.ReportInfo.Report).ToString();
       // Slashes are removed so the serial cannot add folder levels to the path.

@@ -253,6 +253,28 @@ Public Class ReportsTests
         Return True
     End Function
 
+    ''' <summary>
+    ''' With the automatic PDF export on and its folder set, views the flue report and gives the
+    ''' PDF files the folder then holds.
+    ''' </summary>
+    Public Shared Function AutoExportOnView() As Object
+        Dim settings = Renriren.Controls.AppGlobalsModule.AppSettings
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(folder)
+        settings.AutoExportPDF = True
+        settings.AutoExportPDFPath = folder
+        Try
+            Dim page = ReportsPage
+            page.Init()
+            Dim lvw = DirectCast(Member(page, "lvwReports"), Renriren.Controls.ListViewEx)
+            Dim flue = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_FLUE)
+            lvw.SelectedItem = lvw.Items.First(Function(i) DirectCast(i.Tag, UserDatabaseComms.ReportInfo).Key = flue.Key)
+            Return String.Join(",", Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f) & ":" & File.ReadAllText(f).StartsWith("%PDF")))
+        Finally
+            settings.AutoExportPDF = False
+        End Try
+    End Function
+
     ' ---- Tests ---------------------------------------------------------------------------------
 
     <Fact>
@@ -301,6 +323,11 @@ Public Class ReportsTests
         Assert.True(WaitFor(Function() CBool(Host.Evaluate(AddressOf ConfirmAndClose))))
         Assert.True(WaitFor(Function() Host.Evaluate(AddressOf TopDialog) Is Nothing))
         Assert.Equal(False, Host.Evaluate(AddressOf LogListed))
+    End Sub
+
+    <Fact>
+    Public Sub ViewingAReportExportsItsPdfWhenTheSettingsAsk()
+        Assert.Equal("FGA_FLUE_SV2-0042107_10-Dec-2026_10-15.pdf:True", Host.Evaluate(AddressOf AutoExportOnView))
     End Sub
 
 End Class
