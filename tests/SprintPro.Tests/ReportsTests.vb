@@ -186,17 +186,24 @@ Public Class ReportsTests
     End Function
 
     ''' <summary>
+    ''' Stores a log of a SprintV, first logged on 1 Dec 2026.
+    ''' </summary>
+    Private Shared Sub StoreLog(ByVal logType As UserDatabaseComms.LogType, ByVal serial As String)
+        Dim id As String = "0"
+        Db.WriteValuesToTable("Logs", New List(Of DatabaseComms.ReadWriteObject) From {
+            New DatabaseComms.ReadWriteObject("[Type]", CInt(logType), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+            New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
+            New DatabaseComms.ReadWriteObject("DeviceSerial", serial, DatabaseComms.ReadWriteObject.FieldType.StringType),
+            New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+    End Sub
+
+    ''' <summary>
     ''' Stores an events log and a data log for the same analyser, opens Event Logging, and gives
     ''' the serials listed with no filter and then with the log type filter on its data entry.
     ''' </summary>
     Public Shared Function ListLogs() As Object
         For Each logType In {UserDatabaseComms.LogType.EVENTS, UserDatabaseComms.LogType.DATA}
-            Dim id As String = "0"
-            Db.WriteValuesToTable("Logs", New List(Of DatabaseComms.ReadWriteObject) From {
-                New DatabaseComms.ReadWriteObject("[Type]", CInt(logType), DatabaseComms.ReadWriteObject.FieldType.NumberType),
-                New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
-                New DatabaseComms.ReadWriteObject("DeviceSerial", "LOG-" & logType.ToString(), DatabaseComms.ReadWriteObject.FieldType.StringType),
-                New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+            StoreLog(logType, "LOG-" & logType.ToString())
         Next
         Dim logging = Renriren.Controls.AppGlobals.Sidebar.btnEventLogging.Page
         Renriren.Controls.AppGlobals.MainForm.SetActivePage(logging)
@@ -212,12 +219,7 @@ Public Class ReportsTests
     ''' Tools, Database.
     ''' </summary>
     Public Shared Function OpenDatabaseManagementLater() As Object
-        Dim id As String = "0"
-        Db.WriteValuesToTable("Logs", New List(Of DatabaseComms.ReadWriteObject) From {
-            New DatabaseComms.ReadWriteObject("[Type]", CInt(UserDatabaseComms.LogType.DATA), DatabaseComms.ReadWriteObject.FieldType.NumberType),
-            New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
-            New DatabaseComms.ReadWriteObject("DeviceSerial", "GONE-1", DatabaseComms.ReadWriteObject.FieldType.StringType),
-            New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+        StoreLog(UserDatabaseComms.LogType.DATA, "GONE-1")
         Renriren.Controls.AppGlobals.MainForm.SetActivePage(Renriren.Controls.AppGlobals.Sidebar.btnEventLogging.Page)
         Dim listed = LogListed()
         Renriren.Controls.AppGlobals.MainForm.SetActivePage(ReportsPage)
