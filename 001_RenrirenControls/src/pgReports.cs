@@ -155,13 +155,13 @@ namespace Renriren.Controls
                 // Serial
                 if (!txtSerial.AutoCompleteCustomSource.Contains(info.Serial))
                     txtSerial.AutoCompleteCustomSource.Add(info.Serial);
-                if (!txtSerial.AutoCompleteCustomSource.Contains(info.Serial2))
+                if (NamesSecondDevice(info) && !txtSerial.AutoCompleteCustomSource.Contains(info.Serial2))
                     txtSerial.AutoCompleteCustomSource.Add(info.Serial2);
 
                 // Device type
                 if (!cmbDevice.ContainsTag(info.Type, true))
                     cmbDevice.AddItem(AppGlobalsModule.GetFriendlyName(info.Type), info.Type);
-                if (info.Type2 != DeviceType.Unknown)
+                if (info.Type2 != DeviceType.Unknown && NamesSecondDevice(info))
                     if (!cmbDevice.ContainsTag(info.Type2, true))
                         cmbDevice.AddItem(AppGlobalsModule.GetFriendlyName(info.Type2), info.Type2);
 
@@ -239,11 +239,19 @@ namespace Renriren.Controls
                 // serial; AddItem drops the second entry when its type is Unknown, and both
                 // entries share the same ReportInfo tag.
                 AddItem(info.Type, info.Serial, (ReportHandler.ReportType) info.Report, info.Created, info);
-                AddItem(info.Type2, info.Serial2, (ReportHandler.ReportType)info.Report, info.Created, info);
+                if (NamesSecondDevice(info))
+                    AddItem(info.Type2, info.Serial2, (ReportHandler.ReportType)info.Report, info.Created, info);
             }
 
             // Resize the columns
             lvwReports.Populate();
+        }
+
+        // The FGA (Sprint) reports keep the calibration due, fuel and report number in the "2"
+        // columns, so only the other reports can name a second device.
+        private static bool NamesSecondDevice(Renriren.Device.UserDatabaseComms.ReportInfo info)
+        {
+            return (ReportHandler.ReportType)info.Report < ReportHandler.ReportType.FGA_FLUE;
         }
 
         private void AddItem(DeviceType type, string serial, ReportHandler.ReportType report, DateTime created, object tag)

@@ -125,10 +125,12 @@ Public Class ReportsTests
         Dim flue = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_FLUE)
         Dim data As New List(Of DatabaseComms.ReadWriteObject) From {New DatabaseComms.ReadWriteObject("Data0"), New DatabaseComms.ReadWriteObject("Data1"), New DatabaseComms.ReadWriteObject("Data8")}
         Db.GetValuesFromTable("ReportFGA_Data", data, flue.Key.ToString(), "ReportKey")
-        Dim listed = ListedReports()
+        ' Each report is one row, and its fuel is no serial to suggest.
+        Dim rows = Listed(Member(ReportsPage, "lvwReports")).Select(Function(i) DirectCast(i.Tag, UserDatabaseComms.ReportInfo).Key)
+        Dim suggested = DirectCast(Member(ReportsPage, "txtSerial"), TextBox).AutoCompleteCustomSource.Contains(flue.Serial2)
         Return String.Join("|", flue.Serial2, flue.Firmware2, flue.Created.ToString("yyyy-MM-dd HH:mm:ss"),
                            String.Join(",", data.Select(Function(d) Convert.ToInt32(d.Value))),
-                           listed.Any(Function(r) r.Key = flue.Key), listed.Any(Function(r) r.Key = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_PRESSURE).Key))
+                           rows.Count(Function(k) k = flue.Key), rows.Count(Function(k) k = SeedReport(Renriren.Controls.ReportHandler.ReportType.FGA_PRESSURE).Key), suggested)
     End Function
 
     Public Shared Function ReadAgainAddsNone() As Object
@@ -283,7 +285,7 @@ Public Class ReportsTests
     Public Sub ReadingFromTheInstrumentStoresItsTwoReportsAndListsThem()
         ' The flue report names its fuel from the gas database and keeps its number; its data
         ' words are stored as read (word 0 the fuel ID, word 1 O2, word 8 the CO/CO2 ratio).
-        Assert.Equal("Natural Gas|1|2026-12-10 10:15:00|1,420,38|True|True", Host.Evaluate(AddressOf ReadResult))
+        Assert.Equal("Natural Gas|1|2026-12-10 10:15:00|1,420,38|1|1|False", Host.Evaluate(AddressOf ReadResult))
     End Sub
 
     <Fact>
