@@ -446,7 +446,7 @@ namespace Renriren.Controls
                 // Splitting on both CR and LF produces an empty entry between them, so each log
                 // line is followed by an extra blank line.
                 foreach (string s in Output.txtOutput.Text.Split(Environment.NewLine.ToCharArray()))
-                    body = body + s + "%0D%0A";
+                    body = body + Uri.EscapeDataString(s) + "%0D%0A";
             }
             else
             {
@@ -464,7 +464,7 @@ namespace Renriren.Controls
 
                 using (StreamReader sr = new StreamReader(last.FullName))
                     while (!sr.EndOfStream)
-                        body = body + sr.ReadLine() + "%0D%0A";
+                        body = body + Uri.EscapeDataString(sr.ReadLine()) + "%0D%0A";
             }
 
             body = body + "OS: " + My.TheComputer.Computer.Info.OSFullName + "%0D%0A";
