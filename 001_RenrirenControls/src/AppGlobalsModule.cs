@@ -132,12 +132,18 @@ namespace Renriren.Controls
 		{
 			AppGlobalsModule.UpdateResult result = AppGlobalsModule.UpdateResult.UpToDate;
 			VersionData versionData = new VersionData();
-			versionData.GetLatestVersion(Application.ProductName);
-			versionData.GetDownloadLink(Application.ProductName);
+			string latestVersion = versionData.GetLatestVersion(Application.ProductName);
+			string latestLink = versionData.GetDownloadLink(Application.ProductName);
 			// Only Success decides the outcome. Any failure is reported as CouldntReachServer
 			// rather than UpToDate.
 			if (versionData.Success)
 			{
+				// "0" means the server does not list this program; the running version then stays.
+				if (latestVersion != "0")
+				{
+					AppGlobalsModule.LatestVersion = latestVersion;
+					AppGlobalsModule.LatestLink = latestLink;
+				}
 				result = (AppGlobalsModule.NewVersionAvailable() ? AppGlobalsModule.UpdateResult.NewVersionAvailable : AppGlobalsModule.UpdateResult.UpToDate);
 			}
 			else
@@ -427,9 +433,9 @@ namespace Renriren.Controls
 			return result;
 		}
 
-		public static string LatestVersion { get; } = Application.ProductVersion;
+		public static string LatestVersion { get; private set; } = Application.ProductVersion;
 
-		public static string LatestLink { get; } = "";
+		public static string LatestLink { get; private set; } = "";
 
 		public static bool GlobalResizing { get; set; } = false;
 
