@@ -409,7 +409,7 @@ namespace Renriren.Controls
 				case ContentAlignment.MiddleRight:
 				case ContentAlignment.BottomRight:
 					strFormat = StringAlignment.Far;
-					intTextX = Convert.ToInt32(this.Right - g.MeasureString(strShown, this.Font).Width - 4);
+					intTextX = this.Width - 4;
 					break;
 			}
 
