@@ -311,10 +311,9 @@ namespace Renriren.Controls
 
 				foreach (var itemObj in this.Items)
 				{
-					// Tags are compared with == on object, which tests reference equality, so a
-					// boxed value that is equal but separate will not match. With no match,
-					// SelectedItem becomes null.
-					if (itemObj is ComboBoxItem && ((ComboBoxItem)itemObj).Tag == value)
+					// Tags are compared with Equals, so a boxed value that is equal but separate
+					// still matches. With no match, SelectedItem becomes null.
+					if (itemObj is ComboBoxItem && Equals(((ComboBoxItem)itemObj).Tag, value))
 					{
 						item = (ComboBoxItem) itemObj;
 						break;
@@ -329,8 +328,8 @@ namespace Renriren.Controls
 		{
 			foreach (var itemObj in this.Items)
 			{
-				// This cast throws if any item is not a ComboBoxItem.
-				if(((ComboBoxItem)itemObj).Text == text)
+				// Items are matched by their ToString text, which for a ComboBoxItem is its Text.
+				if(itemObj.ToString() == text)
 				{
 					return true;
 				}
@@ -376,7 +375,7 @@ namespace Renriren.Controls
 
 			foreach (var itemObj in this.Items)
 			{
-				if (itemObj.GetType() == typeof(ComboBoxItem) && ((ComboBoxItem)itemObj).Tag == tag)
+				if (itemObj.GetType() == typeof(ComboBoxItem) && Equals(((ComboBoxItem)itemObj).Tag, tag))
 				{
 					ret = Items.IndexOf(itemObj);
 					break;
