@@ -58,10 +58,11 @@ namespace Renriren.Controls
             {
                 AppGlobalsModule.AppSettings.SaveSetting(this.Name, "BorderMode", Convert.ToString(CustomBorderMode));
                 AppGlobalsModule.AppSettings.SaveSetting(this.Name, "WindowState", ((int)WindowState).ToString());
-                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Left", DesktopLocation.X.ToString());
-                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Top", DesktopLocation.Y.ToString());
-                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Width", Width.ToString());
-                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Height", Height.ToString());
+                Rectangle bounds = WindowState == FormWindowState.Minimized ? RestoreBounds : new Rectangle(DesktopLocation, Size);
+                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Left", bounds.X.ToString());
+                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Top", bounds.Y.ToString());
+                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Width", bounds.Width.ToString());
+                AppGlobalsModule.AppSettings.SaveSetting(this.Name, "Height", bounds.Height.ToString());
             }
         }
 
