@@ -416,7 +416,7 @@ namespace Renriren.Controls
             DirectorySecurity security = info.GetAccessControl();
             var everyone = new SecurityIdentifier(WellKnownSidType.WorldSid, null);
             security.AddAccessRule(new FileSystemAccessRule(everyone,
-                FileSystemRights.FullControl,
+                FileSystemRights.Modify,
                 InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit,
                 PropagationFlags.NoPropagateInherit,
                 AccessControlType.Allow));
