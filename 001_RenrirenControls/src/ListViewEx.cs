@@ -265,13 +265,14 @@ namespace Renriren.Controls
                     return;
                 }
                 // The hovered row is the pointer's Y divided by the row height, rounded down; at a
-                // 16 px font, Y = 40 gives row 2. Rows hidden by Visible are not skipped here, so
-                // the index counts all items.
+                // 16 px font, Y = 40 gives row 2. Rows hidden by Visible are skipped here, so
+                // the index counts visible items only.
                 int my = Convert.ToInt32((Math.Floor(Convert.ToDecimal(e.Y) / Convert.ToDecimal(FontHeight))));
-                if (my >= 0 & my < Items.Count)
+                List<ListViewExItem> shown = Items.Where(i => i.Visible).ToList();
+                if (my >= 0 & my < shown.Count)
                 {
                     Cursor = Cursors.Hand;
-                    MouseOverItem = Items[my];
+                    MouseOverItem = shown[my];
                 }
                 else
                 {
@@ -311,11 +312,12 @@ namespace Renriren.Controls
                         ret += ListView.BlockSize.Width;
                     }
                 }
-                // Each visible tile adds one block width; the total over the usable row width
-                // (control width less one block) gives the number of rows, rounded up, times the
-                // block height. With 5 tiles of 100 px in a 400 px control, 500 / 300 rounds up to
-                // 2 rows, so 80 px at the default 40 px height.
-                return Convert.ToInt32(Math.Ceiling((double)ret / (ListView.Width - ListView.BlockSize.Width)) * ListView.BlockSize.Height);
+                // Each visible tile adds one block width; the tile count over the tiles per row
+                // (control width over block width, at least one) gives the number of rows, rounded
+                // up, times the block height. With 5 tiles of 100 px in a 400 px control, 5 / 4
+                // rounds up to 2 rows, so 80 px at the default 40 px height.
+                int perRow = Math.Max(1, ListView.Width / ListView.BlockSize.Width);
+                return Convert.ToInt32(Math.Ceiling((double)ret / ListView.BlockSize.Width / perRow) * ListView.BlockSize.Height);
             }
             protected override void OnPaint(PaintEventArgs e)
             {
@@ -541,9 +543,10 @@ namespace Renriren.Controls
                     SortAscending = !SortAscending;
                     if (TimeStampIndex != -1 && TimeStampIndex == HighlightIndex)
                     {
-                        // The time stamp sort is always ascending and returns before Populate, so
-                        // the list is reordered but not redrawn here.
-                        ListView.Items.Sort((x1, x2) => x1.TimeStamp > x2.TimeStamp ? 1 : x1.TimeStamp == x2.TimeStamp ? 0 : -1);
+                        // The time stamp sort follows the sort direction and rebuilds the display
+                        // before returning.
+                        ListView.Items.Sort((x1, x2) => (SortAscending ? 1 : -1) * (x1.TimeStamp > x2.TimeStamp ? 1 : x1.TimeStamp == x2.TimeStamp ? 0 : -1));
+                        ListView.Populate();
                         return;
                     }
                     else
