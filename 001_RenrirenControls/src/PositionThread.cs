@@ -63,7 +63,7 @@ namespace Renriren.Controls
                 Val = pos;
                 Target = pos;
                 Source = pos;
-                Control.Refresh();
+                Control?.Refresh();
                 if (!(ThreadUpdated is null))
                 {
                     ThreadUpdated.Invoke(this, new ProgressChangedEventArgs(pos, null));
