@@ -19,10 +19,10 @@ namespace Renriren.Controls
 		{
 			try
 			{
-				if (disposing && components is object)
+				if (disposing)
 				{
 					Instances.Remove(this);
-					components.Dispose();
+					components?.Dispose();
 				}
 			}
 			finally
