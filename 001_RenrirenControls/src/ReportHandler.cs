@@ -620,10 +620,16 @@ public class ReportHandler
       if (File.Exists(path))
         return;
       this.AutoRendering = true;
-      byte[] pdf = this.rptViewer.LocalReport.Render("PDF");
-      using (FileStream fileStream = new FileStream(path, FileMode.CreateNew))
-        fileStream.Write(pdf, 0, pdf.Count<byte>());
-      this.AutoRendering = false;
+      try
+      {
+        byte[] pdf = this.rptViewer.LocalReport.Render("PDF");
+        using (FileStream fileStream = new FileStream(path, FileMode.CreateNew))
+          fileStream.Write(pdf, 0, pdf.Count<byte>());
+      }
+      finally
+      {
+        this.AutoRendering = false;
+      }
     }
   }
 }
