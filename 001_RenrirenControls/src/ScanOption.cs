@@ -150,7 +150,7 @@ namespace Renriren.Controls
 				btnEnable.Checked = false;
 			}
 
-			lblScanning.Visible = Checked;
+			ApplyCheck();
 		}
 
 		private void ApplyCheck()
