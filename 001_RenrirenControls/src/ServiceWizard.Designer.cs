@@ -209,6 +209,11 @@ namespace Renriren.Controls
 
         public void AbortEvent()
         {
+            if (ParentWizard is object)
+            {
+                ParentWizard.AbortEvent();
+                return;
+            }
             DB.AddServiceEvent(Conversions.ToInteger(ProcessType), Conversions.ToInteger(OutcomeID.Exitted), "", AppGlobalsModule.ActiveDevice);
         }
 
