@@ -113,7 +113,7 @@ namespace Renriren.Controls
 				case ContentAlignment.MiddleRight:
 				case ContentAlignment.BottomRight:
 					align = StringAlignment.Far;
-					w = Convert.ToInt32(Right - g.MeasureString(txt, this.Font).Width - 4);
+					w = this.Width - 4;
 					break;
 			}
 
