@@ -164,9 +164,9 @@ namespace Renriren.Controls
 					e.Graphics.DrawImage(this.TabletImage, 6, 1);
 					this.DrawText("", e.Graphics, this.TextColor);
 				} else {
-					// Substring needs at least one character in Text; with empty text it throws.
+					// Only the first character of Text is drawn; empty text draws nothing.
 					// The -4 and +3 nudge the letter and image within the narrow width.
-					this.DrawText(this.Text.Substring(0, 1), e.Graphics, this.TextColor, null, this.PositionThread.Value - 4);
+					this.DrawText(this.Text.Length > 0 ? this.Text.Substring(0, 1) : "", e.Graphics, this.TextColor, null, this.PositionThread.Value - 4);
 					this.DrawText("", e.Graphics, this.TextColor, img, (this.PositionThread.Value - this.Width) + 3);
 				}
 			} else {
