@@ -321,7 +321,7 @@ namespace Renriren.Controls
         }
         private void HeightThread_DoWork(object sender, DoWorkEventArgs e)
         {
-            while (base.Height > 0)
+            while (base.Height > 0 && SlideOut)
             {
                 int nHgt = base.Height;
                 // The step shrinks as the height nears zero: 25 goes to 20, 15, 12, 9, 6, 3, 2, 1,
@@ -340,11 +340,15 @@ namespace Renriren.Controls
         }
         private void HeightThread_ProgressChanged(object sender, ProgressChangedEventArgs e)
         {
+            if (!SlideOut)
+                return;
             Height = e.ProgressPercentage;
             Refresh();
         }
         private void HeightThread_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (!SlideOut)
+                return;
             // Lets the following hide raise VisibleChanged.
             CustomVisible = true;
             base.Visible = false;
@@ -361,7 +365,7 @@ namespace Renriren.Controls
                     return; // Can't work without app settings
                 // Visible is compared with base.Visible, so a button that is already hidden
                 // ignores Visible = false.
-                if (value == base.Visible)
+                if (value == base.Visible && !(value && SlideOut))
                     return; // Nothing to do
                 if (value)
                 {
@@ -377,6 +381,7 @@ namespace Renriren.Controls
                     }
                     // Restores the full row height, since a collapse may have left it at 0.
                     base.Height = BaseHeight;    // fix for message button which might draw with size 0
+                    SlideOut = false;
                 }
                 Refresh();
                 CustomVisible = true; // To prevent designer being evil.
