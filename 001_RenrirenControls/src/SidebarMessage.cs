@@ -144,6 +144,8 @@ namespace Renriren.Controls
         protected override void OnClick(EventArgs e)
         {
             // This fixes bug 4.3.15.2 as the acknowledgement was happening slightly after the mouse left the control
+            if (bgwAcknowledge.IsBusy)
+                return;
             Acknowledge();
         }
         protected override void OnMouseEnter(EventArgs e)
@@ -276,6 +278,12 @@ namespace Renriren.Controls
         }
         private void bgwAcknowledge_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error is object)
+            {
+                SuppressMouseEvents = false;
+                return;
+            }
+
             // A true result or a system message removes the control from its parent for good.
             if (AccessLevel == 4 || Convert.ToBoolean(e.Result))
             {
