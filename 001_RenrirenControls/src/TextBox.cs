@@ -208,7 +208,7 @@ namespace Renriren.Controls
 					e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit;
 
 					e.Graphics.FillRectangle(BGBrush, ClientRect);
-					if(UseSystemPasswordChar)
+					if(UseSystemPasswordChar || PasswordChar != '\0')
 					{
 						// The mask is built from one PasswordChar per character of Text.
 						e.Graphics.DrawString(new string(PasswordChar,Text.Length), Font, FGBrush, 0, 2);
