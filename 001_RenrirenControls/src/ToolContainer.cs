@@ -318,6 +318,7 @@ namespace Renriren.Controls
 
             where = Convert.ToString(recordId);
             comm.WriteValuesToTable("Reports", data, ref where, true);
+            recordId = Convert.ToInt32(where);
 
             foreach (DatabaseComms.ReadWriteObject t in data)
             {
