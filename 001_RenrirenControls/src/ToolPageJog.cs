@@ -109,7 +109,7 @@ namespace Renriren.Controls
         {
             // A non-boolean result from SetProcessValue is read as true or false by
             // Convert.ToBoolean; a null result reads as false and shows Failed.
-            if (Convert.ToBoolean(e.Result))
+            if (e.Error == null && Convert.ToBoolean(e.Result))
             {
                 ResultText = AppGlobalsModule.LoadStr("OutputAltered");
             }
