@@ -79,6 +79,13 @@ namespace Renriren.Controls
 
         protected virtual void bgwData_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                ResultText = AppGlobalsModule.LoadStr("CommsError");
+                ReInit();
+                return;
+            }
+
             ushort result = System.Convert.ToUInt16(e.Result);
             if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == Renriren.Device.DeviceType.XgardIQ)
             {
@@ -186,8 +193,8 @@ namespace Renriren.Controls
         private void bgwSuccess_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             Working = false;
-            // A failed reset cancels the page rather than leaving it on a half-done step.
-            if (System.Convert.ToBoolean(e.Result))
+            // A failed or faulted reset cancels the page rather than leaving it on a half-done step.
+            if (e.Error == null && System.Convert.ToBoolean(e.Result))
             {
                 OnNextPage();
             }
