@@ -122,6 +122,10 @@ public partial class ToolPageProg : ToolPage
 
 	private void bgwRun_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
 	{
+		if (e.Error != null && Container.Data != null)
+		{
+			Container.Data.Result = 255;
+		}
 		OnNextPage();
 	}
 }
