@@ -164,7 +164,7 @@ namespace Renriren.Controls
 			prcImage.Visible = false;
 
 			// A false or null result shows the failure message and leaves the user on this page.
-			if (Convert.ToBoolean(e.Result))
+			if (e.Error == null && Convert.ToBoolean(e.Result))
 			{
 				OnNextPage();
 			}
