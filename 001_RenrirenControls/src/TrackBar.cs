@@ -80,9 +80,9 @@ namespace Renriren.Controls
 				}
 				_Value2 = value;
 
-				if(Value2 - MinSpacing < value)
+				if(DoubleTracker && value - MinSpacing < Value)
 				{
-					value = Value2 - MinSpacing;
+					Value = value - MinSpacing;
 				}
 				if (ValueChanged != null)
 				{
@@ -143,7 +143,7 @@ namespace Renriren.Controls
 			// The range is coerced while painting so that the divisions below cannot divide by
 			// zero.
 			if (Maximum < Convert.ToDecimal(0.1)) Maximum = Convert.ToDecimal(0.1);
-			if (Minimum > Maximum) Minimum = Maximum - 1;
+			if (Minimum >= Maximum) Minimum = Maximum - 1;
 
 			e.Graphics.SmoothingMode = SmoothingMode.HighQuality;
 			e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit;
