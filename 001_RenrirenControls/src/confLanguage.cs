@@ -271,7 +271,7 @@ namespace Renriren.Controls
             }
             radDefault.AddPartnerLabel(lblRadDefault);
             radCustom.AddPartnerLabel(lblRadCustom);
-            cmbLanguage.InitValue(Device.Language.Name, null);
+            cmbLanguage.InitValue(Device.Language?.Name, null);
             // Base Init runs last so event hooks are attached after the initial values are set and
             // do not fire as edits.
             base.Init();
