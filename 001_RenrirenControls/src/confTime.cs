@@ -82,6 +82,11 @@ namespace Renriren.Controls
 
         private void bgwTime_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                tmrTime.Stop();
+                return;
+            }
             lblCurrentTime.Text = Time.ToString("dd/MMM/yyyy HH:mm:ss");
             // The second argument is passed as a fallback value; the picker itself only accepts
             // 1970-01-01 to 2038-01-19.
