@@ -263,9 +263,14 @@ namespace Renriren.Controls
                 // and are never written.
                 if (idx <= Harmony.ChannelCount)
                 {
-                    // Convert.ToInt16 throws OverflowException outside -32768..32767, yet the zero
-                    // controls allow -1000000..1000000, so an out-of-range entry fails here before
-                    // any background work starts.
+                    // Convert.ToInt16 takes only -32768..32767, yet the zero controls allow
+                    // -1000000..1000000, so an out-of-range entry is refused here with a message
+                    // before any background work starts.
+                    if (get_nudZero(idx).Value < short.MinValue || get_nudZero(idx).Value > short.MaxValue)
+                    {
+                        AppGlobalsModule.RenrirenMessageBox("Zero level out of range.", "DEFAULT", System.Windows.Forms.MessageBoxButtons.OK);
+                        return;
+                    }
                     zeroLevel[idx - 1] = System.Convert.ToInt16(get_nudZero(idx).Value);
                     // Decimal to float keeps about seven significant digits, so a six-decimal gain
                     // such as 123.456789 is written back as roughly 123.4568.
