@@ -901,9 +901,9 @@ namespace Renriren.Controls
 			// The dialog is re-enabled before the message, whatever the outcome.
 			Enabled = true;
 
-			// A null result (for example after an exception in DoWork) converts to false and is
+			// An exception in DoWork, or a null result that converts to false, is
 			// reported as a failure.
-			if (Convert.ToBoolean(e.Result))
+			if (e.Error == null && Convert.ToBoolean(e.Result))
 			{
 				AppGlobalsModule.RenrirenMessageBox("Successfully updated.", "DEFAULT", MessageBoxButtons.OK, null, false, "");
 			}
