@@ -183,6 +183,16 @@ namespace Renriren.Controls
         /// </summary>
         private void bgwCheck_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                AppGlobalsModule.RenrirenMessageBox("Failed", "DEFAULT", MessageBoxButtons.OK, null, false);
+                Enabled = true;
+                if (SprintProDevice != null && AppGlobalsModule.ActiveDevice == null) SprintProDevice.ClosePort();
+                else if (SprintProDevice == null && Device != null) Device.ClosePort();
+                SprintProDevice = null;
+                Device = null;
+                return;
+            }
             if (SprintProDevice != null)
             { 
                 bool pass = true;
@@ -199,6 +209,7 @@ namespace Renriren.Controls
                             AppGlobalsModule.RenrirenMessageBox(AppGlobalsModule.LoadStr("IncorrectPassword"), "DEFAULT", MessageBoxButtons.OK, null, false);
                             Enabled = true;
                             SprintProDevice.ClosePort();
+                            SprintProDevice = null;
                         }
                     }
                 }
@@ -291,9 +302,9 @@ namespace Renriren.Controls
 
         private void bgwWrite_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         { 
-            // The outcome depends on whether Result is null, not on its value. The Sprint path
-            // assigns Result before writing.
-            AppGlobalsModule.RenrirenMessageBox(e.Result != null  ? "Success" : "Failed", "DEFAULT", MessageBoxButtons.OK, null, false);
+            // The outcome depends on the worker finishing without error and Result being true.
+            // The Sprint path assigns Result before writing.
+            AppGlobalsModule.RenrirenMessageBox(e.Error == null && Equals(e.Result, true) ? "Success" : "Failed", "DEFAULT", MessageBoxButtons.OK, null, false);
             Enabled = true;
             // Both device references are cleared so that the next Apply starts over with a fresh
             // scan result.
