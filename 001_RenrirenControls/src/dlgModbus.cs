@@ -54,11 +54,13 @@ namespace Renriren.Controls
         private void btnExecute_Click(object sender, EventArgs e)
         {
             // Fields are captured on the UI thread here because the worker thread reads them. This
-            // runs before the busy check, so a click while busy still overwrites the values the
-            // running job may be using.
-            Init();
+            // runs only after the busy check, so a click while busy leaves the values the
+            // running job is using untouched.
             if (!bgwModbus.IsBusy)
+            {
+                Init();
                 bgwModbus.RunWorkerAsync(radRead.Checked);
+            }
             else
                 txtOutput.AppendText(Environment.NewLine + "Already busy...");
         }
@@ -198,7 +200,10 @@ namespace Renriren.Controls
         /// </summary>
         private void bgwModbus_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
-            txtOutput.AppendText(Environment.NewLine + Result);
+            if (e.Error != null)
+                txtOutput.AppendText(Environment.NewLine + e.Error.Message);
+            else
+                txtOutput.AppendText(Environment.NewLine + Result);
         }
 
         private void btnClear_Click(object sender, EventArgs e)
