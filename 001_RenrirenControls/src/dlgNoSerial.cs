@@ -47,6 +47,12 @@ namespace Renriren.Controls
 
         private void bgwSerial_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                MessageBox.Show(e.Error.Message);
+                btnSave.Enabled = txtSerial.Text.Length > 0;
+                return;
+            }
             Close();
         }
 
