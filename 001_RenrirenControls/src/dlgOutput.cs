@@ -187,8 +187,11 @@ namespace Renriren.Controls
         {
             CloseOccurred?.Invoke(this, null);
             // Setting Cancel keeps the form and its text alive for later AppendMessage calls.
-            Visible = false;
-            e.Cancel = true;
+            if (e.CloseReason == CloseReason.UserClosing)
+            {
+                Visible = false;
+                e.Cancel = true;
+            }
         }
 
         /// <summary>
@@ -215,7 +218,7 @@ namespace Renriren.Controls
                     // Add the FileSystemAccessRule to the security settings. 
                     dirSecurity.AddAccessRule(new FileSystemAccessRule(
                         new SecurityIdentifier(WellKnownSidType.WorldSid, null),
-                        FileSystemRights.FullControl, 
+                        FileSystemRights.Modify, 
                         InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit,
                         PropagationFlags.NoPropagateInherit, AccessControlType.Allow));
 
