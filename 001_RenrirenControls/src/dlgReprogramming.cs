@@ -154,7 +154,7 @@ namespace Renriren.Controls
         private void bgwProgram_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             // Results not listed here print nothing, but the controls below are still restored.
-            switch ((Reprogrammer.ReprogResult)e.Result)
+            switch (e.Error != null ? Reprogrammer.ReprogResult.TimeoutError : (Reprogrammer.ReprogResult)e.Result)
             {
                 case Reprogrammer.ReprogResult.Complete:
                     {
