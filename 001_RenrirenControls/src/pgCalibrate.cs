@@ -395,9 +395,9 @@ namespace Renriren.Controls
 
 		private void bgwAreYouThere_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
 		{
-			// A false or null answer pauses both timers; a true answer resumes them. The setter
-			// ignores repeated values.
-			PauseGraph = !Convert.ToBoolean(e.Result);
+			// A failed check or a false or null answer pauses both timers; a true answer resumes
+			// them. The setter ignores repeated values.
+			PauseGraph = (e.Error != null) || !Convert.ToBoolean(e.Result);
 		}
 
 		/// <summary>
