@@ -330,13 +330,14 @@ namespace Renriren.Controls
         }
 
         /// <summary>
-        /// Grouping and collating cancel each other. Populate alone is enough here because every
-        /// item already has its serial group.
+        /// Grouping and collating cancel each other. When collating was off, Populate alone is
+        /// enough because every item already has its serial group.
         /// </summary>
         private void chkGroup_CheckedChanged(object sender, EventArgs e)
         {
             if (IsInit)
                 return;
+            bool wasCollate = Collate;
             IsInit = true;
             lvwReports.UseGroups = chkGroup.Checked;
             if (Collate)
@@ -346,7 +347,10 @@ namespace Renriren.Controls
             }
 
             IsInit = false;
-            lvwReports.Populate();
+            if (wasCollate)
+                PopulateList();
+            else
+                lvwReports.Populate();
         }
 
         /// <summary>
