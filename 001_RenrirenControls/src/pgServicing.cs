@@ -58,9 +58,10 @@ namespace Renriren.Controls
             if (CurrentControl != null)
                 pnlContent.Controls.Remove(CurrentControl);
             CurrentControl = content;
-            // Removal of the old control happens before WizardInit; if WizardInit fails, the panel
-            // stays empty but CurrentControl still points at the new wizard, so GoHome will abort
-            // and deinit it.
+            // Removal of the old control happens before WizardInit; WizardInit fails only when its
+            // first page aborts, and that abort has already gone home through GoHome, which aborts
+            // and deinits this wizard because CurrentControl points at it. The sidebar is then
+            // left as home set it.
             if (content.WizardInit() == true)
             {
                 // This adds the new controls to the pnlContent panel.
@@ -70,6 +71,10 @@ namespace Renriren.Controls
                 // Locks the rest of the UI while any wizard other than the home menu is running.
                 AppGlobals.SetUILock(content != HomePage);
                 btnHome.Enabled = content != HomePage;
+            }
+            else
+            {
+                return;
             }
             // Entering a wizard saves the user's sidebar state and forces it collapsed; returning
             // to HomePage restores the saved state. Two non-home pages in a row would save the
