@@ -34,6 +34,8 @@ namespace Renriren.Controls
         {
             try
             {
+                if (disposing)
+                    Instances.Remove(this);
                 if (disposing && components != null)
                     components.Dispose();
             }
