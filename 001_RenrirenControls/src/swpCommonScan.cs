@@ -79,16 +79,6 @@ namespace Renriren.Controls
 						break;
 				}
 				
-				// This loop runs once per filter entry, so options added in earlier passes get
-				// further CheckedChanged handlers; the last option added is checked, which starts
-				// a scan through Option_CheckedChanged.
-				foreach (ScanOption so in pnlDevices.Controls)
-				{
-					so.CheckedChanged += Option_CheckedChanged;
-					if (so == pnlDevices.Controls[pnlDevices.Controls.Count - 1])
-						so.Checked = true;
-				}
-				
 				if (PopulateOnEntry)
 				{
 					foreach (Device.Device d in AppGlobalsModule.MainForm.pnlSideBar.Devices)
@@ -110,6 +100,16 @@ namespace Renriren.Controls
 						}
 					}
 				}
+			}
+			
+			// This loop runs once after all filter entries are handled, so each option gets one
+			// CheckedChanged handler; the last option added is checked, which starts a scan
+			// through Option_CheckedChanged.
+			foreach (ScanOption so in pnlDevices.Controls)
+			{
+				so.CheckedChanged += Option_CheckedChanged;
+				if (so == pnlDevices.Controls[pnlDevices.Controls.Count - 1])
+					so.Checked = true;
 			}
 			
 			lvwDevices.Populate();
@@ -221,7 +221,7 @@ namespace Renriren.Controls
 		
 		private void Scanner_ScanComplete(object sender, DeviceListEventArgs e)
 		{
-			btnContinue.Enabled = lvwDevices.SelectedItem != null;
+			btnContinue.Enabled = lvwDevices.SelectedItem != null && !bgwNext.IsBusy;
 			pnlDevices.Enabled = true;
 			LockHomeButton(false);
 			
@@ -243,7 +243,7 @@ namespace Renriren.Controls
 			if (Scanner.IsBusy)
 				Scanner.StopScan();
 			
-			btnContinue.Enabled = lvwDevices.SelectedItem != null;
+			btnContinue.Enabled = lvwDevices.SelectedItem != null && !bgwNext.IsBusy;
 		}
 		
 		private void btnContinue_Click(object sender, EventArgs e)
@@ -264,7 +264,8 @@ namespace Renriren.Controls
 			
 			LockHomeButton(true);
 			
-			bgwNext.RunWorkerAsync(lvwDevices.SelectedItem.Tag);
+			NextDevice = d;
+			bgwNext.RunWorkerAsync(d);
 		}
 		
 		private void Option_CheckedChanged(object sender, EventArgs e)
@@ -285,6 +286,8 @@ namespace Renriren.Controls
 		
 		private DateTime DevTime;
 		
+		private Device.Device NextDevice;
+		
 		private void bgwNext_DoWork(object sender, DoWorkEventArgs e)
 		{
 			// Both calls run on the worker thread; DevTime is read only after completion, in
@@ -301,9 +304,9 @@ namespace Renriren.Controls
 			// Continue is enabled again.
 			if (e.Result != null && Convert.ToBoolean(e.Result))
 			{
-				// Reads the selection again rather than the worker argument, so the list selection
-				// must not change while the worker runs.
-				Device.Device d = (Device.Device)lvwDevices.SelectedItem.Tag;
+				// Uses the device passed to the worker, so later list selection changes do not
+				// matter.
+				Device.Device d = NextDevice;
 				
 				AppGlobalsModule.MainForm.SetActiveDevice(d);
 				Wizard.UpdateDevice();
