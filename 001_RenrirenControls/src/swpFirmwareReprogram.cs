@@ -343,7 +343,7 @@ namespace Renriren.Controls
         private void bgwReprogram_RunWorkerCompleted(System.Object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             Reprogrammer.ReprogResult Result;
-            Result = (Reprogrammer.ReprogResult)System.Enum.ToObject(typeof(Reprogrammer.ReprogResult), e.Result);
+            Result = (Reprogrammer.ReprogResult)System.Enum.ToObject(typeof(Reprogrammer.ReprogResult), e.Error != null ? (object)(-1) : e.Result);
 
             // -1 is not a ReprogResult member, so it is checked as an integer before the named
             // results.
