@@ -124,10 +124,9 @@ namespace Renriren.Controls
                             // exact file later.
                             newItem.Tag = file.FullName;
                             lvwFirmware.AddItem(newItem);
-                            // The newest file is chosen by the length of its version string alone:
-                            // "1.10" replaces "1.9", but "2.0" does not replace "1.9". On equal
-                            // length, the first file found stays selected.
-                            if (RecentItem is null || Reprogrammer.FileVersion.Length > RecentItem.SubItems[2].Text.Length)
+                            // The newest file is chosen by comparing version numbers part by part.
+                            // On equal versions, the first file found stays selected.
+                            if (RecentItem is null || CompareVersions(Reprogrammer.FileVersion, RecentItem.SubItems[2].Text) > 0)
                                 RecentItem = newItem;
                         }
                     }
@@ -154,14 +153,14 @@ namespace Renriren.Controls
             }
             else
             {
-                // This is a string comparison, not a numeric one, so "1.10" compared with "1.9"
-                // counts as smaller because '1' sorts before '9'.
-                if (lvwFirmware.SelectedItem.SubItems[2].Text.CompareTo(AppGlobalsModule.ActiveDevice.Version) > 0)
+                // Versions are compared part by part as numbers, so "1.10" counts as larger than
+                // "1.9".
+                if (CompareVersions(lvwFirmware.SelectedItem.SubItems[2].Text, AppGlobalsModule.ActiveDevice.Version) > 0)
                 {
                     lblFileInfo.Text = AppGlobalsModule.LoadStr("FirmwareVersionNewer");
                     lblFileInfo.ForeColor = System.Drawing.Color.ForestGreen;
                 }
-                else if (lvwFirmware.SelectedItem.SubItems[2].Text.CompareTo(AppGlobalsModule.ActiveDevice.Version) < 0)
+                else if (CompareVersions(lvwFirmware.SelectedItem.SubItems[2].Text, AppGlobalsModule.ActiveDevice.Version) < 0)
                 {
                     lblFileInfo.Text = AppGlobalsModule.LoadStr("FirmwareVersionOlder");
                     lblFileInfo.ForeColor = AppGlobalsModule.ActiveColourTheme.ErrorText;
@@ -188,9 +187,34 @@ namespace Renriren.Controls
             // The selected file is parsed again because the scan left the Reprogrammer holding the
             // last scanned file, not the chosen one. This relies on a selection existing, which
             // the button's enabled state enforces.
-            Reprogrammer.Parse(Convert.ToString(lvwFirmware.SelectedItem.Tag), "");
+            if (Reprogrammer.Parse(Convert.ToString(lvwFirmware.SelectedItem.Tag), "") != Renriren.Device.Reprogrammer.ReprogResult.Okay)
+            {
+                InitFirmwareFiles();
+                return;
+            }
             Reprogrammer.ExtractFlag = chkMaintainConfig.Checked;
             OnNextPage();
+        }
+
+        /// <summary>
+        /// Compare two version strings part by part, numerically where both parts are numbers.
+        /// </summary>
+        private static int CompareVersions(string a, string b)
+        {
+            string[] partsA = (a ?? "").Split('.');
+            string[] partsB = (b ?? "").Split('.');
+            for (int i = 0; i < Math.Min(partsA.Length, partsB.Length); i++)
+            {
+                int numA, numB;
+                int result;
+                if (int.TryParse(partsA[i], out numA) && int.TryParse(partsB[i], out numB))
+                    result = numA.CompareTo(numB);
+                else
+                    result = string.CompareOrdinal(partsA[i], partsB[i]);
+                if (result != 0)
+                    return result;
+            }
+            return partsA.Length.CompareTo(partsB.Length);
         }
     }
 }
