@@ -122,7 +122,7 @@ namespace Renriren.Controls
             flpControls.Enabled = true;
             // Maximum is set before Value. Setting a Value above the old Maximum would throw.
             nudPages.Maximum = TotalPages;
-            nudPages.Value = (decimal)1;
+            nudPages.Value = (decimal)Math.Max(1, Math.Min(rptViewer.CurrentPage, TotalPages));
             lblPages.Text = "/ " + TotalPages.ToString();
             btnPrevPage.Enabled = nudPages.Value > 1;
             btnNextPage.Enabled = nudPages.Value < TotalPages;
