@@ -112,8 +112,9 @@ namespace Renriren.Controls
 
         private void bgwSerial_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
-            AddWizardEvent(Convert.ToBoolean(e.Result), "Write");
-            if (Convert.ToBoolean(e.Result))
+            bool ok = e.Error == null && Convert.ToBoolean(e.Result);
+            AddWizardEvent(ok, "Write");
+            if (ok)
             {
                 this.btnSave.Text = AppGlobalsModule.LoadStr("Save");
                 // The cached serial changes only after a successful write, and the sidebar text is
