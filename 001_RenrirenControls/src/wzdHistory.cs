@@ -838,7 +838,7 @@ namespace Renriren.Controls
 
 		private void lvwHistory_Click(object sender, EventArgs e)
 		{
-			if (lvwHistory.MouseOverItem != null)
+			if (lvwHistory.MouseOverItem != null && lvwHistory.MouseOverItem.Tag != null)
 			{
 				// The Tag holds the matched calibration report, or null when there was none.
 				Data.ReportInfo = (ReportInfo)lvwHistory.MouseOverItem.Tag;
