@@ -338,6 +338,7 @@ namespace Renriren.Device
 
 			// finish building sql
 			sql += " FROM " + table + " WHERE ReportKey = " + key;
+			this.TableIndex = 0;
 
 			// attempt query execution
 			if (Execute(sql))
@@ -527,7 +528,8 @@ namespace Renriren.Device
 			{
 				if (Execute(sql))
 				{
-					dr = DatabaseResult.Success;
+					if (dr == DatabaseResult.Fail)
+						dr = DatabaseResult.Success;
 
 					// fire updated event if we have listeners
 					if (this.DatabaseUpdated != null)
@@ -606,7 +608,8 @@ namespace Renriren.Device
 							// fire updated event if we have listeners
 							if (this.DatabaseUpdated != null)
 								this.DatabaseUpdated(this, new EventArgs());
-							dr = DatabaseResult.Success;
+							if (dr == DatabaseResult.Fail)
+								dr = DatabaseResult.Success;
 						}
 						else
 							// failed to get id
@@ -618,7 +621,8 @@ namespace Renriren.Device
 						// needed to be returned, as such simply return a bool result as a success
 						if (this.DatabaseUpdated != null)
 							this.DatabaseUpdated(this, new EventArgs());
-						dr = DatabaseResult.Success;
+						if (dr == DatabaseResult.Fail)
+							dr = DatabaseResult.Success;
 					}
 				}
 				else
