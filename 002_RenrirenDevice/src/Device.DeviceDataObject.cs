@@ -237,7 +237,7 @@ namespace Renriren.Device
                 dt = DBComms.DataTable;
             }
 
-            if (doRead)
+            if (doRead && dt != null)
             {
                 InterpretDataTable(dt);
             }
@@ -334,7 +334,10 @@ namespace Renriren.Device
                 {
                     value = 0;
                 }
-                value = AppGlobals.CalcSecs(Convert.ToDateTime(value));
+                else
+                {
+                    value = AppGlobals.CalcSecs(Convert.ToDateTime(value));
+                }
             }
             else if (type.BaseType == typeof(Enum))
             {
@@ -462,12 +465,14 @@ namespace Renriren.Device
             {
                 var att = (ModbusRegister)prop.GetCustomAttributes(typeof(ModbusRegister), true).First();
 
-                if (att.Address != lastAddress + 1)
+                if (command == null || att.Address != lastAddress + 1)
                 {
                     // New section
                     command = new ModbusRead(att.Address, this);
                     commands.Add(command);
                 }
+                lastAddress = att.Address;
+
                 command.Add(prop, att);
             }
 
@@ -515,7 +520,7 @@ namespace Renriren.Device
             {
                 var att = (ModbusRegister)prop.GetCustomAttributes(typeof(ModbusRegister), true).First();
 
-                if (att.Address != lastAddress + 1)
+                if (command == null || att.Address != lastAddress + 1)
                 {
                     // New section
                     command = new ModbusWrite(att.Address);
