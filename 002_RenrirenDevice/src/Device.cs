@@ -37,10 +37,12 @@ namespace Renriren.Device
                 {
                     if (Version.Contains("V"))                                     
                     {
-                        // Split with a count of 1 yields the whole string as one element, and
-                        // ToString on the array gives the type name, so TryParse fails and val is
-                        // reset to 0 whenever Version contains "V".
-                        int.TryParse(Version.Split(new char[] { 'V' }, 1).ToString(), out val) ;
+                        // The text after the first "V" is parsed; val is kept only if parsing succeeds.
+                        int parsed;
+                        if (int.TryParse(Version.Split(new char[] { 'V' })[1], out parsed))
+                        {
+                            val = parsed;
+                        }
                     }
           
                 }
