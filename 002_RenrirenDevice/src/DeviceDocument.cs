@@ -67,7 +67,11 @@ namespace Renriren.Device
                 // Turning off the resolver stops the reader fetching external entities or DTDs
                 // named in the file.
                 reader.XmlResolver = null;
-                Device = (T)Serialiser.Deserialize(reader);
+                DeviceDocument<T> doc = (DeviceDocument<T>)Serialiser.Deserialize(reader);
+                DeviceType = doc.DeviceType;
+                Config = doc.Config;
+                Channels = doc.Channels;
+                Bays = doc.Bays;
             }
         }
 
