@@ -200,8 +200,7 @@ namespace Renriren.Device
 
 		/// <summary>
 		/// For each channel 1..5, register 350 selects the channel and register 510 is then read as
-		/// a 32-bit seconds value. The write result is not checked, so a failed select can return
-		/// another channel's date.
+		/// a 32-bit seconds value. Returns null if either transfer fails for any channel.
 		/// </summary>
 		public List<DateTime> GetDueDates()
 		{
@@ -209,8 +208,10 @@ namespace Renriren.Device
 
 			for (int i = 1; i <= 5; i++)
 			{
-				Write(350, i);
-				Read(510, 2);
+				if (!Write(350, i))
+					return null;
+				if (!Read(510, 2))
+					return null;
 				ret.Add(AppGlobals.CalcDate(AppGlobals.Int32FromBytes(MBComms.ResultBytes, 0)));
 			}
 
