@@ -525,13 +525,13 @@ namespace Renriren.Device
                 byte[] b = Encoding.ASCII.GetBytes(sb.ToString());
                 List<DatabaseComms.ReadWriteObject> rows = new List<DatabaseComms.ReadWriteObject>();
                 rows.Add(new DatabaseComms.ReadWriteObject("Verify", AppGlobals.GetCRC(b), DatabaseComms.ReadWriteObject.FieldType.NumberType));
-                // Events.First() throws InvalidOperationException when no events were read before
-                // the terminator.
-                rows.Add(new DatabaseComms.ReadWriteObject("FirstLog", AppGlobals.CalcSecs(this.Events.First().CorrectedTime), DatabaseComms.ReadWriteObject.FieldType.NumberType));
+                // FirstLog is only stored when at least one event was read before the terminator.
+                if (this.Events.Count > 0)
+                    rows.Add(new DatabaseComms.ReadWriteObject("FirstLog", AppGlobals.CalcSecs(this.Events.First().CorrectedTime), DatabaseComms.ReadWriteObject.FieldType.NumberType));
                 string target = this.DBKey.ToString();
                 // This second write updates the row CreateNewLogEntry inserted, since insert is
                 // false and target holds its ID.
-                this.DBComms.WriteValuesToTable("Logs", rows, ref target, false, "ID");
+                ret = this.DBComms.WriteValuesToTable("Logs", rows, ref target, false, "ID") == DatabaseComms.DatabaseResult.Success;
                 this.DBKey = Convert.ToInt32(target);
                 return ret;
             }
@@ -857,39 +857,39 @@ namespace Renriren.Device
                 
                 this.MenuDisplayContrast = Convert.ToInt32(xml.GetSetting("Device", "MenuDisplayContrast", "0"));
                 this.ChannelDisplayContrast = Convert.ToInt32(xml.GetSetting("Device", "ChannelDisplayContrast", "0"));
-                this.CommonRelayLowType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting("Device", "CommonRelayLowType", "0");
-                this.CommonRelayLowEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)xml.GetSetting("Device", "CommonRelayLowEnergisation", "0");
-                this.CommonRelayHighType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting("Device", "CommonRelayHighType", "0");
-                this.CommonRelayHighEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)xml.GetSetting("Device", "CommonRelayHighEnergisation", "0");
-                this.CommonRelayFaultType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting("Device", "CommonRelayFaultType", "0");
-                this.CommonRelayFaultEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)xml.GetSetting("Device", "CommonRelayFaultEnergisation", "0");
-                this.SounderAVDriveType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting("Device", "SounderAVDriveType", "0");
-                this.BeaconAVDriveType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting("Device", "BeaconAVDriveType", "0");
-                this.MainsFailConfig = (GasmasterEnums.GasmasterMainsFailType)xml.GetSetting("Device", "MainsFailConfig", "0");
-                this.PellSaverThreshold = (float)xml.GetSetting("Device", "PellSaverThreshold", "0");
+                this.CommonRelayLowType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayLowType", "0"));
+                this.CommonRelayLowEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayLowEnergisation", "0"));
+                this.CommonRelayHighType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayHighType", "0"));
+                this.CommonRelayHighEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayHighEnergisation", "0"));
+                this.CommonRelayFaultType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayFaultType", "0"));
+                this.CommonRelayFaultEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)Convert.ToInt32(xml.GetSetting("Device", "CommonRelayFaultEnergisation", "0"));
+                this.SounderAVDriveType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting("Device", "SounderAVDriveType", "0"));
+                this.BeaconAVDriveType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting("Device", "BeaconAVDriveType", "0"));
+                this.MainsFailConfig = (GasmasterEnums.GasmasterMainsFailType)Convert.ToInt32(xml.GetSetting("Device", "MainsFailConfig", "0"));
+                this.PellSaverThreshold = Convert.ToSingle(xml.GetSetting("Device", "PellSaverThreshold", "0"));
                 for (int i = 0; i <= 3; i++)
                 {
                     string name = "Channel_" + (i + 1);
                     this.ChannelData[i].Location = Convert.ToString(xml.GetSetting(name, "Location", ""));
                     this.ChannelData[i].GasName = Convert.ToString(xml.GetSetting(name, "GasName", ""));
-                    this.ChannelData[i].Type = (GasmasterEnums.GasmasterChannelType)xml.GetSetting(name, "Type", "0");
-                    this.ChannelData[i].Range = (float)xml.GetSetting(name, "Range", "0");
-                    this.ChannelData[i].Unit = (GasmasterEnums.GasmasterUnitType)xml.GetSetting(name, "Unit", "0");
-                    this.ChannelData[i].Alarm1On = (float)xml.GetSetting(name, "Alarm1On", "0");
-                    this.ChannelData[i].Alarm1Off = (float)xml.GetSetting(name, "Alarm1Off", "0");
-                    this.ChannelData[i].Alarm1Direction = (GasmasterEnums.GasmasterChannelDirection)xml.GetSetting(name, "Alarm1Direction", "0");
-                    this.ChannelData[i].Alarm1RelayType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting(name, "Alarm1RelayType", "0");
-                    this.ChannelData[i].Alarm1RelayEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)xml.GetSetting(name, "Alarm1RelayEnergisation", "0");
-                    this.ChannelData[i].Alarm2On = (float)xml.GetSetting(name, "Alarm2On", "0");
-                    this.ChannelData[i].Alarm2Direction = (GasmasterEnums.GasmasterChannelDirection)xml.GetSetting(name, "Alarm2Direction", "0");
-                    this.ChannelData[i].Alarm2RelayType = (GasmasterEnums.GasmasterRelayType)xml.GetSetting(name, "Alarm2RelayType", "0");
-                    this.ChannelData[i].Alarm2RelayEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)xml.GetSetting(name, "Alarm2RelayEnergisation", "0");
-                    this.ChannelData[i].InterpretLow = (GasmasterEnums.GasmasterChannelFaultInterpret)xml.GetSetting(name, "InterpretLow", "0");
-                    this.ChannelData[i].ApplyZFS = (GasmasterEnums.GasmasterChannelZFS)xml.GetSetting(name, "ApplyZFS", "0");
-                    this.ChannelData[i].ResetTime = (int)xml.GetSetting(name, "ResetTime", "0");
-                    this.ChannelData[i].StabilisationTime = (int)xml.GetSetting(name, "StabilisationTime", "0");
-                    this.ChannelData[i].Alarm1Silent = (GasmasterEnums.GasmasterAlarmSilentType)xml.GetSetting(name, "Alarm1Silent", "0");
-                    this.ChannelData[i].InputScaleLimit = (float)xml.GetSetting(name, "InputScaleLimit", "0");
+                    this.ChannelData[i].Type = (GasmasterEnums.GasmasterChannelType)Convert.ToInt32(xml.GetSetting(name, "Type", "0"));
+                    this.ChannelData[i].Range = Convert.ToSingle(xml.GetSetting(name, "Range", "0"));
+                    this.ChannelData[i].Unit = (GasmasterEnums.GasmasterUnitType)Convert.ToInt32(xml.GetSetting(name, "Unit", "0"));
+                    this.ChannelData[i].Alarm1On = Convert.ToSingle(xml.GetSetting(name, "Alarm1On", "0"));
+                    this.ChannelData[i].Alarm1Off = Convert.ToSingle(xml.GetSetting(name, "Alarm1Off", "0"));
+                    this.ChannelData[i].Alarm1Direction = (GasmasterEnums.GasmasterChannelDirection)Convert.ToInt32(xml.GetSetting(name, "Alarm1Direction", "0"));
+                    this.ChannelData[i].Alarm1RelayType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting(name, "Alarm1RelayType", "0"));
+                    this.ChannelData[i].Alarm1RelayEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)Convert.ToInt32(xml.GetSetting(name, "Alarm1RelayEnergisation", "0"));
+                    this.ChannelData[i].Alarm2On = Convert.ToSingle(xml.GetSetting(name, "Alarm2On", "0"));
+                    this.ChannelData[i].Alarm2Direction = (GasmasterEnums.GasmasterChannelDirection)Convert.ToInt32(xml.GetSetting(name, "Alarm2Direction", "0"));
+                    this.ChannelData[i].Alarm2RelayType = (GasmasterEnums.GasmasterRelayType)Convert.ToInt32(xml.GetSetting(name, "Alarm2RelayType", "0"));
+                    this.ChannelData[i].Alarm2RelayEnergisation = (GasmasterEnums.GasmasterRelayEnergisation)Convert.ToInt32(xml.GetSetting(name, "Alarm2RelayEnergisation", "0"));
+                    this.ChannelData[i].InterpretLow = (GasmasterEnums.GasmasterChannelFaultInterpret)Convert.ToInt32(xml.GetSetting(name, "InterpretLow", "0"));
+                    this.ChannelData[i].ApplyZFS = (GasmasterEnums.GasmasterChannelZFS)Convert.ToInt32(xml.GetSetting(name, "ApplyZFS", "0"));
+                    this.ChannelData[i].ResetTime = Convert.ToInt32(xml.GetSetting(name, "ResetTime", "0"));
+                    this.ChannelData[i].StabilisationTime = Convert.ToInt32(xml.GetSetting(name, "StabilisationTime", "0"));
+                    this.ChannelData[i].Alarm1Silent = (GasmasterEnums.GasmasterAlarmSilentType)Convert.ToInt32(xml.GetSetting(name, "Alarm1Silent", "0"));
+                    this.ChannelData[i].InputScaleLimit = Convert.ToSingle(xml.GetSetting(name, "InputScaleLimit", "0"));
                 }
                 return true;
             }
@@ -918,7 +918,7 @@ namespace Renriren.Device
                     // System Name
                     cfgb = new byte[16];
                     AppGlobals.AddStringToArray(ref cfgb, 0, this.SystemName, false);
-                    if (!this.Write(5, cfgb))
+                    if (!this.Write(12, cfgb))
                         return false;
                     // The buffer is 48 bytes for the short GasmasterII layout and 50 otherwise,
                     // matching the register counts used by ReadFromDevice.
