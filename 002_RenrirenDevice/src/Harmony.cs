@@ -894,9 +894,8 @@ namespace Renriren.Device
                 return false;
             }
 
-            // Convert.ToByte throws on any value above 255, so this write only goes through for
-            // very small second counts.
-            if (!Write(536, Convert.ToByte(get_HarmonyChannel(idx - 1).FirstCalDate), ModbusComms.IntegerType.UInt32))
+            // The first cal date is written as a 32-bit seconds count.
+            if (!Write(536, Convert.ToInt32(get_HarmonyChannel(idx - 1).FirstCalDate), ModbusComms.IntegerType.UInt32))
             {
                 return false;
             }
@@ -4090,10 +4089,10 @@ namespace Renriren.Device
                     var partB = new System.Collections.BitArray(32);
                     for (int col = 0; col <= 31; col++)
                     {
-                        // Here a bit is set when the pixel has non-zero alpha, and column 0 goes
-                        // to bit 0. This is not the same rule as the device encoding.
-                        partA[col] = img.GetPixel(col, row).A != 0;
-                        partB[col] = img.GetPixel(col + 32, row).A != 0;
+                        // Here a bit is set for a dark pixel, as in the device encoding, but
+                        // column 0 goes to bit 0.
+                        partA[col] = img.GetPixel(col, row).R == 0;
+                        partB[col] = img.GetPixel(col + 32, row).R == 0;
                     }
 
                     int[] parts = new int[2];
