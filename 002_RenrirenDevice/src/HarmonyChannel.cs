@@ -69,8 +69,8 @@ namespace Renriren.Device
 			if (!Write(350, reg))
 				return false;
 
-			// Reads 26 registers (52 bytes), but only the first 40 bytes are parsed; bytes 12 to
-			// 17 are skipped.
+			// Reads 26 registers (52 bytes), but only the first 36 bytes are parsed; bytes 12 to
+			// 13 are skipped.
 			if (!Read(351, 26))
 				return false;
 
@@ -80,13 +80,13 @@ namespace Renriren.Device
 			DisplayName = AppGlobals.StringFromBytes(reg, 2, 4);
 			DisplayUnits = (Harmony.CharacterisationData.Unit)AppGlobals.Int16FromBytes(reg, 6);
 			Range = AppGlobals.FloatFromBytes(reg, 8);
-			Alarm1Level = AppGlobals.FloatFromBytes(reg, 18);
-			Alarm1Type = AppGlobals.Int16FromBytes(reg, 22);
-			Alarm1Latching = AppGlobals.Int16FromBytes(reg, 24);
-			Alarm2Level = AppGlobals.FloatFromBytes(reg, 26);
-			Alarm2Type = AppGlobals.Int16FromBytes(reg, 30);
-			STWA = AppGlobals.FloatFromBytes(reg, 32);
-			LTWA = AppGlobals.FloatFromBytes(reg, 36);
+			Alarm1Level = AppGlobals.FloatFromBytes(reg, 14);
+			Alarm1Type = AppGlobals.Int16FromBytes(reg, 18);
+			Alarm1Latching = AppGlobals.Int16FromBytes(reg, 20);
+			Alarm2Level = AppGlobals.FloatFromBytes(reg, 22);
+			Alarm2Type = AppGlobals.Int16FromBytes(reg, 26);
+			STWA = AppGlobals.FloatFromBytes(reg, 28);
+			LTWA = AppGlobals.FloatFromBytes(reg, 32);
 
 			// The reads from here on do not select the channel again; they rely on the earlier
 			// write to register 350.
@@ -97,7 +97,7 @@ namespace Renriren.Device
 
 			LogThreshold = AppGlobals.FloatFromBytes(reg, 0);
 
-			if (!Read(508, 30))
+			if (!Read(506, 30))
 				return false;
 			reg = MBComms.ResultBytes;
 
