@@ -349,9 +349,9 @@ namespace Renriren.Device
 						b = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
 					break;
 				case FeatureType.ZeroTrim:
-					// Reads 3500 for ZeroTrim although SetProcessValue writes 3499, and 3501 for
-					// SpanAdjust. The read and write addresses are not the same.
-					if (Read(3500, 2))
+					// Reads 3499 for ZeroTrim, where SetProcessValue writes it, and 3501 for
+					// SpanAdjust. The read and write addresses are the same.
+					if (Read(3499, 2))
 						b = AppGlobals.FloatFromBytes(MBComms.ResultBytes, 0);
 					break;
 				case FeatureType.SpanAdjust:
@@ -1069,7 +1069,7 @@ namespace Renriren.Device
 					// The PCB trace opens and closes section 7000 a second time. Each block is
 					// applied and checked on its own.
 					if (OpenSection(7000) == false) return false;
-					if (Write(7007, b) == false) return false;
+					if (Write(7042, b) == false) return false;
 					ThreadReport(thread, "ApplyingPCBTraceChanges");
 					if (CloseSection(7000, sections) == false) return false;
 					if (SaveResult != Convert.ToInt32(CONFIG_RESULT.OK)) return false;
