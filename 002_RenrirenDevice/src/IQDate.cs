@@ -49,13 +49,13 @@ namespace Renriren.Device {
 			return new DateTime(this.Year, this.Month, this.Day);
 		}
 		/// <summary>
-		/// Writes day, month and year offset into bytes 0 to 2; byte 3 stays zero.
+		/// Writes year offset into bytes[1], month into [2] and day into [3]; byte 0 stays zero.
 		/// </summary>
 		public byte[] ToBytes() {
 			byte[] b = new byte[4];
-			b[0] = (byte)this.Day;
-			b[1] = (byte)this.Month;
-			b[2] = (byte)(this.Year % 2000);
+			b[3] = (byte)this.Day;
+			b[2] = (byte)this.Month;
+			b[1] = (byte)(this.Year % 2000);
 			return b;
 		}
 		public uint ToSecs() {
