@@ -206,7 +206,7 @@ namespace Renriren.Device
                     }
 
                     // The 80-byte production write stops before the PCB trace at byte 80, so the
-                    // trace is written only when Production is not requested.
+                    // trace is written separately.
                     if (sections == null || sections.Contains((int)SectionID.Production))
                     {
                         // Production
@@ -221,15 +221,14 @@ namespace Renriren.Device
                             return false;
                         }
                     }
-                    else if (sections.Contains((int)SectionID.PCBTrace))
+                    if (sections == null || sections.Contains((int)SectionID.PCBTrace))
                     {
                         // PCB trace separately
                         bytes = new byte[32];
                         AppGlobals.AddStringToArray(ref bytes, 0, this.PCBTrace);
-                        // Register 8505 is 10 registers past 8500, i.e. byte 20... no: it is the
-                        // trace offset only if registers are counted as words; 8500 + 80 bytes / 2
-                        // would be 8540, so the address stands as given.
-                        if (!Write(8505, bytes))
+                        // Registers are counted as words, so byte 80 of the production block is
+                        // register 8500 + 80 bytes / 2 = 8540.
+                        if (!Write(8540, bytes))
                         {
                             return false;
                         }
