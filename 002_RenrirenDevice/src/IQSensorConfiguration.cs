@@ -90,7 +90,7 @@ namespace Renriren.Device
                         bytes = new byte[32];
                         AppGlobals.AddStringToArray(ref bytes, 0, PCBTraceNumber, false);
 
-                        if (Write(2306, bytes) == false)
+                        if (Write(2348, bytes) == false)
                         {
                             return false;
                         }
