@@ -89,7 +89,7 @@ namespace Renriren.Device
                 MaxValue = AppGlobals.FloatFromBytes(bytes, 20);
                 Obscuration = AppGlobals.FloatFromBytes(bytes, 32);
                 // Temperature and voltages are sent in tenths; for example a raw 235 gives 23.5.
-                Temperature = AppGlobals.FloatFromBytes(bytes, 36) / 10;
+                Temperature = AppGlobals.Int16FromBytes(bytes, 36) / 10f;
                 // Only 16 bits are read into this 32-bit property.
                 PositiveSafety = AppGlobals.UInt16FromBytes(bytes, 38);
 
@@ -98,8 +98,8 @@ namespace Renriren.Device
                     return false;
                 }
                 bytes = MBComms.ResultBytes;
-                SupplyVoltage = AppGlobals.FloatFromBytes(bytes, 2) / 10;
-                ProcessorVcc = AppGlobals.FloatFromBytes(bytes, 4) / 10;
+                SupplyVoltage = AppGlobals.Int16FromBytes(bytes, 2) / 10f;
+                ProcessorVcc = AppGlobals.Int16FromBytes(bytes, 4) / 10f;
                 OriginalGain = AppGlobals.FloatFromBytes(bytes, 76);
                 ClearAirRefLevel = AppGlobals.UInt32FromBytes(bytes, 80);
                 GasZeroCalData = AppGlobals.Int16FromBytes(bytes, 84);
