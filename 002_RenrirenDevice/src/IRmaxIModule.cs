@@ -125,7 +125,7 @@ namespace Renriren.Device
             /// <summary>
             /// Writes the three production strings as one 40-byte block to register 7, then seals
             /// the section with a verify code. If opening the section fails, nothing is written and
-            /// the result depends on the SaveResult left from earlier.
+            /// false is returned.
             /// </summary>
             public override bool WriteToDevice(List<int> sections = null, BackgroundWorker thread = null)
             {
@@ -133,6 +133,7 @@ namespace Renriren.Device
                 if (thread != null) thread.ReportProgress(0, "WritingProductionData");
 
                 // Open section for writing
+                SaveResult = 0;
                 if (OpenWrite())
                 {
                     // Create data block
@@ -177,8 +178,8 @@ namespace Renriren.Device
             /// <summary>
             /// Seals the production section. It writes the verify code, waits for the verification
             /// flag to clear, requests the close, and returns the final section status.
-            /// WriteToDevice treats 4 as success. The return values of Write and Read are ignored
-            /// here, and both polling loops repeat until the device reports a different value, with
+            /// WriteToDevice treats 4 as success. The return values of Write are ignored, a failed
+            /// Read returns -1, and both polling loops repeat until the device reports a different value, with
             /// no retry limit or timeout.
             /// </summary>
             private int CloseWrite()
@@ -198,7 +199,7 @@ namespace Renriren.Device
                     // Register 1303 is polled here until it reads zero. The same register is then
                     // written with 0x0002 to close the section, so this wait must finish before
                     // the close is sent.
-                    Read(1303, 1);
+                    if (!Read(1303, 1)) return -1;
                     result = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
                 while (result != 0);
@@ -214,7 +215,7 @@ namespace Renriren.Device
                 // reads at least once, and any other value is returned as the outcome.
                 do
                 {
-                    Read(1304, 1);
+                    if (!Read(1304, 1)) return -1;
                     state = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
                 while (state == 0x0002);
@@ -476,12 +477,13 @@ namespace Renriren.Device
 
             /// <summary>
             /// Opens the characterisation section, writes every register group, and seals it only
-            /// if all the writes succeeded. If any step fails, CloseWrite is skipped and success
-            /// depends on the SaveResult left from an earlier write.
+            /// if all the writes succeeded. If any step fails, CloseWrite is skipped and false is
+            /// returned.
             /// </summary>
             public override bool WriteToDevice(List<int> sections = null, BackgroundWorker thread = null)
             {
                 // Write to device configuration
+                SaveResult = 0;
                 if (OpenWrite())
                 {
                    if (PerformWrite())
@@ -863,7 +865,7 @@ namespace Renriren.Device
                 int result = 0;
                 do
                 {
-                    Read(1303, 1);
+                    if (!Read(1303, 1)) return -1;
                     result = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
                 while (result != 0);
@@ -877,7 +879,7 @@ namespace Renriren.Device
                 UInt16 state = 0x0002;
                 do
                 {
-                    Read(1304, 1);
+                    if (!Read(1304, 1)) return -1;
                     state = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
                 while (state == 0x0002);
