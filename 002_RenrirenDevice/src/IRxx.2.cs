@@ -468,12 +468,12 @@ namespace Renriren.Device
                     if (IsIRmax)
                     {
                         // 4mA - 20mA
-                        SignalRange = Convert.ToSingle(new decimal(1600) / FSD);
+                        SignalRange = Convert.ToSingle(new decimal(1600) / value);
                     }
                     else
                     {
                         // 0mA - 100mA
-                        SignalRange = Convert.ToSingle(new decimal(10000) / FSD);
+                        SignalRange = Convert.ToSingle(new decimal(10000) / value);
                     }
                 }
             }
@@ -872,9 +872,8 @@ namespace Renriren.Device
             }
 
             /// <summary>
-            /// Polls 1602 every 100 ms until it reads 0. The result of Read is ignored, so a failed
-            /// read leaves the value from the last result bytes in use. There is no upper time
-            /// limit.
+            /// Polls 1602 every 100 ms until it reads 0. A failed read ends the wait. There is no
+            /// upper time limit.
             /// </summary>
             private void WaitForCompletedWrite()
             {
@@ -885,7 +884,10 @@ namespace Renriren.Device
                     {
                         Thread.Sleep(100);
                     }
-                    Read(1602, 1);
+                    if (!Read(1602, 1))
+                    {
+                        return;
+                    }
                     timer = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
                 while (timer != 0);
