@@ -372,7 +372,7 @@ namespace Renriren.Device
                 throw;
             }
 
-            return null;
+            return dev;
         }
 
         /// <summary>
@@ -487,6 +487,7 @@ namespace Renriren.Device
                                 }
                                 else
                                 {
+                                    dev.ClosePort();
                                     return null;
                                 }
                             }
@@ -655,6 +656,10 @@ namespace Renriren.Device
                                 Worker.CancelAsync();
                             }
                         }
+                        else
+                        {
+                            dev.ClosePort();
+                        }
                     }
                     else
                     {
@@ -764,6 +769,10 @@ namespace Renriren.Device
                         {
                             Worker.CancelAsync();
                         }
+                    }
+                    else
+                    {
+                        dev.ClosePort();
                     }
                 }
             }
