@@ -843,8 +843,7 @@ namespace Renriren.Device
 
         public bool WriteConfigurationData()
         {
-            SprintProMesageSystem.WriteConfiguration(headerOne, headerTwo);
-            return true;
+            return SprintProMesageSystem.WriteConfiguration(headerOne, headerTwo);
         }
         #endregion
         public class SprintProConfigurationData : ConfigurationData
@@ -1112,11 +1111,11 @@ namespace Renriren.Device
                     CO2AlarmS = "0";
                     NOAlarmS = "0";
                     if (!dev.SetDeviceCfg("fuel cfg set " + FuelSelection.ToString())) return false;
-                    // Temperature, pressure, backlight and key-click values index their arrays
-                    // directly, so a -1 left by an unreadable reply would throw here.
-                    if (!dev.SetDeviceCfg("temp cfg set " + TemperatureUnitsRead[TemperatureUnit])) return false;
-                    if (!dev.SetDeviceCfg("pressure cfg set " + PressureArgs[PressureUnit])) return false;
-                    if (!dev.SetDeviceCfg("blight cfg set " + BackLightSetArgs[BacklightLevel])) return false;
+                    // Temperature, pressure and backlight values of -1, left by an unreadable reply,
+                    // are not sent; the key-click value indexes its array directly.
+                    if (TemperatureUnit != -1 && !dev.SetDeviceCfg("temp cfg set " + TemperatureUnitsRead[TemperatureUnit])) return false;
+                    if (PressureUnit != -1 && !dev.SetDeviceCfg("pressure cfg set " + PressureArgs[PressureUnit])) return false;
+                    if (BacklightLevel != -1 && !dev.SetDeviceCfg("blight cfg set " + BackLightSetArgs[BacklightLevel])) return false;
                     if (!dev.SetDeviceCfg("ui cfg set keyclick " + KeyClickOptions[KeyClickDisabled])) return false;
                     if (Efficiency != -1)
                     {
