@@ -993,11 +993,12 @@ namespace Renriren.Device
             // Order matters. The loops and the provider are stopped first, then the 500 ms sleep
             // lets the loops see the flags before the port is closed and set to null under them.
             programRunning = false;
-            this.sprintProUsbCommsProvider.Running = false;
+            if (this.sprintProUsbCommsProvider != null)
+                this.sprintProUsbCommsProvider.Running = false;
 
             // Make sure we shut these down
             Thread.Sleep(500);
-            this.sprintProUsbCommsProvider.CloseProgram();
+            this.sprintProUsbCommsProvider?.CloseProgram();
 
 
             this.cancellationCalibrationProcessingSourceMessage.Cancel();
@@ -1094,7 +1095,7 @@ namespace Renriren.Device
             }
 
             var cmdResponse = response.Split(' ');
-            if (cmdResponse[0] == "?LogEmpty")
+            if (cmdResponse[0].Trim() == "?LogEmpty")
             {
                 return 0;
             }
@@ -1207,7 +1208,7 @@ namespace Renriren.Device
             while (tryCount < 5)
             {
                 Thread.Sleep(delayConstant);
-                var logResult = RequestLongMessageWithoutKey(key);
+                var logResult = RequestLongMessageWithoutKey(key) ?? key.TrimEnd(new char[] { ' ', ',', '>' });
                 if (!string.IsNullOrEmpty(logResult))
                 {
                     return logResult;
@@ -1251,7 +1252,7 @@ namespace Renriren.Device
 
             Thread.Sleep(500);
 
-            string keyResult = RequestMessageWithoutKey(key);
+            string keyResult = RequestMessageWithoutKey(key) ?? key.TrimEnd(new char[] { ' ', ',', '>' });
             if (string.IsNullOrEmpty(keyResult))
             {
                 // This means that the system has failed to communicate
@@ -1275,9 +1276,9 @@ namespace Renriren.Device
 
             Thread.Sleep(500);
 
-            string keyResult = RequestMessageWithoutKey(key);
-            // Success here means no stored reply under the key. Any stored reply is treated as an
-            // error and closes the connection.
+            string keyResult = RequestMessageWithoutKey(key) ?? key.TrimEnd(new char[] { ' ', ',', '>' });
+            // Success here means no reply, stored under the key or returned by the pump. Any reply
+            // is treated as an error and closes the connection.
             if (!string.IsNullOrEmpty(keyResult))
             {
                 CloseProgram();
@@ -1299,7 +1300,7 @@ namespace Renriren.Device
 
             Thread.Sleep(200);
 
-            string keyResult = RequestMessageWithoutKey(key);
+            string keyResult = RequestMessageWithoutKey(key) ?? key.TrimEnd(new char[] { ' ', ',', '>' });
             if (!string.IsNullOrEmpty(keyResult))
             {
                 CloseProgram();
