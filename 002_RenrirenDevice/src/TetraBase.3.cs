@@ -74,7 +74,7 @@ namespace Renriren.Device
 
 
                     // Read actual reading/value
-                    if (!Read(index * 1000 + 101, 2)) { return false; }
+                    if (!Read(index * 1000 + 102, 2)) { return false; }
                     set_Value(index, AppGlobals.FloatFromBytes((byte[])MBComms.ResultBytes, 0));
 
                 }
