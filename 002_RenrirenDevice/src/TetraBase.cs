@@ -442,7 +442,7 @@ namespace Renriren.Device
                     }
 
                     // read log entry
-                    int eventBlockAddress = 302 + batchIndex * 3;
+                    int eventBlockAddress = 302 + batchIndex * 5;
 
                     if (!Read(eventBlockAddress, 5)) { return false; }
 
@@ -453,8 +453,10 @@ namespace Renriren.Device
 
                 // exit log reading mode
                 if (!Write(300, 0, ModbusComms.IntegerType.Int16)) { return false; }
+                // Write outstanding logs to DB
+                FlushLogs(LOG_TYPE.EVENTLOG);
 
-                // Always returns false. Pending rows are never flushed on this path.
+                // Always returns false.
                 return false;
             }
 
@@ -945,7 +947,7 @@ namespace Renriren.Device
                 case FeatureType.PellistorSaver:
                     // get_TetraChannel is zero-based, while the register base treats
                     // CurrentChannel as one-based.
-                    if (get_TetraChannel(CurrentChannel).SensorType == Convert.ToInt16(TetraSensorType.FlammableLEL))
+                    if (get_TetraChannel(CurrentChannel - 1).SensorType == Convert.ToInt16(TetraSensorType.FlammableLEL))
                     {
                         // Toggle pellistor recovery mode
                         ret = Write(whittle + 105, state, ModbusComms.IntegerType.Int16);
@@ -1001,8 +1003,7 @@ namespace Renriren.Device
                     if (!Write(whittle + 202, Convert.ToSingle(val))) { return false; }
                     break;
             }
-            // Returns false even after a successful write.
-            return false;
+            return true;
         }
 
         public override object GetProcessValue(FeatureType type)
@@ -1106,7 +1107,7 @@ namespace Renriren.Device
                 // startup/general 200 - 212
                 if (!Read(200, 13)) { return false; }
                 b = (byte[])MBComms.ResultBytes;
-                StartupZero = AppGlobals.Int8FromBytes(b, 0);
+                StartupZero = AppGlobals.Int8FromBytes(b, 1);
                 Pumped = (TetraPumpSetting)AppGlobals.Int16FromBytes(b, 2);
                 DateTime a = AppGlobals.CalcDate(AppGlobals.Int32FromBytes(b, 4, true));
                 DaylightSaving = AppGlobals.BoolFromBytes(b, 8) ? (short)-1 : (short)0;
