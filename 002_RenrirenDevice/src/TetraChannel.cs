@@ -33,7 +33,7 @@ namespace Renriren.Device
 
             // Logging thresholds sit in one shared table with two registers (one float) per
             // channel. Channel 1 is at 260 and channel 2 at 262.
-            if (!Read(260 + Index - 1, 2))
+            if (!Read(260 + (Index - 1) * 2, 2))
             {
                 return false;
             }
