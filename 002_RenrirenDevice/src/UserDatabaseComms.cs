@@ -111,9 +111,9 @@ namespace Renriren.Device
         {
             int id = 0;
             // The table name is concatenated straight into the SQL, so callers must pass a real
-            // table name. MAX over an empty table returns a null cell, and Convert.ToInt32 throws
-            // on DBNull rather than returning 0. A failed query returns 0.
-            if (Execute("SELECT MAX(ID) FROM " + table))
+            // table name. MAX over an empty table returns a null cell, which gives 0. A failed
+            // query returns 0.
+            if (Execute("SELECT MAX(ID) FROM " + table) && DataTable.Rows.Count > 0 && DataTable.Rows[0][0] != DBNull.Value)
                 id = Convert.ToInt32(DataTable.Rows[0][0]);
 
             return id;
@@ -408,9 +408,9 @@ namespace Renriren.Device
             if (WriteValuesToTable("Device", values, ref newID, true, "ID") == DatabaseResult.Success)
             {
                 id = Convert.ToInt32(newID);
-                // Looks the row up again by file name and type. When several rows share both, id
-                // ends up as the first matching row's ID, which may not be the row just inserted.
-                ExistsInDatabase(fileName, dev.Type, ref id);
+                // Looks the row up again by file name and type only when no new ID came back.
+                if (id <= 0)
+                    ExistsInDatabase(fileName, dev.Type, ref id);
             }
             else
             {
