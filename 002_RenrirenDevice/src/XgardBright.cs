@@ -88,17 +88,17 @@ namespace Renriren.Device
             }
 
             /// <summary>
-            /// Both Read results are ignored and the method always returns true, so a failed read
-            /// leaves stale ResultBytes decoded as the value.
+            /// A failed Read returns false before any ResultBytes are decoded, so stale bytes are
+            /// never taken as the value.
             /// </summary>
             public override bool ReadFromDevice()
             {
                 // Two registers hold the four bytes of the float gas reading.
-                Read(999, 2);
+                if (!Read(999, 2)) return false;
                 this.Value = Renriren.Device.AppGlobals.FloatFromBytes(MBComms.ResultBytes, 0);
 
                 // Temperature is a signed 16-bit value, so readings below zero survive.
-                Read(1002, 1);
+                if (!Read(1002, 1)) return false;
                 this.Temperature = Renriren.Device.AppGlobals.Int16FromBytes(MBComms.ResultBytes, 0);
 
                 return true;
