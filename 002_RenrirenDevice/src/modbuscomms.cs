@@ -604,6 +604,12 @@ namespace Renriren.Device
 
                 // Process Response
                 int ExpectedResponseLength = AppGlobals.UInt16FromBytes(ResultBytes, 0);
+                if (ExpectedResponseLength < 2 || ExpectedResponseLength + 1 >= ResultBytes.Count())
+                {
+                    LastModbusException = new ModbusCommsException(new PassthroughException(PassthroughException.FailureType.GetResponseFail, ModbusExceptionCode.NO_MODBUS_ERROR));
+                    ReleasePTMutex();
+                    return (false);
+                }
                 int PTSlaveID = ResultBytes[2];
                 ModbusCommand PTMBCommand = (ModbusCommand)ResultBytes[3];
                 ModbusExceptionCode PTSlaveError = (ModbusExceptionCode)ResultBytes[4];
@@ -816,6 +822,7 @@ namespace Renriren.Device
                     Array.Resize<byte>(ref ArrayLine, 6 + Data.Count() + 1);
                     ArrayLine[6] = Convert.ToByte(2 * RegisterCount);
                     // Data needs byte-swapping
+                    Data = (byte[])Data.Clone();
                     for (int i = 0; i < (Data.Count() / 2.0); i++)
                     {
                         byte x = Data[i * 2];
