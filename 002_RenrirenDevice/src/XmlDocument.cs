@@ -61,7 +61,7 @@ namespace Renriren.Device
                     {
                         DirectorySecurity ds = di.GetAccessControl();
                         SecurityIdentifier sIdent = new SecurityIdentifier(WellKnownSidType.WorldSid, null);
-                        ds.AddAccessRule(new FileSystemAccessRule(sIdent, FileSystemRights.FullControl, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow));
+                        ds.AddAccessRule(new FileSystemAccessRule(sIdent, FileSystemRights.Modify, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow));
 
                         di.SetAccessControl(ds);
                     }
