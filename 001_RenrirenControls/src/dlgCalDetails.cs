@@ -320,7 +320,7 @@ namespace Renriren.Controls
         private void bgwDates_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
             Enabled = true;
-            if (System.Convert.ToBoolean(e.Result))
+            if (e.Error == null && System.Convert.ToBoolean(e.Result))
             {
                 AppGlobalsModule.RenrirenMessageBox("Successfully updated.", "DEFAULT", System.Windows.Forms.MessageBoxButtons.OK);
             }

@@ -223,9 +223,9 @@ namespace Renriren.Controls
 
             bool exit = false;
 
-            // A true read result closes the dialog at once. Otherwise the user is asked to turn
-            // the device on: Yes closes anyway, and No keeps the dialog open.
-            if (Convert.ToBoolean(e.Result))
+            // A true read result closes the dialog at once. Otherwise, or after a failed read, the
+            // user is asked to turn the device on: Yes closes anyway, and No keeps the dialog open.
+            if (e.Error == null && Convert.ToBoolean(e.Result))
             {
                 exit = true;
             }

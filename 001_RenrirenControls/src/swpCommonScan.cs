@@ -300,9 +300,9 @@ namespace Renriren.Controls
 		{
 			LockHomeButton(false);
 			
-			// A null result, or false from AreYouThere, is treated as a failed connection and
-			// Continue is enabled again.
-			if (e.Result != null && Convert.ToBoolean(e.Result))
+			// An error, a null result, or false from AreYouThere, is treated as a failed connection
+			// and Continue is enabled again.
+			if (e.Error == null && e.Result != null && Convert.ToBoolean(e.Result))
 			{
 				// Uses the device passed to the worker, so later list selection changes do not
 				// matter.

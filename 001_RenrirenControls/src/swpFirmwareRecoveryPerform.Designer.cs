@@ -339,7 +339,7 @@ namespace Renriren.Controls
 		private void bgwReprogram_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
 		{
 			Renriren.Device.Reprogrammer.ReprogResult Result;
-			Result = (Renriren.Device.Reprogrammer.ReprogResult)e.Result;
+			Result = e.Error != null ? Renriren.Device.Reprogrammer.ReprogResult.TimeoutError : (Renriren.Device.Reprogrammer.ReprogResult)e.Result;
 
 			switch (Result)
 			{

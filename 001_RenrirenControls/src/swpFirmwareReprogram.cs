@@ -277,7 +277,7 @@ namespace Renriren.Controls
         private void bgwExtract_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             // A failed extract stops the sequence, and nothing is flashed until a retry succeeds.
-            if (!Convert.ToBoolean(e.Result))
+            if (e.Error != null || !Convert.ToBoolean(e.Result))
             {
                 prgExtract.Mode = ProgressBar.ProgressBarMode.Normal;
                 prgExtract.Value = 0;
@@ -417,7 +417,7 @@ namespace Renriren.Controls
             }
 
             // Feedback accordingly 
-            if (System.Convert.ToBoolean(e.Result) == true)
+            if (e.Error == null && System.Convert.ToBoolean(e.Result) == true)
             {
                 // Success
                 prgReload.Value = 0;
@@ -600,7 +600,7 @@ namespace Renriren.Controls
             prgReload.Mode = ProgressBar.ProgressBarMode.Normal;
 
             // Feedback accordingly 
-            if (System.Convert.ToBoolean(e.Result) == false)
+            if (e.Error != null || System.Convert.ToBoolean(e.Result) == false)
             {
                 prgReload.Value = 0;
 
