@@ -532,10 +532,10 @@ namespace Renriren.Controls
             int n = rptViewer.GetTotalPages() < 1 ? 1 : rptViewer.GetTotalPages();
             pnlReportControls.Enabled = true;
             nudPages.Maximum = n;
-            nudPages.Value = 1;
+            nudPages.Value = Math.Max(1, Math.Min(rptViewer.CurrentPage, n));
             lblPages.Text = "/ " + (n).ToString();
             btnPrevPage.Enabled = nudPages.Value > 1;
-            btnNextPage.Enabled = nudPages.Maximum > 1;
+            btnNextPage.Enabled = nudPages.Value < n;
             btnPrint.Enabled = true;
 
             IsInit = false;
