@@ -262,9 +262,25 @@ Public Class ReportsTests
     ''' PDF files the folder then holds.
     ''' </summary>
     Public Shared Function AutoExportOnView() As Object
-        Dim settings = Renriren.Controls.AppGlobalsModule.AppSettings
+        Return ViewFlueExportingTo(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()))
+    End Function
+
+    ''' <summary>
+    ''' A first view whose export folder is not there yet writes nothing; once the folder is made,
+    ''' viewing the report again exports it.
+    ''' </summary>
+    Public Shared Function AutoExportAfterAFailedOne() As Object
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-        Directory.CreateDirectory(folder)
+        Try
+            ViewFlueExportingTo(folder, False)
+        Catch ex As Exception When TypeOf ex.GetBaseException() Is IOException
+        End Try
+        Return ViewFlueExportingTo(folder)
+    End Function
+
+    Private Shared Function ViewFlueExportingTo(ByVal folder As String, Optional ByVal makeFolder As Boolean = True) As Object
+        Dim settings = Renriren.Controls.AppGlobalsModule.AppSettings
+        If makeFolder Then Directory.CreateDirectory(folder)
         settings.AutoExportPDF = True
         settings.AutoExportPDFPath = folder
         Try
@@ -332,6 +348,7 @@ Public Class ReportsTests
     <Fact>
     Public Sub ViewingAReportExportsItsPdfWhenTheSettingsAsk()
         Assert.Equal("FGA_FLUE_SV2-0042107_10-Dec-2026_10-15.pdf:True", Host.Evaluate(AddressOf AutoExportOnView))
+        Assert.Equal("FGA_FLUE_SV2-0042107_10-Dec-2026_10-15.pdf:True", Host.Evaluate(AddressOf AutoExportAfterAFailedOne))
     End Sub
 
 End Class
