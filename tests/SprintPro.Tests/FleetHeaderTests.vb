@@ -63,12 +63,15 @@ Public Class FleetHeaderTests
     ''' <summary>
     ''' As a user: Tools, FGA fleet, two header lines, Apply: the dialog finds the instrument on
     ''' its own scan and asks for its supervisor password; a wrong one writes nothing, the
-    ''' instrument's own writes both lines to it.
+    ''' instrument's own writes both lines to it. An instrument unplugged while its password is
+    ''' asked gets a failed write.
     ''' </summary>
     <Fact>
     Public Sub TheFleetHeadersAreWrittenToTheInstrumentFoundBehindItsPassword()
         ' The settings file is put back afterwards, as the program saves the port settings on closing.
-        Using instrument As New StandIn(Port, "352 str8 ""1234""" & vbLf)
+        Dim seed As String = "352 str8 ""1234""" & vbLf
+        Dim instrument As New StandIn(Port, seed)
+        Try
             WithProgram(
             Sub(program)
                 program.Evaluate(AddressOf ScanPortOnly)
@@ -84,6 +87,16 @@ Public Class FleetHeaderTests
                 Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf FleetDialogEnabled)), 10))
                 Assert.Equal(New String() {"HVAC1234", "Tel 01632 960123"}, program.Evaluate(AddressOf InstrumentHeaders))
 
+                ' Unplugged while its password is asked: the write fails, and the dialog says so.
+                program.Evaluate(AddressOf ApplyHeadersLater)
+                Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf TopDialog)), 60))
+                instrument.Dispose()
+                program.Evaluate(AddressOf EnterRightPassword)
+                Assert.True(WaitFor(Function() "MessageDialog".Equals(program.Evaluate(AddressOf TopDialog)), 120))
+                Assert.Equal("Failed", program.Evaluate(AddressOf AcknowledgeMessage))
+                Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf FleetDialogEnabled)), 10))
+                instrument = New StandIn(Port, seed)
+
                 program.Evaluate(AddressOf ApplyHeadersLater)
                 Assert.True(WaitFor(Function() "dlgPassword".Equals(program.Evaluate(AddressOf TopDialog)), 60))
                 program.Evaluate(AddressOf EnterRightPassword)
@@ -92,7 +105,9 @@ Public Class FleetHeaderTests
                 Assert.True(WaitFor(Function() CBool(program.Evaluate(AddressOf FleetDialogEnabled)), 10))
                 Assert.Equal(New String() {"ACME", "Tel 01632 960777"}, program.Evaluate(AddressOf InstrumentHeaders))
             End Sub)
-        End Using
+        Finally
+            instrument.Dispose()
+        End Try
     End Sub
 
 End Class
