@@ -389,7 +389,7 @@ namespace Renriren.Controls
                                       // and then the sidebar is at 200,000 px height. Though not displayed we want
                                       // to do the processing below.
 
-                // 3.1.15.0 - Fixed bug 8.3.1 Transition disabling not accepted by all transitions
+                // With transitions disabled the change applies at once, without a slide.
                 if (AppGlobalsModule.AppSettings.DisableTransitions)
                 {
                     SlideThread.Update(0, true);

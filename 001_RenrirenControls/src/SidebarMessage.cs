@@ -143,7 +143,8 @@ namespace Renriren.Controls
         }
         protected override void OnClick(EventArgs e)
         {
-            // This fixes bug 4.3.15.2 as the acknowledgement was happening slightly after the mouse left the control
+            // Acknowledging on click, not on mouse leave, keeps the acknowledgement from happening
+            // slightly after the mouse left the control.
             if (bgwAcknowledge.IsBusy)
                 return;
             Acknowledge();
@@ -160,7 +161,7 @@ namespace Renriren.Controls
             if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 SlideThread.Update(-Width, true);
 
-            // 3.1.15.0 Fixed bug 8.3.1 Transition disabling not accepted by all transitions
+            // With transitions disabled the height changes at once, without a slide.
             if (AppGlobalsModule.AppSettings.DisableTransitions)
             {
                 // Two-row messages double in height, for example 25 to 50.
@@ -181,7 +182,7 @@ namespace Renriren.Controls
             if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)
                 SlideThread.Update(0, true);
 
-            // 3.1.15.0 Fixed bug 8.3.1 Transition disabling not accepted by all transitions
+            // With transitions disabled the height changes at once, without a slide.
             if (AppGlobalsModule.AppSettings.DisableTransitions)
             {
                 SetHeight(BaseHeight);
@@ -293,10 +294,8 @@ namespace Renriren.Controls
                 return;
             }
 
-            // Fixes bug 4.3.15.2
             // wait until the mouse is over the control again to hightlight for another acknowledgement
             if (!Convert.ToBoolean(e.Result))
-                // Fixes bug 4.3.15.2
                 SuppressMouseEvents = false;
 
             // Navigation runs for any result that did not remove the message.

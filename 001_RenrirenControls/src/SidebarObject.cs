@@ -68,7 +68,7 @@ namespace Renriren.Controls
                     return;
                 // Without a FadeObject the call is ignored, including any change to visibility.
                 if (FadeObject == null)
-                    return;    // Fix for Bug 5.6.15.2
+                    return;
                 if (AppGlobalsModule.AppSettings.DisableTransitions)
                 {
                     // The control itself is never moved; only a separate FadeObject is
