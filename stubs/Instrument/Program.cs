@@ -139,9 +139,9 @@ namespace Instrument
                     // Addresses are printed 1-based, as the program's code numbers them.
                     Console.WriteLine("03 read  " + (wire + 1) + " x" + count);
                     if (count < 1 || count > 125)
-                        return Exception(function, 3);
+                        return ExceptionReply(function, 3);
                     if (wire + count > 65536)
-                        return Exception(function, 2);
+                        return ExceptionReply(function, 2);
                     ushort[] values = bank.Read(wire + 1, count);
                     byte[] pdu = new byte[2 + count * 2];
                     pdu[0] = function;
@@ -157,9 +157,9 @@ namespace Instrument
                 {
                     Console.WriteLine("10 write " + (wire + 1) + " x" + count);
                     if (count < 1 || count > 123 || frame.Length != 9 + count * 2 || frame[6] != count * 2)
-                        return Exception(function, 3);
+                        return ExceptionReply(function, 3);
                     if (wire + count > 65536)
-                        return Exception(function, 2);
+                        return ExceptionReply(function, 2);
                     ushort[] values = new ushort[count];
                     for (int i = 0; i < count; i++)
                         values[i] = (ushort)((frame[7 + i * 2] << 8) | frame[8 + i * 2]);
@@ -168,11 +168,11 @@ namespace Instrument
                 }
                 default:
                     Console.WriteLine(function.ToString("X2") + " unsupported function");
-                    return Exception(function, 1);
+                    return ExceptionReply(function, 1);
             }
         }
 
-        private static byte[] Exception(byte function, byte code)
+        private static byte[] ExceptionReply(byte function, byte code)
         {
             return Frame(new byte[] { (byte)(function | 0x80), code });
         }

@@ -150,11 +150,11 @@ Public Class ReportsTests
             DirectCast(Member(dlg, "txtReference"), Control).Text = "JOB-101"
             GetType(Renriren.Controls.dlgFGACustomer).GetMethod("btnSave_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, New Object() {Nothing, EventArgs.Empty})
         End Using
-        Dim rd As New List(Of DatabaseComms.ReadWriteObject) From {
+        Dim customer As New List(Of DatabaseComms.ReadWriteObject) From {
             New DatabaseComms.ReadWriteObject("CustomerName"), New DatabaseComms.ReadWriteObject("CustomerAddress"),
             New DatabaseComms.ReadWriteObject("CustomerPhone"), New DatabaseComms.ReadWriteObject("Location"), New DatabaseComms.ReadWriteObject("Reference")}
-        Db.GetValuesFromTable("ReportFGA_Data", rd, flue.Key.ToString(), "ReportKey")
-        Return Renriren.Controls.dlgFGACustomer.Updated.ToString() & "|" & String.Join("|", rd.Select(Function(r) Convert.ToString(r.Value)))
+        Db.GetValuesFromTable("ReportFGA_Data", customer, flue.Key.ToString(), "ReportKey")
+        Return Renriren.Controls.dlgFGACustomer.Updated.ToString() & "|" & String.Join("|", customer.Select(Function(r) Convert.ToString(r.Value)))
     End Function
 
     ''' <summary>
@@ -196,7 +196,7 @@ Public Class ReportsTests
             New DatabaseComms.ReadWriteObject("[Type]", CInt(logType), DatabaseComms.ReadWriteObject.FieldType.NumberType),
             New DatabaseComms.ReadWriteObject("DeviceType", CInt(DeviceType.SprintV), DatabaseComms.ReadWriteObject.FieldType.NumberType),
             New DatabaseComms.ReadWriteObject("DeviceSerial", serial, DatabaseComms.ReadWriteObject.FieldType.StringType),
-            New DatabaseComms.ReadWriteObject("FirstLog", CInt(Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1))), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
+            New DatabaseComms.ReadWriteObject("FirstLog", Renriren.Device.AppGlobals.CalcSecs(New DateTime(2026, 12, 1)), DatabaseComms.ReadWriteObject.FieldType.NumberType)}, id, True, "ID")
     End Sub
 
     ''' <summary>
