@@ -579,10 +579,10 @@ namespace Renriren.Controls
             tlpHistory.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)nudInterval).EndInit();
             this.ResumeLayout(false);
-            this.Load += dlgDateSet_Load;
-            tmrUpdate.Tick += tmrAudit_Tick;
-            bgwUpdate.DoWork += bgwAudit_DoWork;
-            bgwUpdate.RunWorkerCompleted += bgwAudit_RunWorkerCompleted;
+            this.Load += dlgBattery_Load;
+            tmrUpdate.Tick += tmrUpdate_Tick;
+            bgwUpdate.DoWork += bgwUpdate_DoWork;
+            bgwUpdate.RunWorkerCompleted += bgwUpdate_RunWorkerCompleted;
             tmrRefresh.Tick += tmrRefresh_Tick;
             btnCSV.Click += btnCSV_Click;
             btnStart.Click += btnStart_Click;

@@ -20,7 +20,7 @@ namespace Renriren.Controls
             InitializeComponent();
         }
 
-        private void dlgDateSet_Load(object sender, EventArgs e)
+        private void dlgBattery_Load(object sender, EventArgs e)
         {
             // IsInit stays true until both timers have started, which suppresses the interval
             // handler.
@@ -52,7 +52,7 @@ namespace Renriren.Controls
             return true;
         }
 
-        private void tmrAudit_Tick(object sender, EventArgs e)
+        private void tmrUpdate_Tick(object sender, EventArgs e)
         {
             // A tick that arrives while the previous read is still running is skipped, so device
             // reads never overlap.
@@ -60,13 +60,13 @@ namespace Renriren.Controls
                 bgwUpdate.RunWorkerAsync();
         }
 
-        private void bgwAudit_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
+        private void bgwUpdate_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
             e.Result = null;
             e.Result = Harmony.HarmonyOperational.ReadFromDevice();
         }
 
-        private void bgwAudit_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
+        private void bgwUpdate_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             // RunWorkerCompleted can still arrive after the form starts closing, so drawing onto
             // the charts is skipped once closing begins.

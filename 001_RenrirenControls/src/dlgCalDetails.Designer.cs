@@ -1189,10 +1189,10 @@ namespace Renriren.Controls
             ((System.ComponentModel.ISupportInitialize)this.nudIdeal4).EndInit();
             ((System.ComponentModel.ISupportInitialize)this.nudIdeal5).EndInit();
             this.ResumeLayout(false);
-            this.Load += new System.EventHandler(this.dlgDateSet_Load);
+            this.Load += new System.EventHandler(this.dlgCalDetails_Load);
             this.btnSave.Click += new System.EventHandler(this.btnSave_Click);
             this.bgwCalDetails.DoWork += new System.ComponentModel.DoWorkEventHandler(this.bgwCalDetails_DoWork);
-            this.bgwCalDetails.RunWorkerCompleted += new System.ComponentModel.RunWorkerCompletedEventHandler(this.bgwDates_RunWorkerCompleted);
+            this.bgwCalDetails.RunWorkerCompleted += new System.ComponentModel.RunWorkerCompletedEventHandler(this.bgwCalDetails_RunWorkerCompleted);
             this.btnRefresh.Click += new System.EventHandler(this.btnRefresh_Click);
             this.bgwInit.DoWork += new System.ComponentModel.DoWorkEventHandler(this.bgwInit_DoWork);
             this.bgwInit.RunWorkerCompleted += new System.ComponentModel.RunWorkerCompletedEventHandler(this.bgwInit_RunWorkerCompleted);

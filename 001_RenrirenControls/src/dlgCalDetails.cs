@@ -248,7 +248,7 @@ namespace Renriren.Controls
         /// <summary>
         /// Takes the active device as a Harmony; the cast throws if another device type is active.
         /// </summary>
-        private void dlgDateSet_Load(object sender, EventArgs e)
+        private void dlgCalDetails_Load(object sender, EventArgs e)
         {
             Harmony = (Device.Harmony)AppGlobalsModule.ActiveDevice;
             UpdateDetails();
@@ -317,7 +317,7 @@ namespace Renriren.Controls
             e.Result = true;
         }
 
-        private void bgwDates_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
+        private void bgwCalDetails_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
             Enabled = true;
             if (e.Error == null && System.Convert.ToBoolean(e.Result))

@@ -188,8 +188,8 @@ namespace Renriren.Controls
             this.tlpMessage.PerformLayout();
             this.ResumeLayout(false);
             this.PerformLayout();
-            this.Load += new System.EventHandler(this.dlgOpenSetup_Load);
-            this.btnApply.Click += new System.EventHandler(this.Button_Click);
+            this.Load += new System.EventHandler(this.dlgFGAFleet_Load);
+            this.btnApply.Click += new System.EventHandler(this.btnApply_Click);
 
         }
 

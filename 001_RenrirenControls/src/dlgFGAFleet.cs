@@ -39,11 +39,11 @@ namespace Renriren.Controls
         private string LineOne;
         private string LineTwo;
 
-        private void dlgOpenSetup_Load(object sender, EventArgs e)
+        private void dlgFGAFleet_Load(object sender, EventArgs e)
         {
             InitStrings();
         }
-        private void Button_Click(object sender, EventArgs e)
+        private void btnApply_Click(object sender, EventArgs e)
         {
 
             // The text is copied here on the UI thread, so the background writer never reads the

@@ -184,7 +184,7 @@ namespace Renriren.Controls
 			this.tlpMessage.ResumeLayout(false);
 			this.tlpMessage.PerformLayout();
 			this.ResumeLayout(false);
-			this.btnOK.Click += new System.EventHandler(this.Button_Click);
+			this.btnOK.Click += new System.EventHandler(this.btnOK_Click);
 			this.txtName.TextChanged += new System.EventHandler(this.txtName_TextChanged);
 			this.cmbType.SelectedIndexChanged += new System.EventHandler(this.cmbType_SelectedIndexChanged);
 			this.btnXML.Click += new System.EventHandler(this.btnXML_Click);

@@ -118,7 +118,7 @@ namespace Renriren.Controls
 
         #region Event Handlers
 
-        private void Button_Click(object sender, EventArgs e)
+        private void btnOK_Click(object sender, EventArgs e)
         {
             // SelectedType is only set when the picker was shown; otherwise it keeps whatever the
             // caller assigned.

@@ -20,7 +20,7 @@ namespace Renriren.Controls
             InitializeComponent();
         }
 
-        private void dlgOpenSetup_Load(object sender, EventArgs e)
+        private void dlgOpenLang_Load(object sender, EventArgs e)
         {
             if (Languages.Count > 0)
             {
@@ -149,9 +149,9 @@ namespace Renriren.Controls
             this.tlpMessage.ResumeLayout(false);
             this.tlpMessage.PerformLayout();
             this.ResumeLayout(false);
-            this.Load += dlgOpenSetup_Load;
+            this.Load += dlgOpenLang_Load;
             cmbLanguage.SelectedIndexChanged += cmbLanguage_SelectedIndexChanged;
-            btnOK.Click += Button_Click;
+            btnOK.Click += btnOK_Click;
         }
 
         private void cmbLanguage_SelectedIndexChanged(object sender, EventArgs e)
@@ -159,7 +159,7 @@ namespace Renriren.Controls
             btnOK.Enabled = true;
         }
 
-        private void Button_Click(object sender, EventArgs e)
+        private void btnOK_Click(object sender, EventArgs e)
         {
             Device.LanguageInfo li = (Device.LanguageInfo)cmbLanguage.SelectedItem;
             Result = li.ID;

@@ -193,7 +193,7 @@ namespace Renriren.Controls
             tlpMessage.PerformLayout();
             ResumeLayout(false);
             Load += dlgOpenSetup_Load;
-            btnOK.Click += Button_Click;
+            btnOK.Click += btnOK_Click;
             lvwSetups.SelectedItemChanged += lvwSetups_SelectedItemChanged;
             btnXML.Click += btnXML_Click;
         }
@@ -245,7 +245,7 @@ namespace Renriren.Controls
             InitStrings();
         }
 
-        private void Button_Click(object sender, EventArgs e)
+        private void btnOK_Click(object sender, EventArgs e)
         {
             if (lvwSetups.SelectedItem != null)
             {

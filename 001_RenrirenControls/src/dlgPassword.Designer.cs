@@ -150,8 +150,8 @@ public partial class dlgPassword : Dialog
         tlpNoSerial.ResumeLayout(false);
         tlpNoSerial.PerformLayout();
         ResumeLayout(false);
-        txtPassword.TextChanged += new EventHandler(txtSerial_TextChanged);
-        btnOK.Click += new EventHandler(btnSave_Click);
+        txtPassword.TextChanged += new EventHandler(txtPassword_TextChanged);
+        btnOK.Click += new EventHandler(btnOK_Click);
     }
 
     internal TableLayoutPanel tlpNoSerial;

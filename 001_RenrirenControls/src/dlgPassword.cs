@@ -22,7 +22,7 @@ public partial class dlgPassword
         RefPassword = password;
     }
 
-    private void txtSerial_TextChanged(object sender, EventArgs e)
+    private void txtPassword_TextChanged(object sender, EventArgs e)
     {
         // OK is only enabled while the box holds at least one character, so an empty entry can
         // never be submitted.
@@ -32,7 +32,7 @@ public partial class dlgPassword
     private Sprint Device;
     private string RefPassword;
 
-    private void btnSave_Click(object sender, EventArgs e)
+    private void btnOK_Click(object sender, EventArgs e)
     {
         // Disabled before closing so a second click cannot set a result again.
         btnOK.Enabled = false;

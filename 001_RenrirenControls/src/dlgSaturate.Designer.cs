@@ -120,7 +120,7 @@ namespace Renriren.Controls
             Text = "Saturate Comms";
             pnlDialog.ResumeLayout(false);
             ResumeLayout(false);
-            btnGo.Click += Button1_Click;
+            btnGo.Click += btnGo_Click;
             lvwThreads.DoubleClick += lvwThreads_DoubleClick;
         }
         internal Button btnGo;

@@ -13,7 +13,7 @@ namespace Renriren.Controls
             InitializeComponent();
         }
 
-        private void Button1_Click(object sender, EventArgs e)
+        private void btnGo_Click(object sender, EventArgs e)
         {
             if (AppGlobalsModule.ActiveDevice is null)
                 return;

@@ -142,7 +142,7 @@ namespace Renriren.Controls
             tlpMessage.PerformLayout();
             ResumeLayout(false);
 
-            btnOK.Click += new System.EventHandler(Button_Click);
+            btnOK.Click += new System.EventHandler(btnOK_Click);
             txtName.TextChanged += new System.EventHandler(txtName_TextChanged);
         }
     }

@@ -12,7 +12,7 @@ namespace Renriren.Controls
         public string Result { get; set; }
         private List<LanguageInfo> Languages;
 
-        private void Button_Click(object sender, EventArgs e)
+        private void btnOK_Click(object sender, EventArgs e)
         {
             Result = txtName.Text;
             DialogResult = DialogResult.OK;
