@@ -161,26 +161,26 @@ namespace Renriren.Controls
 			// minor and build are compared, in that order, and any fourth part is ignored. For
 			// example, 2.3.1 against a running 2.3.0 gives true, and 2.2.9 against 2.3.0 gives
 			// false.
-			string[] array = AppGlobalsModule.LatestVersion.Split(new char[]
+			string[] parts = AppGlobalsModule.LatestVersion.Split(new char[]
 			{
 				'.'
 			});
-			int num = int.Parse(array[0]);
-			int num2 = int.Parse(array[1]);
-			int num3 = int.Parse(array[2]);
-			if (num > My.TheApplication.Application.Info.Version.Major)
+			int major = int.Parse(parts[0]);
+			int minor = int.Parse(parts[1]);
+			int build = int.Parse(parts[2]);
+			if (major > My.TheApplication.Application.Info.Version.Major)
 			{
 				result = true;
 			}
-			else if (num == My.TheApplication.Application.Info.Version.Major)
+			else if (major == My.TheApplication.Application.Info.Version.Major)
 			{
-				if (num2 > My.TheApplication.Application.Info.Version.Minor)
+				if (minor > My.TheApplication.Application.Info.Version.Minor)
 				{
 					result = true;
 				}
-				else if (num2 == My.TheApplication.Application.Info.Version.Minor)
+				else if (minor == My.TheApplication.Application.Info.Version.Minor)
 				{
-					if (num3 > My.TheApplication.Application.Info.Version.Build)
+					if (build > My.TheApplication.Application.Info.Version.Build)
 					{
 						result = true;
 					}
@@ -329,22 +329,22 @@ namespace Renriren.Controls
 			// Each channel is scaled and then clamped at 255, so amounts below 1 darken. For
 			// example, R 200 × 1.5 = 300 becomes 255. A negative amount gives a negative channel,
 			// which Color.FromArgb rejects with ArgumentException.
-			int num = Convert.ToInt32(Convert.ToInt32((int)col.R) * amount);
-			int num2 = Convert.ToInt32(Convert.ToInt32((int)col.G) * amount);
-			int num3 = Convert.ToInt32(Convert.ToInt32((int)col.B) * amount);
-			if (num > 255)
+			int red = Convert.ToInt32(col.R * amount);
+			int green = Convert.ToInt32(col.G * amount);
+			int blue = Convert.ToInt32(col.B * amount);
+			if (red > 255)
 			{
-				num = 255;
+				red = 255;
 			}
-			if (num2 > 255)
+			if (green > 255)
 			{
-				num2 = 255;
+				green = 255;
 			}
-			if (num3 > 255)
+			if (blue > 255)
 			{
-				num3 = 255;
+				blue = 255;
 			}
-			return Color.FromArgb((int)col.A, num, num2, num3);
+			return Color.FromArgb((int)col.A, red, green, blue);
 		}
 
 		/// <summary>
@@ -413,11 +413,11 @@ namespace Renriren.Controls
 				// subtractions stay in range.
 				checked
 				{
-					int num = bitmap.Width - 1;
-					for (int i = 0; i <= num; i++)
+					int lastX = bitmap.Width - 1;
+					for (int i = 0; i <= lastX; i++)
 					{
-						int num2 = bitmap.Height - 1;
-						for (int j = 0; j <= num2; j++)
+						int lastY = bitmap.Height - 1;
+						for (int j = 0; j <= lastY; j++)
 						{
 							Color pixel = bitmap.GetPixel(i, j);
 							// Alpha is kept and only the colour channels are inverted, so

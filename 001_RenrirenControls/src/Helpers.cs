@@ -385,8 +385,8 @@ namespace Renriren.Controls
                 this.CompanyEmail = "Norway";
                 this.CompanyWebsite = "harbourmarine.example/service";
                 this.CompanyConformity = "This gas detector has been calibrated in accordance with the appropriate methods and procedures.";
-                Stream stl = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Renriren.Controls.cynorel_main.png");
-                ExtractEmbeddedImage(stl, "Cynorel.png");
+                Stream logo = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Renriren.Controls.cynorel_main.png");
+                ExtractEmbeddedImage(logo, "Cynorel.png");
             }
             else if (comp == LicenseManager.CompanyType.RenrirenService)
             {
@@ -402,8 +402,8 @@ namespace Renriren.Controls
                 this.CompanyConformity = "This gas detector has been calibrated in accordance with the methods and procedures set out in Northfield's LRQA validated ISO9001 quality manual." + Environment.NewLine +
                     "The test equipment used has been UKAS calibrated and is traceable to national standards. Standard calibration gas mixtures has been prepared in accordance with BS EN ISO 6145-1-2008." + Environment.NewLine +
                     "This gas detector must be used in accordance to the instruction manual.";
-                Stream crow = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Renriren.Controls.RENRIREN_LARGE.png");
-                ExtractEmbeddedImage(crow, "Renriren.png");
+                Stream logo = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Renriren.Controls.RENRIREN_LARGE.png");
+                ExtractEmbeddedImage(logo, "Renriren.png");
             }
         }
 

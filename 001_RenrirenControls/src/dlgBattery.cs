@@ -160,13 +160,8 @@ namespace Renriren.Controls
 
             // The window runs from nudSecs minutes ago to half a minute ahead. For example, a
             // value of 5 at 10:00:00 shows 09:55:00 to 10:00:30.
-            DateTime bleh = DateTime.Now;
-            bleh = bleh.AddMinutes(Convert.ToDouble(-nudSecs.Value));
-            minx = bleh.ToOADate();
-
-            bleh = DateTime.Now;
-            bleh = bleh.AddMinutes(0.5d);
-            maxx = bleh.ToOADate();
+            minx = DateTime.Now.AddMinutes(Convert.ToDouble(-nudSecs.Value)).ToOADate();
+            maxx = DateTime.Now.AddMinutes(0.5d).ToOADate();
 
             chrtPercent.ChartAreas[0].AxisX.Maximum = maxx;
             chrtPercent.ChartAreas[0].AxisX.Minimum = minx;

@@ -123,7 +123,7 @@ namespace Renriren.Controls
                 }
             }
             else
-                Exception();
+                LogModbusError();
         }
 
         private void Write()
@@ -171,13 +171,13 @@ namespace Renriren.Controls
             if (AppGlobalsModule.ActiveDevice.Write(Address, Bytes))
                 Result = "Wrote " + Value + " to register " + Address;
             else
-                Exception();
+                LogModbusError();
         }
 
         /// <summary>
         /// On a failed read or write the device error message becomes the logged result.
         /// </summary>
-        private void Exception()
+        private void LogModbusError()
         {
             Result = AppGlobalsModule.ActiveDevice.MBComms.LastModbusException.Message;
         }

@@ -380,11 +380,11 @@ namespace Renriren.Controls
                     DirectoryInfo info = Directory.CreateDirectory(Application.CommonAppDataPath);
                     try
                     {
-                        var getAccessControl = info.GetAccessControl();
+                        var security = info.GetAccessControl();
                         var securityId = new SecurityIdentifier(WellKnownSidType.AuthenticatedUserSid, null);
                         var accessRule = new FileSystemAccessRule(securityId, FileSystemRights.Modify, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow);
-                        getAccessControl.AddAccessRule(accessRule);
-                        info.SetAccessControl(getAccessControl);
+                        security.AddAccessRule(accessRule);
+                        info.SetAccessControl(security);
                     }
                     catch (PlatformNotSupportedException)
                     {
@@ -582,18 +582,18 @@ namespace Renriren.Controls
 
             List<object> result = (List<object>)e.Result;
             Device.Device dev = (Device.Device)result[0];
-            DateTime timeToSet = Convert.ToDateTime(result[1]);
+            DateTime deviceTime = Convert.ToDateTime(result[1]);
 
             // The device time is accepted if it lies strictly within 10 minutes either side of the
             // PC time; for example, a device 9 minutes behind passes, 10 minutes behind does not.
             DateTime pcTime = DateTime.Now;
             // diff is PC time minus device time, so it is positive when the device clock is
             // behind.
-            TimeSpan diff = pcTime.Subtract(timeToSet);
+            TimeSpan diff = pcTime.Subtract(deviceTime);
             DateTime lower = pcTime.AddMinutes(-10);
             DateTime upper = pcTime.AddMinutes(10);
 
-            bool inTime = (timeToSet < upper && timeToSet > lower);
+            bool inTime = (deviceTime < upper && deviceTime > lower);
             if (!inTime)
             {
                 string timeMessage = "";
@@ -619,7 +619,7 @@ namespace Renriren.Controls
                 // as one that is behind by the same amount.
                 timeMessage = timeMessage.Replace("-", ""); // Remove the -'ve sign as it adds no information for the user and just causes confusion
 
-                if (AppGlobalsModule.RenrirenMessageBox(AppGlobalsModule.LoadStr("DateTimeMismatch") + Environment.NewLine + Environment.NewLine + AppGlobalsModule.LoadStr("PCTime") + ": " + pcTime + Environment.NewLine + AppGlobalsModule.LoadStr("DeviceTime") + ": " + timeToSet + Environment.NewLine + AppGlobalsModule.LoadStr("Discrepancy") + ": " + timeMessage + Environment.NewLine + Environment.NewLine + AppGlobalsModule.LoadStr("SynchroniseQuestion"), AppGlobalsModule.LoadStr("SynchroniseHeader"), MessageBoxButtons.YesNo) == DialogResult.Yes)
+                if (AppGlobalsModule.RenrirenMessageBox(AppGlobalsModule.LoadStr("DateTimeMismatch") + Environment.NewLine + Environment.NewLine + AppGlobalsModule.LoadStr("PCTime") + ": " + pcTime + Environment.NewLine + AppGlobalsModule.LoadStr("DeviceTime") + ": " + deviceTime + Environment.NewLine + AppGlobalsModule.LoadStr("Discrepancy") + ": " + timeMessage + Environment.NewLine + Environment.NewLine + AppGlobalsModule.LoadStr("SynchroniseQuestion"), AppGlobalsModule.LoadStr("SynchroniseHeader"), MessageBoxButtons.YesNo) == DialogResult.Yes)
                 {
                     AppGlobalsModule.OutMsg("Resynchronising Time");
                     // A second resync is not queued while one is already running; the answer is
@@ -1127,9 +1127,9 @@ namespace Renriren.Controls
             {
                 if (e.Device.Type == DeviceType.SprintPro)
                 {
-                    var nSbarForm = (SprintProDevice)e.Device;
+                    var sprintPro = (SprintProDevice)e.Device;
                     if (Scanner != null)
-                        Scanner.DisconnectDevice(nSbarForm);
+                        Scanner.DisconnectDevice(sprintPro);
                 }
                 else
                     e.Device.ClosePort();
