@@ -468,7 +468,7 @@ namespace Renriren.Controls
             }
 
             body = body + "OS: " + My.TheComputer.Computer.Info.OSFullName + "%0D%0A";
-            body = body + "OS Ver: " + Environment.OSVersion.Version.ToString().ToString() + "%0D%0A";
+            body = body + "OS Ver: " + Environment.OSVersion.Version.ToString() + "%0D%0A";
             body = body + "Software Ver: " + Application.ProductName + " " + Application.ProductVersion + "%0D%0A";
 
             if (MainForm.Beta)
@@ -648,7 +648,7 @@ namespace Renriren.Controls
             if (g.MeasureString(s, ft).Width > ctrl.Width)
             {
                 int n = s.Length;
-                for (int i = Convert.ToInt32(n / 2); i < n; i++)
+                for (int i = n / 2; i < n; i++)
                 {
                     if (s[i] == ' ')
                     {

@@ -147,7 +147,7 @@ namespace Renriren.Controls
 			// Never shorter than the glyph plus 6 pixels.
 			if (intHeight < (CheckboxSize.Height + 4))
 			{
-				intHeight = (int)CheckboxSize.Height + 6;
+				intHeight = CheckboxSize.Height + 6;
 			}
 			this.Size = new System.Drawing.Size(this.Width, intHeight);
 		}

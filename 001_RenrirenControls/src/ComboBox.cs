@@ -105,7 +105,7 @@ namespace Renriren.Controls
             // with the changed state.
             if (CDHandler.PreHandleMessage(ref m))
             {
-                CDHandler.WndProc(ref m, this.IsChanged, (Control)this, false);
+                CDHandler.WndProc(ref m, this.IsChanged, this, false);
             }
         }
 

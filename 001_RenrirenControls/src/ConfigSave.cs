@@ -25,7 +25,7 @@ namespace Renriren.Controls
         public void ProgressChanged(System.Object sender, ProgressChangedEventArgs e)
         {
             var message = Convert.ToString(e.UserState);
-            int percent = Convert.ToInt32(e.ProgressPercentage);
+            int percent = e.ProgressPercentage;
             var item = new ListViewExItem(lvwFeedback, null, null);
             item.AddSubItem(message);
             lvwFeedback.AddItem(item);

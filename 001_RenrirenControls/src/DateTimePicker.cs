@@ -79,7 +79,7 @@ namespace Renriren.Controls
 
 			if (CDHandler.PreHandleMessage(ref m))
 			{
-				CDHandler.WndProc(ref m, IsChanged, (Control) this, false);
+				CDHandler.WndProc(ref m, IsChanged, this, false);
 			}
 		}
 

@@ -435,7 +435,7 @@ namespace Renriren.Controls {
             // TxRxStateChanged can be raised off the UI thread, so the repaint is marshalled onto
             // the control's thread.
             if (InvokeRequired) {
-                Invoke((Delegate)new InvokeRefresh(Refresh));
+                Invoke(new InvokeRefresh(Refresh));
                 return;
             }
             Refresh();

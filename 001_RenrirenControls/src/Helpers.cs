@@ -478,9 +478,9 @@ namespace Renriren.Controls
             CompanyLogoPath = Convert.ToString(this.GetSetting("Settings", "CompanyLogoPath", ""));
             CompanyConformity = Convert.ToString(this.GetSetting("Settings", "CompanyConformity", "<Statement of Conformity>"));
             EngineerSignaturePath = Convert.ToString(this.GetSetting("Settings", "EngineerSignaturePath", ""));
-            AutoExportPDF = Convert.ToBoolean(this.GetSetting("Settings", "AutoExportPDF", Convert.ToString("False")));
+            AutoExportPDF = Convert.ToBoolean(this.GetSetting("Settings", "AutoExportPDF", "False"));
             AutoExportPDFPath = Convert.ToString(this.GetSetting("Settings", "AutoExportPDFPath", Environment.GetFolderPath(Environment.SpecialFolder.Personal) + @"\Reports"));
-            CollapseSidebarInService = Convert.ToBoolean(this.GetSetting("Settings", "CollapseSidebarInService", Convert.ToString("True")));
+            CollapseSidebarInService = Convert.ToBoolean(this.GetSetting("Settings", "CollapseSidebarInService", "True"));
 
             // Chart settings
             this.ChartGasReading = Convert.ToBoolean(this.GetSetting("Settings", "ChartGas", Convert.ToString(true)));
@@ -529,7 +529,7 @@ namespace Renriren.Controls
 
         public void SaveSettings()
         {
-            this.SaveSetting("Settings", "Region", Convert.ToString(this.SelectTerritory));
+            this.SaveSetting("Settings", "Region", this.SelectTerritory);
 
             this.SaveSetting("Settings", "FirstRun", Convert.ToString(this.FirstRun));
             this.SaveSetting("Settings", "TidyUp", Convert.ToString(this.TidyUp));

@@ -562,8 +562,8 @@ namespace Renriren.Controls
                                         // direction; non-null text must parse as a date here or
                                         // the conversion throws.
                                         if (x1.SubItems[HighlightIndex].Text == null && x2.SubItems[HighlightIndex].Text == null) return 0;
-                                        if (x1.SubItems[HighlightIndex].Text == null) return (Convert.ToInt32(-1));
-                                        if (x2.SubItems[HighlightIndex].Text == null) return (Convert.ToInt32(+1));
+                                        if (x1.SubItems[HighlightIndex].Text == null) return -1;
+                                        if (x2.SubItems[HighlightIndex].Text == null) return 1;
                                         if (SortAscending)
                                             return Convert.ToDateTime(x1.SubItems[HighlightIndex].Text).CompareTo(Convert.ToDateTime(x2.SubItems[HighlightIndex].Text));
                                         else
@@ -580,8 +580,8 @@ namespace Renriren.Controls
                                         // Text in this column must parse as a whole number or the
                                         // conversion throws during the sort.
                                         if (x1.SubItems[HighlightIndex].Text == null && x2.SubItems[HighlightIndex].Text == null) return 0;
-                                        if (x1.SubItems[HighlightIndex].Text == null) return (Convert.ToInt32(-1));
-                                        if (x2.SubItems[HighlightIndex].Text == null) return (Convert.ToInt32(+1));
+                                        if (x1.SubItems[HighlightIndex].Text == null) return -1;
+                                        if (x2.SubItems[HighlightIndex].Text == null) return 1;
                                         if (SortAscending)
                                             return Convert.ToInt32(x1.SubItems[HighlightIndex].Text).CompareTo(Convert.ToInt32(x2.SubItems[HighlightIndex].Text));
                                         else

@@ -101,7 +101,7 @@ namespace Renriren.Controls
                     case "String":
                         // The text length is taken from the word count, two bytes per register,
                         // not from the length of ResultBytes.
-                        Result = StringFromBytes(AppGlobalsModule.ActiveDevice.MBComms.ResultBytes, 0, Count * 2, true).ToString();
+                        Result = StringFromBytes(AppGlobalsModule.ActiveDevice.MBComms.ResultBytes, 0, Count * 2, true);
                         break;
 
                     case "Float":

@@ -24,7 +24,7 @@ namespace Renriren.Controls
             bgw.DoWork += bgw_DoWork;
             bgw.ProgressChanged += bgw_ProgressChanged;
 
-            var lvi = new ListViewItem(((CommsObject)AppGlobalsModule.ActiveDevice).Type.ToString());
+            var lvi = new ListViewItem(AppGlobalsModule.ActiveDevice.Type.ToString());
             lvi.SubItems.Add(AppGlobalsModule.ActiveDevice.Serial);
             lvi.SubItems.Add("0");
             lvi.SubItems.Add("0");
