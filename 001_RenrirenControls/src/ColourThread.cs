@@ -128,7 +128,7 @@ namespace Renriren.Controls
 
                 ReportProgress(0);
                 // About 3 ms per step.
-                Thread.Sleep(3);
+                Thread.Sleep(AppGlobals.SleepTimeShort);
             }
         }
 

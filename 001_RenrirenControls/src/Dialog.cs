@@ -186,7 +186,7 @@ namespace Renriren.Controls
                 }
 
                 thread.ReportProgress(b);
-                Thread.Sleep(15);
+                Thread.Sleep(AppGlobals.SleepTimeLong);
             }
         }
     }

@@ -157,7 +157,7 @@ namespace Renriren.Controls
                 if (complete) break;
 
                 // About 15 ms between sweeps.
-                Thread.Sleep(15);
+                Thread.Sleep(AppGlobals.SleepTimeLong);
             }
         }
 

@@ -335,7 +335,7 @@ namespace Renriren.Controls
                 // ProgressPercentage carries the new height in pixels, not a percentage, and it is
                 // applied on the UI thread.
                 HeightThread.ReportProgress(nHgt);
-                System.Threading.Thread.Sleep(3);
+                System.Threading.Thread.Sleep(AppGlobals.SleepTimeShort);
             }
         }
         private void HeightThread_ProgressChanged(object sender, ProgressChangedEventArgs e)

@@ -143,7 +143,7 @@ namespace Renriren.Controls
                 else
                     FadeOffset -= 20;
                 FadeWorker.ReportProgress(0);
-                System.Threading.Thread.Sleep(15);
+                System.Threading.Thread.Sleep(AppGlobals.SleepTimeLong);
             }
         }
         private void FadeWorker_ProgressChanged(object sender, ProgressChangedEventArgs e)

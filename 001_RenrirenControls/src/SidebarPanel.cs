@@ -215,7 +215,7 @@ namespace Renriren.Controls
 					// The progress value carries the new height in pixels, not a percentage.
 					this.HeightWorker.ReportProgress(iHeight);
 					// A 15 ms pause gives roughly 66 steps per second.
-					Thread.Sleep(15);
+					Thread.Sleep(AppGlobals.SleepTimeLong);
 				}
 				catch (Exception)
 				{
