@@ -214,7 +214,7 @@ namespace Renriren.Controls
         /// </summary>
         public void ResizeContents()
         {
-            int collapsedWidth = (int)AppGlobalsModule.TabletMode == 0 ? 34 : 50;
+            int collapsedWidth = AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled ? 34 : 50;
             Width = Collapsed ? collapsedWidth : ExpandedWidth;
             UpdateButtons();
             SetMessagesSize();

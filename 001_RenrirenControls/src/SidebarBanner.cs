@@ -176,7 +176,7 @@ namespace Renriren.Controls
 
 			// Only the height is forced: 30 when collapsed outside tablet mode, 40 otherwise. The
 			// width stays free.
-			this.Height = (this.Collapsed && ((int)AppGlobalsModule.TabletMode == 0)) ? 30 : 40;
+			this.Height = (this.Collapsed && (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled)) ? 30 : 40;
 
 			InternalSizeChange = false;
 		}

@@ -31,7 +31,7 @@ namespace Renriren.Controls
 			get {
 				if (this.Enabled) {
 					// Desktop mode - changes to mouseover on mousedown, reverts if mouse leaves control
-					if ((int)AppGlobalsModule.TabletMode == 0) {
+					if (AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled) {
 						return this._Style;
 					} else {
 						return ButtonStyleType.Standard;
@@ -77,7 +77,7 @@ namespace Renriren.Controls
 			this.Style = ButtonStyleType.MouseOver;
 			this.Exitted = false;
 			// In tablet mode, or without sliding, only the cursor and style change.
-			if ((int)AppGlobalsModule.TabletMode != 0 || !SlideOnMouseOver)
+			if (AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled || !SlideOnMouseOver)
 				return;
 
 			// At Value == Width, Text is drawn a full width to the left and MouseOverText sits at
@@ -98,7 +98,7 @@ namespace Renriren.Controls
 			this.Style = ButtonStyleType.Standard;
 			// Lets OnMouseUp skip restoring MouseOver after the pointer has left.
 			this.Exitted = true;
-			if ((int)AppGlobalsModule.TabletMode != 0 || !SlideOnMouseOver)
+			if (AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled || !SlideOnMouseOver)
 				return;
 
 			this.PositionThread.Target = 0;
@@ -158,7 +158,7 @@ namespace Renriren.Controls
 			}
 
 			if (this.Collapsed) {
-				if ((int)AppGlobalsModule.TabletMode != 0) {
+				if (AppGlobalsModule.TabletMode != Settings.TabletModeSetting.Disabled) {
 					// DrawImage throws on a null image, so TabletImage must be set before a
 					// collapsed tablet paint. The empty DrawText call still draws the border.
 					e.Graphics.DrawImage(this.TabletImage, 6, 1);

@@ -54,7 +54,7 @@ namespace Renriren.Controls
         /// </summary>
         /// <value>The result.</value>
         /// <remarks>A value of -1 means that the test result has not been set. A value of 0 means that test failed. A value of 1 means that the test passed.</remarks>
-        public int Result { get; set; } = -1;
+        public int Result { get; set; } = EventResult.Undefined;
 
         /// <summary>
         /// Named values of Result.

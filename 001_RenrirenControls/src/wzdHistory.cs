@@ -712,7 +712,7 @@ namespace Renriren.Controls
 					// EventID 0 starts a new session. It gets a new group that replaces any
 					// earlier group for the same task and user, and the events after it join that
 					// latest group.
-					if (evt.EventID == 0)
+					if (evt.EventID == (int)OutcomeID.Started)
 					{
 						Group = lvwHistory.AddGroup(Key, false);
 						if (groups.ContainsKey(Key))
