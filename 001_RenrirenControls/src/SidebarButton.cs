@@ -113,7 +113,7 @@ namespace Renriren.Controls
             {
                 // 25 pixels normally and 40 in tablet mode; drawing, collapse and message sizing
                 // all measure rows in this unit.
-                return Convert.ToInt32(AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled ? 25 : 40);
+                return AppGlobalsModule.TabletMode == Settings.TabletModeSetting.Disabled ? 25 : 40;
             }
         }
         private bool First { get; set; } = true;
@@ -326,11 +326,11 @@ namespace Renriren.Controls
                 int nHgt = base.Height;
                 // The step shrinks as the height nears zero: 25 goes to 20, 15, 12, 9, 6, 3, 2, 1,
                 // 0.
-                if (nHgt <= Convert.ToInt32(3))
+                if (nHgt <= 3)
                     nHgt -= 1;
-                else if (nHgt <= Convert.ToInt32(15))
+                else if (nHgt <= 15)
                     nHgt -= 3;
-                else if (nHgt <= Convert.ToInt32(50))
+                else if (nHgt <= 50)
                     nHgt -= 5;
                 // ProgressPercentage carries the new height in pixels, not a percentage, and it is
                 // applied on the UI thread.

@@ -68,7 +68,7 @@ namespace Renriren.Controls
         {
             // Runs on a worker thread and reads Container.Type, so it assumes the page is already
             // hosted in a container when Init is called.
-            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, (ushort)ProcessState.Zero);
+            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, ProcessState.Zero);
         }
 
         private void btnJog_Click(object sender, System.EventArgs e)
@@ -102,7 +102,7 @@ namespace Renriren.Controls
         protected virtual void bgwData_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
             float value = Convert.ToSingle(e.Argument);
-            e.Result = AppGlobalsModule.ActiveDevice.SetProcessValue(this.Container.Type, (object)value);
+            e.Result = AppGlobalsModule.ActiveDevice.SetProcessValue(this.Container.Type, value);
         }
 
         protected void bgwData_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
@@ -133,7 +133,7 @@ namespace Renriren.Controls
 
         protected void bgwCancel_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
-            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, (ushort) (ProcessState.Fail));
+            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, ProcessState.Fail);
         }
 
         private void trkJog_ValueChanged(object sender, EventArgs e)
@@ -153,7 +153,7 @@ namespace Renriren.Controls
 
         private void bgwSuccess_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
-            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, (ushort) (ProcessState.Pass));
+            AppGlobalsModule.ActiveDevice.SetProcessState(this.Container.Type, ProcessState.Pass);
         }
     }
 }

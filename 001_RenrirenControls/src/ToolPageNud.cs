@@ -87,7 +87,7 @@ namespace Renriren.Controls
             }
 
             ushort result = System.Convert.ToUInt16(e.Result);
-            if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == Renriren.Device.DeviceType.XgardIQ)
+            if (AppGlobalsModule.ActiveDevice.Type == Renriren.Device.DeviceType.XgardIQ)
             {
                 var state = (Renriren.Device.IQ.AOUT_CAL_RESULT)result;
                 if (state == Renriren.Device.IQ.AOUT_CAL_RESULT.OK)

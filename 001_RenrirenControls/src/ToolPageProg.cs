@@ -62,9 +62,9 @@ public partial class ToolPageProg : ToolPage
 			if (Container.Type == FeatureType.FieldZero || Container.Type == FeatureType.FieldZeroWBG || Container.Type == FeatureType.FieldCal)
 			{
 				((CalDataContainer)Container.Data).PostCal = ((Renriren.Device.Fixed)AppGlobalsModule.ActiveDevice).Operational.Value;
-				if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQ || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQSensor)
+				if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ || AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQSensor)
 				{
-					if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.XgardIQ)
+					if (AppGlobalsModule.ActiveDevice.Type == DeviceType.XgardIQ)
 					{
 						((IQ)AppGlobalsModule.ActiveDevice).IQIdentification.ReadFromDevice();
 						((CalDataContainer)Container.Data).CalDue = AppGlobals.CalcDate(((IQ)AppGlobalsModule.ActiveDevice).CalDueDate);
@@ -85,7 +85,7 @@ public partial class ToolPageProg : ToolPage
 						((CalDataContainer)Container.Data).Temperature = ((IQSensor)AppGlobalsModule.ActiveDevice).IQSensorOperational.Temperature;
 					}
 				}
-				else if (((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.CDT || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.GasDT || ((Renriren.Device.CommsObject)AppGlobalsModule.ActiveDevice).Type == DeviceType.S4)
+				else if (AppGlobalsModule.ActiveDevice.Type == DeviceType.CDT || AppGlobalsModule.ActiveDevice.Type == DeviceType.GasDT || AppGlobalsModule.ActiveDevice.Type == DeviceType.S4)
 				{
 					// Re-read so the temperature below is current.
 					AppGlobalsModule.ActiveDevice.Operational.ReadFromDevice();

@@ -344,20 +344,20 @@ namespace Renriren.Controls
 				try
 				{
 					e.Result = Device.GetMainOutput();
-					if ((Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellistorSaver)) && (PellSaverCounter == 0)))
+					if ((Device.SupportsFeature(FeatureType.PellistorSaver) && (PellSaverCounter == 0)))
 					{
 						int value = 0;
 						// Value sent for the power-saving state by device type while the screen is
 						// shown; types not listed send 0.
-						if ((((CommsObject) Device).Type == DeviceType.XgardIQ))
+						if ((Device.Type == DeviceType.XgardIQ))
 						{
 							value = 1;
 						}
-						else if ((((CommsObject) Device).Type == DeviceType.GasMonitor))
+						else if ((Device.Type == DeviceType.GasMonitor))
 						{
 							value = 2;
 						}
-						else if (((((CommsObject) Device).Type == DeviceType.XgardBright) || (((CommsObject) Device).Type == DeviceType.Xgard)))
+						else if (((Device.Type == DeviceType.XgardBright) || (Device.Type == DeviceType.Xgard)))
 						{
 							value = 1;
 						}
@@ -430,14 +430,14 @@ namespace Renriren.Controls
 			}
 			// Restore values differ from the ones written while the screen is shown: XgardIQ goes
 			// back to 0 and Gasmaster to 1, any other type writes 0.
-			if (Conversions.ToBoolean(Device.SupportsFeature(FeatureType.PellistorSaver)))
+			if (Device.SupportsFeature(FeatureType.PellistorSaver))
 			{
 				int value = 0;
-				if ((((CommsObject) Device).Type == DeviceType.XgardIQ))
+				if ((Device.Type == DeviceType.XgardIQ))
 				{
 					value = 0;
 				}
-				else if ((((CommsObject) Device).Type == DeviceType.GasMonitor))
+				else if ((Device.Type == DeviceType.GasMonitor))
 				{
 					value = 1;
 				}

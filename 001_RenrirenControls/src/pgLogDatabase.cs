@@ -152,7 +152,7 @@ namespace Renriren.Controls
             if (chkActive.Checked)
             {
                 deviceFilter = AppGlobalsModule.ActiveDevice.Serial;
-                typeFilter = ((CommsObject)AppGlobalsModule.ActiveDevice).Type;
+                typeFilter = AppGlobalsModule.ActiveDevice.Type;
             }
             else
             {
