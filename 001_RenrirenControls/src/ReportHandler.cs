@@ -1,5 +1,4 @@
 using System;
-using System.Collections;
 using System.Collections.Generic;
 using System.Data;
 using System.Diagnostics;
@@ -12,7 +11,6 @@ using System.Windows.Forms;
 using Renriren.Device;
 using Microsoft.Reporting.WinForms;
 using Microsoft.VisualBasic.CompilerServices;
-using Info = Renriren.Device.UserDatabaseComms.Info;
 using ReadWriteObject = Renriren.Device.DatabaseComms.ReadWriteObject;
 using ReportInfo = Renriren.Device.UserDatabaseComms.ReportInfo;
 
@@ -125,7 +123,7 @@ public class ReportHandler
     this.ReportInfo = info;
     // The revision string identifies the exact record. For example, a CAL report gives
     // "RPT-2-<type number>-<serial>-<seconds of creation>".
-    string revision = "RPT-" + Convert.ToInt32(info.Report).ToString() + "-" + Convert.ToInt32((object) ((Info) info).Type).ToString() + "-" + info.Serial + "-" + Renriren.Device.AppGlobals.CalcSecs(((Info) info).Created).ToString();
+    string revision = "RPT-" + info.Report.ToString() + "-" + Convert.ToInt32(info.Type).ToString() + "-" + info.Serial + "-" + Renriren.Device.AppGlobals.CalcSecs(info.Created).ToString();
     this.ErrorOccurred = false;
     this.rptViewer.BackColor = Color.White;
     this.rptViewer.LocalReport.EnableExternalImages = true;
@@ -144,7 +142,7 @@ public class ReportHandler
     bool device2Exists = info.Type2 != 0;
     // Types other than CAL, BUMP and CONFIG leave DisplayName as it was for the previous report.
     // ReportName then carries that old value.
-    ReportHandler.ReportType reportType = (ReportHandler.ReportType) Enum.ToObject(typeof (ReportHandler.ReportType), info.Report);
+    ReportHandler.ReportType reportType = (ReportHandler.ReportType) info.Report;
     switch (reportType)
     {
       case ReportHandler.ReportType.CAL:
@@ -160,8 +158,8 @@ public class ReportHandler
     reportParameterCollection.Add(new ReportParameter("ReportName", this.rptViewer.LocalReport.DisplayName));
     reportParameterCollection.Add(new ReportParameter("DeviceSerial", info.Serial));
     reportParameterCollection.Add(new ReportParameter("DeviceFirmware", info.Firmware));
-    reportParameterCollection.Add(new ReportParameter("DeviceType", AppGlobalsModule.GetFriendlyName(((Info) info).Type)));
-    this.DeviceType = ((Info) info).Type;
+    reportParameterCollection.Add(new ReportParameter("DeviceType", AppGlobalsModule.GetFriendlyName(info.Type)));
+    this.DeviceType = info.Type;
     // For this licence, Serial2 packs the device type into its first 25 characters, followed by
     // the serial.
     if (AppGlobalsModule.AppLicenseManager.Company == LicenseManager.CompanyType.Cynorel)
@@ -209,7 +207,7 @@ public class ReportHandler
     }
     // "Generated" shows the record's creation time, while "Printed" shows the moment this record
     // was set into the viewer.
-    string generatedTime = AppGlobalsModule.LoadStr("Generated") + ": " + ((Info) info).Created.ToString("dd/MMM/yyyy HH:mm") + Environment.NewLine + AppGlobalsModule.LoadStr("Printed") + ": " + DateTime.Now.ToString("dd/MMM/yyyy HH:mm");
+    string generatedTime = AppGlobalsModule.LoadStr("Generated") + ": " + info.Created.ToString("dd/MMM/yyyy HH:mm") + Environment.NewLine + AppGlobalsModule.LoadStr("Printed") + ": " + DateTime.Now.ToString("dd/MMM/yyyy HH:mm");
     reportParameterCollection.Add(new ReportParameter("GeneratedTime", generatedTime));
     reportParameterCollection.Add(new ReportParameter("ReportType", reportType.ToString()));
     reportParameterCollection.Add(new ReportParameter("Page", AppGlobalsModule.LoadStr("Page")));
@@ -234,7 +232,7 @@ public class ReportHandler
     int reportWidth = 738;
     // On A4 (827 wide), (827 - 738) / 2 = 44.5, and Convert.ToInt32 rounds half to even, giving
     // 44. On Letter (850 wide) the margin is 55 each side. Paper narrower than the report gives 0.
-    int margin = Convert.ToInt32((double) (paperWidth - reportWidth) / 2.0);
+    int margin = Convert.ToInt32((paperWidth - reportWidth) / 2.0);
     if (margin < 0)
       margin = 0;
     defaultPageSettings.Margins.Top = 40;
@@ -253,7 +251,7 @@ public class ReportHandler
     object sender,
     SubreportProcessingEventArgs e)
   {
-    switch ((ReportHandler.ReportType) Enum.ToObject(typeof (ReportHandler.ReportType), this.ReportInfo.Report))
+    switch ((ReportHandler.ReportType) this.ReportInfo.Report)
     {
       case ReportHandler.ReportType.CAL:
         this.PopulateCalibrationReport(e, this.ReportInfo);
@@ -282,9 +280,9 @@ public class ReportHandler
     bool odd = true;
     rd.Add(new ReadWriteObject("[ID]"));
     rd.Add(new ReadWriteObject("HeaderTextID"));
-    ((DatabaseComms) activeDatabaseTool).GetValuesFromTable("ReportConfig_Section", ref rd, ((Info) item).Key.ToString(), "ReportID");
+    activeDatabaseTool.GetValuesFromTable("ReportConfig_Section", ref rd, item.Key.ToString(), "ReportID");
     int index = 0;
-    foreach (DataRow sectionRow in ((DatabaseComms) activeDatabaseTool).DataTable.Rows)
+    foreach (DataRow sectionRow in activeDatabaseTool.DataTable.Rows)
     {
       int sectionId = Convert.ToInt32(sectionRow[0]);
       string headerTextId = Convert.ToString(sectionRow[1]).Trim();
@@ -295,8 +293,8 @@ public class ReportHandler
       itemFields.Add(new ReadWriteObject("HeaderTextID"));
       itemFields.Add(new ReadWriteObject("[Type]"));
       itemFields.Add(new ReadWriteObject("[Value]"));
-      ((DatabaseComms) activeDatabaseTool).GetValuesFromTable("ReportConfig_Item", ref itemFields, sectionId.ToString(), "SectionID");
-      foreach (DataRow itemRow in ((DatabaseComms) activeDatabaseTool).DataTable.Rows)
+      activeDatabaseTool.GetValuesFromTable("ReportConfig_Item", ref itemFields, sectionId.ToString(), "SectionID");
+      foreach (DataRow itemRow in activeDatabaseTool.DataTable.Rows)
       {
         string itemHeader = AppGlobalsModule.LoadStr(Convert.ToString(itemRow[0]));
         ConfigReportItem.ItemType itemType = (ConfigReportItem.ItemType) itemRow[1];
@@ -316,7 +314,7 @@ public class ReportHandler
             // shown unchanged.
             if (int.TryParse(Convert.ToString(itemRow[2]), out int dateValue))
             {
-              DateTime local = Renriren.Device.AppGlobals.CalcDate((object) dateValue);
+              DateTime local = Renriren.Device.AppGlobals.CalcDate(dateValue);
               itemValue = local.ToString("dd/MMM/yyyy");
               break;
             }
@@ -334,7 +332,7 @@ public class ReportHandler
         ++index;
       }
     }
-    e.DataSources.Add(new ReportDataSource("dsItems", (IEnumerable) reportConfigSectionList));
+    e.DataSources.Add(new ReportDataSource("dsItems", reportConfigSectionList));
   }
 
   private void PopulateCalibrationReport(
@@ -354,7 +352,7 @@ public class ReportHandler
     reportCalHeaderList.Add(reportCalHeader);
     // The header object is added before Result is known. Result is set on this same instance after
     // all channels have been read.
-    e.DataSources.Add(new ReportDataSource("dsHeader", (IEnumerable) reportCalHeaderList));
+    e.DataSources.Add(new ReportDataSource("dsHeader", reportCalHeaderList));
     List<ReportCalChannel> reportCalChannelList = new List<ReportCalChannel>();
     List<ReadWriteObject> rd = new List<ReadWriteObject>();
     rd.Add(new ReadWriteObject("GasName"));
@@ -374,7 +372,7 @@ public class ReportHandler
     // The lookup is built from the same objects held in rd, so reading by field name returns the
     // values loaded into them for the current row.
     Dictionary<string, ReadWriteObject> dictionary = rd.ToDictionary(x => x.Field);
-    ((DatabaseComms) AppGlobals.ActiveDatabaseTool).GetValuesFromTable("ReportCal_Item", ref rd, ((Info) item).Key.ToString(), "ReportKey");
+    AppGlobals.ActiveDatabaseTool.GetValuesFromTable("ReportCal_Item", ref rd, item.Key.ToString(), "ReportKey");
     // do/while handles the first row before asking for the next one. The loop body therefore
     // always runs at least once.
     do
@@ -406,16 +404,16 @@ public class ReportHandler
       reportCalChannel.PreCalReading = Convert.ToSingle(dictionary["PreCalReading"].Value).ToString(numberFormat) + unitSuffix;
       reportCalChannel.PostCalReading = Convert.ToSingle(dictionary["PostCalReading"].Value).ToString(numberFormat) + unitSuffix;
       reportCalChannel.CalDue = Renriren.Device.AppGlobals.CalcDate(dictionary["CalDue"].Value);
-      if (((Info) item).Type == DeviceType.XgardIQ || ((Info) item).Type == DeviceType.XgardIQSensor || ((Info) item).Type == DeviceType.XgardIQDisplay || ((Info) item).Type == DeviceType.IQCharge)
+      if (item.Type == DeviceType.XgardIQ || item.Type == DeviceType.XgardIQSensor || item.Type == DeviceType.XgardIQDisplay || item.Type == DeviceType.IQCharge)
       {
         Renriren.Device.IQ.CAL_STATUS_CAL calStatusCal = (Renriren.Device.IQ.CAL_STATUS_CAL) dictionary["Result"].Value;
-        reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calStatusCal);
+        reportCalChannel.Result = AppGlobalsModule.LoadEStr(calStatusCal);
         reportCalChannel.bResult = calStatusCal == Renriren.Device.IQ.CAL_STATUS_CAL.PASS;
       }
-      else if (((Info) item).Type == DeviceType.GasPro || ((Info) item).Type == DeviceType.T4)
+      else if (item.Type == DeviceType.GasPro || item.Type == DeviceType.T4)
       {
         Renriren.Device.Harmony.CAL_RESULT calResult = (Renriren.Device.Harmony.CAL_RESULT) dictionary["Result"].Value;
-        reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calResult);
+        reportCalChannel.Result = AppGlobalsModule.LoadEStr(calResult);
         // For these devices a warning still counts as a pass.
         reportCalChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.PASS || calResult == Renriren.Device.Harmony.CAL_RESULT.BUMP_CAL_PASS || calResult == Renriren.Device.Harmony.CAL_RESULT.PASS_GAIN_WARNING;
         if (reportCalChannel.TargetGas.StartsWith("FLAM"))
@@ -440,10 +438,10 @@ public class ReportHandler
         if (Convert.ToInt32(dictionary["PostCalReading"].Value) == -9999)
           reportCalChannel.PostCalReading = "---";
       }
-      else if (((Info) item).Type == DeviceType.Tetra || ((Info) item).Type == DeviceType.Tetra3)
+      else if (item.Type == DeviceType.Tetra || item.Type == DeviceType.Tetra3)
       {
         TetraCalibrationResult calibrationResult = (TetraCalibrationResult) dictionary["Result"].Value;
-        reportCalChannel.Result = AppGlobalsModule.LoadEStr((object) calibrationResult);
+        reportCalChannel.Result = AppGlobalsModule.LoadEStr(calibrationResult);
         reportCalChannel.bResult = calibrationResult == TetraCalibrationResult.Pass || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_COMPLETED_NO_RESULT || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_FAST_PASSED || calibrationResult == TetraCalibrationResult.CS_TETRA_CAL_RESULT_SIGMA_TEST_SLOW_PASSED;
         if (Convert.ToInt32(dictionary["CalLevel"].Value) == -9999)
           reportCalChannel.CalLevel = "---";
@@ -488,9 +486,9 @@ public class ReportHandler
         allPassed = false;
       reportCalChannelList.Add(reportCalChannel);
     }
-    while (((DatabaseComms) AppGlobals.ActiveDatabaseTool).IncrementDataTable(ref rd));
+    while (AppGlobals.ActiveDatabaseTool.IncrementDataTable(ref rd));
     reportCalHeader.Result = allPassed ? AppGlobalsModule.LoadStr("Pass") : AppGlobalsModule.LoadStr("Fail");
-    e.DataSources.Add(new ReportDataSource("dsChannels", (IEnumerable) reportCalChannelList));
+    e.DataSources.Add(new ReportDataSource("dsChannels", reportCalChannelList));
   }
 
   private void PopulateBumpTestReport(SubreportProcessingEventArgs e, ReportInfo item)
@@ -505,7 +503,7 @@ public class ReportHandler
     reportBumpHeader.CalibratedBy = AppGlobalsModule.LoadStr("CalibratedInspectedBy");
     reportBumpHeader.HeaderResult = AppGlobalsModule.LoadStr("Result");
     reportBumpHeaderList.Add(reportBumpHeader);
-    e.DataSources.Add(new ReportDataSource("dsHeader", (IEnumerable) reportBumpHeaderList));
+    e.DataSources.Add(new ReportDataSource("dsHeader", reportBumpHeaderList));
     List<ReadWriteObject> rd = new List<ReadWriteObject>();
     rd.Add(new ReadWriteObject("GasName"));
     rd.Add(new ReadWriteObject("Range"));
@@ -518,7 +516,7 @@ public class ReportHandler
     rd.Add(new ReadWriteObject("Temperature"));
     rd.Add(new ReadWriteObject("Result"));
     Dictionary<string, ReadWriteObject> dictionary = rd.ToDictionary(x => x.Field);
-    ((DatabaseComms) AppGlobals.ActiveDatabaseTool).GetValuesFromTable("ReportBump_Item", ref rd, ((Info) item).Key.ToString(), "ReportKey");
+    AppGlobals.ActiveDatabaseTool.GetValuesFromTable("ReportBump_Item", ref rd, item.Key.ToString(), "ReportKey");
     List<ReportBumpChannel> reportBumpChannelList = new List<ReportBumpChannel>();
     do
     {
@@ -547,16 +545,16 @@ public class ReportHandler
           testType = AppGlobalsModule.LoadStr("Smart");
           break;
       }
-      if (((Info) item).Type == DeviceType.XgardIQ || ((Info) item).Type == DeviceType.XgardIQSensor)
+      if (item.Type == DeviceType.XgardIQ || item.Type == DeviceType.XgardIQSensor)
       {
         Renriren.Device.IQ.BUMP_RESULT bumpResult = (Renriren.Device.IQ.BUMP_RESULT) dictionary["Result"].Value;
-        reportBumpChannel.Result = AppGlobalsModule.LoadEStr((object) bumpResult);
+        reportBumpChannel.Result = AppGlobalsModule.LoadEStr(bumpResult);
         reportBumpChannel.bResult = bumpResult == Renriren.Device.IQ.BUMP_RESULT.PASS;
       }
-      else if (((Info) item).Type == DeviceType.GasPro || ((Info) item).Type == DeviceType.T4)
+      else if (item.Type == DeviceType.GasPro || item.Type == DeviceType.T4)
       {
         Renriren.Device.Harmony.CAL_RESULT calResult = (Renriren.Device.Harmony.CAL_RESULT) dictionary["Result"].Value;
-        reportBumpChannel.Result = AppGlobalsModule.LoadEStr((object) calResult);
+        reportBumpChannel.Result = AppGlobalsModule.LoadEStr(calResult);
         reportBumpChannel.bResult = calResult == Renriren.Device.Harmony.CAL_RESULT.BUMP_PASS;
       }
       reportBumpChannel.TargetGas = Convert.ToString(dictionary["GasName"].Value).Trim();
@@ -578,9 +576,9 @@ public class ReportHandler
       }
       reportBumpChannelList.Add(reportBumpChannel);
     }
-    while (((DatabaseComms) AppGlobals.ActiveDatabaseTool).IncrementDataTable(ref rd));
+    while (AppGlobals.ActiveDatabaseTool.IncrementDataTable(ref rd));
     reportBumpHeader.Result = allPassed ? AppGlobalsModule.LoadStr("Pass") : AppGlobalsModule.LoadStr("Fail");
-    e.DataSources.Add(new ReportDataSource("dsChannels", (IEnumerable) reportBumpChannelList));
+    e.DataSources.Add(new ReportDataSource("dsChannels", reportBumpChannelList));
   }
 
   /// <summary>
@@ -613,7 +611,7 @@ public class ReportHandler
       string serial = this.ReportInfo.Serial.Replace("/", "").Replace("\\", "");
       // The time part uses dashes and an underscore because colons are not allowed in Windows file
       // names.
-      string created = ((Info) this.ReportInfo).Created.ToString("dd-MMM-yyyy_HH-mm");
+      string created = this.ReportInfo.Created.ToString("dd-MMM-yyyy_HH-mm");
       string path = AppGlobalsModule.AppSettings.AutoExportPDFPath + "\\" + reportName + "_" + serial + "_" + created + ".pdf";
       // Each record is exported only once. An existing file is kept, and CreateNew below would
       // fail on it anyway.
