@@ -20,7 +20,7 @@ namespace Renriren.Controls
         public event EventHandler<EventArgs> GoToLicensePage;
         public event EventHandler<EventArgs> GoToFirmware;
         public Renriren.Device.Device Device { get; set; }
-        public int AccessLevel { get; set; }
+        public int MessageLevel { get; set; }
         public NotificationType Type { get; set; }
         public bool AlternativeOption { get; set; }
         public TranslatableString MouseOverTextPosResult { get; set; } = new TranslatableString();
@@ -50,7 +50,7 @@ namespace Renriren.Controls
             // negative, when hovered.
             AlternativeOption = !string.IsNullOrEmpty(strNegative);
             Font = new Font("Segoe UI", 12 , FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel);
-            AccessLevel = level;
+            MessageLevel = level;
             // Level picks the icon: 1 info, 2 warning, 3 error, 4 system info. Any other level
             // shows no icon.
             switch (AppGlobalsModule.TabletMode)
@@ -246,8 +246,8 @@ namespace Renriren.Controls
         private void bgwAcknowledge_DoWork(object sender, DoWorkEventArgs e)
         {
             // Returns with no result. RunWorkerCompleted removes level-4 messages by checking
-            // AccessLevel, not the result.
-            if (AccessLevel == 4) // System message.
+            // MessageLevel, not the result.
+            if (MessageLevel == 4) // System message.
                 return;
 
             // No attempt can be made to process these messages here.
@@ -286,7 +286,7 @@ namespace Renriren.Controls
             }
 
             // A true result or a system message removes the control from its parent for good.
-            if (AccessLevel == 4 || Convert.ToBoolean(e.Result))
+            if (MessageLevel == 4 || Convert.ToBoolean(e.Result))
             {
                 // remove the message... will never appear again.
                 Visible = false;

@@ -469,14 +469,14 @@ namespace Renriren.Controls
             Init();
 
             // Display
-            foreach (Renriren.Device.UserDatabaseComms.Info step in Infos)
+            foreach (Renriren.Device.UserDatabaseComms.Info info in Infos)
             {
-                if (step.Key == key)
+                if (info.Key == key)
                 {
                     // Print stays disabled until rptViewer_RenderingComplete reports the new
                     // report has finished rendering.
                     btnPrint.Enabled = false;
-                    Handler.SetReport((Renriren.Device.UserDatabaseComms.ReportInfo)(object) step);
+                    Handler.SetReport((Renriren.Device.UserDatabaseComms.ReportInfo)info);
                     return;
                 }
             }

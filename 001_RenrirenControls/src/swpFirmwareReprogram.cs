@@ -99,7 +99,7 @@ namespace Renriren.Controls
         // Need to save old device time to restore after firmware reprog
         private DateTime OldDeviceTime;
         private DateTime StartTime;
-        private bool Abort;
+        private bool UserAborted;
 
         public override void Init()                             // Override
         {
@@ -411,7 +411,7 @@ namespace Renriren.Controls
         private void bgwCheck_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
             // Don't report feedback if aborted, the window will have probably closed by the time this is completed            
-            if (Abort == true)
+            if (UserAborted == true)
             {
                 return;
             }
@@ -772,7 +772,7 @@ namespace Renriren.Controls
         {
             // This flag is only read by the check completion. Workers that are already running are
             // not stopped.
-            Abort = true;
+            UserAborted = true;
 
             tmrCheck.Stop();
             tmrExtract.Stop();

@@ -476,13 +476,13 @@ namespace Renriren.Controls
 			// Build combos
 			foreach (ServiceEvent evt in Events)
 			{
-				string Type = ProcessTypeToString((pgServicing.ProcessType)evt.ActionID);
+				string wizardName = ProcessTypeToString((pgServicing.ProcessType)evt.ActionID);
 				// User names are lower-cased so that the same user with different casing appears
 				// only once.
 				if (!cmbUser.Items.Contains(evt.User.ToLower()))
 					cmbUser.Items.Add(evt.User.ToLower());
-				if (!cmbWizard.Items.Contains(Type))
-					cmbWizard.Items.Add(Type);
+				if (!cmbWizard.Items.Contains(wizardName))
+					cmbWizard.Items.Add(wizardName);
 			}
 			IsInit = true;
 			// These are sentinels. If no event exists they stay as they are, and Earliest >
@@ -632,7 +632,7 @@ namespace Renriren.Controls
 			//Go through all events, adding to list
 			foreach (ServiceEvent evt in Events)
 			{
-				var sett = ProcessTypeToString((pgServicing.ProcessType)evt.ActionID);
+				var wizardName = ProcessTypeToString((pgServicing.ProcessType)evt.ActionID);
 				var use = true;
 
 				// Keep track of min/max range
@@ -644,7 +644,7 @@ namespace Renriren.Controls
 				if (cmbUser.SelectedIndex > 0 && evt.User.ToLower() != Convert.ToString(cmbUser.SelectedItem).ToLower())
 					use = false;
 
-				if (cmbWizard.SelectedIndex != 0 && sett != Convert.ToString(cmbWizard.SelectedItem))
+				if (cmbWizard.SelectedIndex != 0 && wizardName != Convert.ToString(cmbWizard.SelectedItem))
 					use = false;
 
 				// The serial filter is a case-insensitive substring match.
@@ -663,7 +663,7 @@ namespace Renriren.Controls
 				var item = new ListViewExItem(lvwHistory, null, null);
 				item.AddSubItem("");
 				item.AddSubItem(evt.DateTime.ToString("dd/MMM/yyyy HH:mm:ss"));
-				item.AddSubItem(sett);
+				item.AddSubItem(wizardName);
 				item.AddSubItem(LoadStr(evt.Data));
 				item.AddSubItem(((ServiceWizard.OutcomeID)evt.EventID).ToString());
 				item.AddSubItem(evt.User + ", " + evt.Network);
@@ -707,7 +707,7 @@ namespace Renriren.Controls
 				{
 					// The session key joins the task and the lower-cased user, for example
 					// "Calibration, bob".
-					string Key = sett + ", " + evt.User.ToLower();
+					string Key = wizardName + ", " + evt.User.ToLower();
 					ListViewExGroup Group = null;
 					// EventID 0 starts a new session. It gets a new group that replaces any
 					// earlier group for the same task and user, and the events after it join that
