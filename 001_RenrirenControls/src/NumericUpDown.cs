@@ -199,18 +199,18 @@ namespace Renriren.Controls
                 {
                     return false;
                 }
-                decimal T;
+                decimal entered;
                 var text = Text;
                 if (!string.IsNullOrEmpty(UnitString))
                 {
                     text = text.Replace(" " + UnitString, "");
                 }
-                if (!decimal.TryParse(text, out T))
+                if (!decimal.TryParse(text, out entered))
                 {
                     return false;
                 }
                 var L = Convert.ToDecimal(this.Tag);
-                return T != L;
+                return entered != L;
             }
             set
             {

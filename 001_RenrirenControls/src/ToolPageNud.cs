@@ -139,7 +139,7 @@ namespace Renriren.Controls
             }
             else
             {
-                // Only the DeviceSaphire device type is handled by this page; others end the
+                // Only XgardIQ devices are handled by this page; others end the
                 // completed handler with an exception.
                 throw new System.ApplicationException();
             }

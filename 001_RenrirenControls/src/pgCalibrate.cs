@@ -475,18 +475,18 @@ namespace Renriren.Controls
 			{
 				// The same handlers are unhooked from the old container before the new one is
 				// hooked, so replacing the container never leaves double subscriptions.
-				EventHandler value2 = EnterCalBumpTool;
-				EventHandler value3 = ExitCalBumpTool;
+				EventHandler enterHandler = EnterCalBumpTool;
+				EventHandler exitHandler = ExitCalBumpTool;
 				if (_CaliContainer != null)
 				{
-					_CaliContainer.EnterTool -= value2;
-					_CaliContainer.ExitTool -= value3;
+					_CaliContainer.EnterTool -= enterHandler;
+					_CaliContainer.ExitTool -= exitHandler;
 				}
 				_CaliContainer = value;
 				if (value != null)
 				{
-					_CaliContainer.EnterTool += value2;
-					_CaliContainer.ExitTool += value3;
+					_CaliContainer.EnterTool += enterHandler;
+					_CaliContainer.ExitTool += exitHandler;
 				}
 			}
 		}
@@ -502,18 +502,18 @@ namespace Renriren.Controls
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = EnterCalBumpTool;
-				EventHandler value3 = ExitCalBumpTool;
+				EventHandler enterHandler = EnterCalBumpTool;
+				EventHandler exitHandler = ExitCalBumpTool;
 				if (_BumpContainer != null)
 				{
-					_BumpContainer.EnterTool -= value2;
-					_BumpContainer.ExitTool -= value3;
+					_BumpContainer.EnterTool -= enterHandler;
+					_BumpContainer.ExitTool -= exitHandler;
 				}
 				_BumpContainer = value;
 				if (value != null)
 				{
-					_BumpContainer.EnterTool += value2;
-					_BumpContainer.ExitTool += value3;
+					_BumpContainer.EnterTool += enterHandler;
+					_BumpContainer.ExitTool += exitHandler;
 				}
 			}
 		}

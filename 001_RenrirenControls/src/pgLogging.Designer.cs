@@ -888,15 +888,15 @@ namespace Renriren.Controls
             var dtFrom = dtpFrom.Value.Date;
             var dtTo = dtpTo.Value.Date.AddDays(1);
 
-            var ctFiltered = false;
-            var dtFiltered = false;
+            var categoryShown = false;
+            var dateShown = false;
 
             foreach (ListViewExItem item in lvwLogs.Items)
             {
 
-                ctFiltered = ContainsEvent(item.Category, true);
-                dtFiltered = !DateFiltering || (item.TimeStamp >= dtFrom && item.TimeStamp <= dtTo);
-                item.Visible = ctFiltered && dtFiltered;
+                categoryShown = ContainsEvent(item.Category, true);
+                dateShown = !DateFiltering || (item.TimeStamp >= dtFrom && item.TimeStamp <= dtTo);
+                item.Visible = categoryShown && dateShown;
 
             }
 
@@ -1080,10 +1080,10 @@ namespace Renriren.Controls
                 {
 
                     var valid = false;
-                    foreach (GasPoint @out in Points)
+                    foreach (GasPoint point in Points)
                     {
 
-                        if (@out.Value != 0f & !float.IsNaN(@out.Value))
+                        if (point.Value != 0f & !float.IsNaN(point.Value))
                         {
 
                             valid = true;

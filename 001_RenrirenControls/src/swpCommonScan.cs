@@ -46,7 +46,7 @@ namespace Renriren.Controls
 			
 			pnlDevices.Controls.Clear();
 			
-			// A null filter means no restriction: None_Or_Incompatible matches every device type
+			// A null filter means no restriction: DeviceType.Unknown matches every device type
 			// below.
 			if (Filter == null)
 				Filter = new DeviceType[] { DeviceType.Unknown };
