@@ -845,8 +845,8 @@ namespace Renriren.Device
                 // at least four rows are required.
                 for (int i = 0; i <= 3; i++)
                 {
-                    int target = Convert.ToInt32(dt.Rows[i]["Index"]);
-                    this.ChannelData[target - 1].FromRow(dt.Rows[i]);
+                    int channelIndex = Convert.ToInt32(dt.Rows[i]["Index"]);
+                    this.ChannelData[channelIndex - 1].FromRow(dt.Rows[i]);
                 }
                 return true;
             }

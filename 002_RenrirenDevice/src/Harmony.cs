@@ -2464,10 +2464,10 @@ namespace Renriren.Device
                 {
                     //Resume on GP only, already handled on T4
                     //Combine 2 sets to make 3, reversing bits rather than part-reversing
-                    uint faults2wip = (Faults2 >> 1);
+                    uint shiftedFaults2 = (Faults2 >> 1);
                     Faults1 = ReverseUint32((Faults1 >> 1));
-                    Faults2 = (ReverseUint32(faults2wip)) << 10;
-                    Faults3 = ReverseUint32(faults2wip) >> 22;
+                    Faults2 = (ReverseUint32(shiftedFaults2)) << 10;
+                    Faults3 = ReverseUint32(shiftedFaults2) >> 22;
                     Faults4 = 0;
                 }
                 else

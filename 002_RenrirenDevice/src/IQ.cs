@@ -1407,14 +1407,14 @@ namespace Renriren.Device
 					b = true;
 				}
 				// Add to database records
-				List<DatabaseComms.ReadWriteObject> liste = new List<DatabaseComms.ReadWriteObject>();
-				liste.Add(new DatabaseComms.ReadWriteObject("DeviceType", Convert.ToInt32(DeviceType.XgardIQ), DatabaseComms.ReadWriteObject.FieldType.NumberType));
-				liste.Add(new DatabaseComms.ReadWriteObject("DeviceSerial", Parent.Serial, DatabaseComms.ReadWriteObject.FieldType.StringType));
-				liste.Add(new DatabaseComms.ReadWriteObject("RetrieveTime", AppGlobals.CalcSecs(DateTime.Now), DatabaseComms.ReadWriteObject.FieldType.NumberType));
-				liste.Add(new DatabaseComms.ReadWriteObject("DeviceUnit", Parent.Unit, DatabaseComms.ReadWriteObject.FieldType.StringType));
-				liste.Add(new DatabaseComms.ReadWriteObject("[Type]", 0, DatabaseComms.ReadWriteObject.FieldType.NumberType));
+				List<DatabaseComms.ReadWriteObject> logHeader = new List<DatabaseComms.ReadWriteObject>();
+				logHeader.Add(new DatabaseComms.ReadWriteObject("DeviceType", Convert.ToInt32(DeviceType.XgardIQ), DatabaseComms.ReadWriteObject.FieldType.NumberType));
+				logHeader.Add(new DatabaseComms.ReadWriteObject("DeviceSerial", Parent.Serial, DatabaseComms.ReadWriteObject.FieldType.StringType));
+				logHeader.Add(new DatabaseComms.ReadWriteObject("RetrieveTime", AppGlobals.CalcSecs(DateTime.Now), DatabaseComms.ReadWriteObject.FieldType.NumberType));
+				logHeader.Add(new DatabaseComms.ReadWriteObject("DeviceUnit", Parent.Unit, DatabaseComms.ReadWriteObject.FieldType.StringType));
+				logHeader.Add(new DatabaseComms.ReadWriteObject("[Type]", 0, DatabaseComms.ReadWriteObject.FieldType.NumberType));
 				string key = DBKey.ToString();
-				DBComms.WriteValuesToTable("Logs", liste, ref key, true, "ID");
+				DBComms.WriteValuesToTable("Logs", logHeader, ref key, true, "ID");
 				DBKey = Convert.ToInt32(key);
 				return b;
 			}
@@ -1464,18 +1464,18 @@ namespace Renriren.Device
 
 			public static IQ.IQLogEntry BytesToLog(byte[] bytes)
 			{
-				IQLogEntry lgx = new IQLogEntry();
+				IQLogEntry entry = new IQLogEntry();
 				// Record layout: 4-byte time, event ID byte, aux byte, and 4 data bytes at offset
 				// 6.
 				byte[] tData = AppGlobals.CropArray(bytes, 0, 4, false);
 				byte[] tAux = AppGlobals.CropArray(bytes, 6, 4, false);
-				lgx.RawTime = AppGlobals.UInt32FromBytes(tData, 0);
-				lgx.Time = AppGlobals.CalcDate(lgx.RawTime);
-				lgx.ID = (IQ.LOG_EVENT)bytes[4];
-				lgx.AuxData = bytes[5];
-				lgx.Data = tAux;
-				lgx.Bytes = bytes;
-				return lgx ;
+				entry.RawTime = AppGlobals.UInt32FromBytes(tData, 0);
+				entry.Time = AppGlobals.CalcDate(entry.RawTime);
+				entry.ID = (IQ.LOG_EVENT)bytes[4];
+				entry.AuxData = bytes[5];
+				entry.Data = tAux;
+				entry.Bytes = bytes;
+				return entry ;
 			}
 
 			void bgwRead_ProgressChanged(object sender, ProgressChangedEventArgs e)
@@ -1504,7 +1504,7 @@ namespace Renriren.Device
 				DateTime minLog = DateTime.MaxValue;
 				DateTime maxLog = DateTime.MinValue;
 
-				foreach (IQLogEntry loge in EventLog)
+				foreach (IQLogEntry entry in EventLog)
 				{
 					List<DatabaseComms.ReadWriteObject> tout = new List<DatabaseComms.ReadWriteObject>();
 					string sout = "";
@@ -1512,15 +1512,15 @@ namespace Renriren.Device
 					// example "1,2,3,...".
 					for (int i = 0; i <= 9; i++)
 					{
-						sout += loge.Bytes[i].ToString();
+						sout += entry.Bytes[i].ToString();
 						if (i < 9) sout += ",";
 					}
 					tout.Add(new DatabaseComms.ReadWriteObject("LogKey", DBKey, DatabaseComms.ReadWriteObject.FieldType.NumberType));
 					tout.Add(new DatabaseComms.ReadWriteObject("Raw", sout, DatabaseComms.ReadWriteObject.FieldType.StringType));
 					tlog.Add(tout);
 					sb.Append(sout);
-					if (loge.Time < minLog) minLog = loge.Time;
-					if (loge.Time > maxLog) maxLog = loge.Time;
+					if (entry.Time < minLog) minLog = entry.Time;
+					if (entry.Time > maxLog) maxLog = entry.Time;
 				}
 				if (tlog.Count > 0)
 				{

@@ -611,7 +611,7 @@ namespace Renriren.Device
         /// </summary>
         public override List<StatusData> GetStatusData()
         {
-            List<StatusData> por = new List<StatusData>();
+            List<StatusData> statusList = new List<StatusData>();
 
             if (!this.IsVirtual)
             {
@@ -620,12 +620,12 @@ namespace Renriren.Device
                 {
                     Status1 = Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 0);
                     Status2 = Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 4);
-                    ProcessStateBitData(ref por, Status1, StatusData.StatusCategory.IQ_Display1);
-                    ProcessStateBitData(ref por, Status2, StatusData.StatusCategory.IQ_Display2);
+                    ProcessStateBitData(ref statusList, Status1, StatusData.StatusCategory.IQ_Display1);
+                    ProcessStateBitData(ref statusList, Status2, StatusData.StatusCategory.IQ_Display2);
                 }
 
             }
-            return por;
+            return statusList;
         }
 
         #endregion StatusData

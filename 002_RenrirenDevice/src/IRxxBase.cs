@@ -859,16 +859,16 @@ namespace Renriren.Device
                 // Polls register 1603 while it reads 2 and succeeds only when the final value is
                 // 4. There is no delay or retry limit, so this spins for as long as the device
                 // keeps answering 2.
-                int timer = 2;
-                while (timer == 2)
+                int verifyState = 2;
+                while (verifyState == 2)
                 {
                     if (!Read(1603, 1))
                     {
                         return false;
                     }
-                    timer = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
+                    verifyState = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
-                return timer == 4;
+                return verifyState == 4;
             }
 
             /// <summary>
@@ -877,10 +877,10 @@ namespace Renriren.Device
             /// </summary>
             private void WaitForCompletedWrite()
             {
-                int timer = 0;
+                int writeState = 0;
                 do
                 {
-                    if (timer != 0)
+                    if (writeState != 0)
                     {
                         Thread.Sleep(100);
                     }
@@ -888,9 +888,9 @@ namespace Renriren.Device
                     {
                         return;
                     }
-                    timer = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
+                    writeState = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                 }
-                while (timer != 0);
+                while (writeState != 0);
             }
 
             private bool SaveConfigData(List<int> sections)
@@ -1353,16 +1353,16 @@ namespace Renriren.Device
             /// </summary>
             public override bool WriteToDatabase(bool insert = false)
             {
-                List<DatabaseComms.ReadWriteObject> lrwo = new List<DatabaseComms.ReadWriteObject>();
-                AddToDBList(lrwo, "ID", Parent.DeviceKey, DatabaseComms.ReadWriteObject.FieldType.NumberType);
-                AddToDBList(lrwo, "DateOfManufacture", AppGlobals.CalcSecs(DateOfManufacture), DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                List<DatabaseComms.ReadWriteObject> values = new List<DatabaseComms.ReadWriteObject>();
+                AddToDBList(values, "ID", Parent.DeviceKey, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "DateOfManufacture", AppGlobals.CalcSecs(DateOfManufacture), DatabaseComms.ReadWriteObject.FieldType.NumberType);
                     
-                AddToDBList(lrwo, "SensorAlarm1", SensorAlarm1, DatabaseComms.ReadWriteObject.FieldType.NumberType);
-                AddToDBList(lrwo, "SensorAlarm2", SensorAlarm2, DatabaseComms.ReadWriteObject.FieldType.NumberType);
-                AddToDBList(lrwo, "SensorAlarm3", SensorAlarm3, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "SensorAlarm1", SensorAlarm1, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "SensorAlarm2", SensorAlarm2, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "SensorAlarm3", SensorAlarm3, DatabaseComms.ReadWriteObject.FieldType.NumberType);
 
-                AddToDBList(lrwo, "GasName", this.Fixed.GasName, DatabaseComms.ReadWriteObject.FieldType.NumberType);
-                AddToDBList(lrwo, "Unit", this.Fixed.Unit, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "GasName", this.Fixed.GasName, DatabaseComms.ReadWriteObject.FieldType.NumberType);
+                AddToDBList(values, "Unit", this.Fixed.Unit, DatabaseComms.ReadWriteObject.FieldType.NumberType);
 
                 return true;
             }

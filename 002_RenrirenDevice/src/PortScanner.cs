@@ -293,7 +293,7 @@ namespace Renriren.Device
                     if(SearchAllDevices)
                     {
 
-                        Device device = ScanSprintEvoDevice(port);
+                        Device device = ScanModbusDevice(port);
                         // we found something!
                         if (device != null)
                         {
@@ -378,7 +378,7 @@ namespace Renriren.Device
         /// <summary>
         /// Scans a serial port for a device at each baud rate and Modbus address
         /// </summary>
-        private Device ScanSprintEvoDevice(string port)
+        private Device ScanModbusDevice(string port)
         {
             bool deviceFound = false;
 

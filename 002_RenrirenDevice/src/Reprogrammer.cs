@@ -571,11 +571,11 @@ namespace Renriren.Device
             {
                 // IndexOf scans the list for each record, so this loop is quadratic in the record
                 // count.
-                int n_i = FileRecords.IndexOf(record);
+                int recordIndex = FileRecords.IndexOf(record);
                 byte[] recordBytes = record.GetBytes();
 
                 // Percent of records sent before this one; e.g. record 50 of 200 reports 25.
-                int percentComplete = Convert.ToInt32(((double)n_i / (double)FileRecords.Count) * 100d);
+                int percentComplete = Convert.ToInt32(((double)recordIndex / (double)FileRecords.Count) * 100d);
                 if (percentComplete != lastPercent)
                 {
                     if (ProgressReport != null)
@@ -588,7 +588,7 @@ namespace Renriren.Device
 
                 // The bootloader acknowledges after every 32 records and after the last one;
                 // writing more before an acknowledgement is not attempted.
-                if ((n_i % 32 == 31) || (record == FileRecords.Last()))
+                if ((recordIndex % 32 == 31) || (record == FileRecords.Last()))
                 {
                     try
                     {

@@ -25,20 +25,20 @@ namespace Renriren.Device
             _Constants[idx] = value;
         }
 
-        private int k_Const = 0;
+        private int lastConstantIndex = 0;
         public short Category { get; set; } = 0;
 
         /// <summary>
-        /// Fills indexes 0 to k_Const with zero; a new array is already zeroed.
+        /// Fills indexes 0 to lastConstantIndex with zero; a new array is already zeroed.
         /// </summary>
         public SprintProFuelData(float version)
         {
             if (version >= (float)1.09)
-                k_Const = 11;
+                lastConstantIndex = 11;
             else
-                k_Const = 8;
+                lastConstantIndex = 8;
 
-            for (int i = 0; i <= k_Const; i++)
+            for (int i = 0; i <= lastConstantIndex; i++)
             {
                 set_Constants(i, 0);
             }
@@ -50,11 +50,11 @@ namespace Renriren.Device
             Name = (string)row["Name"];
 
             if (version >= (float)1.09)
-                k_Const = 11;
+                lastConstantIndex = 11;
             else
-                k_Const = 8;
+                lastConstantIndex = 8;
 
-            for (int i = 0; i <= k_Const; i++)
+            for (int i = 0; i <= lastConstantIndex; i++)
             {
                 // Needs columns Constant0 to Constant8 or Constant11 according to the version; a
                 // missing column throws.
@@ -64,7 +64,7 @@ namespace Renriren.Device
         }
 
         /// <summary>
-        /// Keeps the caller's array by reference and leaves k_Const at 0.
+        /// Keeps the caller's array by reference and leaves lastConstantIndex at 0.
         /// </summary>
         public SprintProFuelData(short id, string name, float[] constants)
         {

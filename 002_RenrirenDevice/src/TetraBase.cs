@@ -316,8 +316,8 @@ namespace Renriren.Device
                 // channel order only while no earlier channel is empty.
                 for (int i = 1; i <= 4; i++)
                 {
-                    int bar = i * 1000;
-                    if (!Read(bar + 0, 1)) { return false; }
+                    int channelBase = i * 1000;
+                    if (!Read(channelBase + 0, 1)) { return false; }
                     // Byte 1 is the low byte of the big-endian valid register.
                     if (AppGlobals.Int8FromBytes((byte[])MBComms.ResultBytes, 1) == 0)
                     {
@@ -325,7 +325,7 @@ namespace Renriren.Device
                         continue;
                     }
                     // 16 registers give 32 bytes: bytes 0..15 hold the name and 16..31 the unit.
-                    if (!Read(bar + 301, 16)) { return false; }
+                    if (!Read(channelBase + 301, 16)) { return false; }
                     byte[] b = (byte[])MBComms.ResultBytes;
                     gasNames.Add(AppGlobals.StringFromBytes(b, 0, 16, true));
                     gasUnits.Add(AppGlobals.StringFromBytes(b, 16, 16, true));

@@ -573,13 +573,13 @@ namespace Renriren.Device
                         continue;                               // exist or we'll crash.
                     if (dbRow[4] == DBNull.Value)               // -----------------------
                         continue;
-                    int dt = 0;
+                    int firstLogSecs = 0;
                     if (dbRow[3] != DBNull.Value)               // Need to check if these are valid
                     {                                           // values because a) the value for
                         if (Convert.ToInt32(dbRow[3]) >= 0)     // some is DBNull or b) some are out of
                                                                 // range and that kills the app.
                             if ((int)dbRow[3] <= Int32.MaxValue)
-                                dt = Convert.ToInt32(dbRow[3]);
+                                firstLogSecs = Convert.ToInt32(dbRow[3]);
                     }
 
                     newInfoItem = new LogInfo();                                // New item to put into the list
@@ -588,7 +588,7 @@ namespace Renriren.Device
                     newInfoItem.LogType = (LogType)dbRow[0];                    // Later we must use this when
                     newInfoItem.Serial = dbRow[1].ToString().Trim();            // loading as matching to a comms
                     newInfoItem.Type = (DeviceType)dbRow[2];                    // channel
-                    newInfoItem.First = AppGlobals.CalcDate(dt);                // This is a new field only supported for Pulsar so far
+                    newInfoItem.First = AppGlobals.CalcDate(firstLogSecs);                // This is a new field only supported for Pulsar so far
                     newInfoItem.Key = Convert.ToInt32(dbRow[4]);
                     _logInfos.Add(newInfoItem);
                 }
@@ -694,11 +694,11 @@ namespace Renriren.Device
         {
             List<string> result = new List<string>();
 
-            string sqlL = "Logs", sqlLD = "LogData";
-            string sql = "Select Raw FROM " + sqlL + " INNER JOIN " + sqlLD + " On " + sqlL + ".ID = " + sqlLD + ".LogKey " +
-                "WHERE ((" + sqlL + ".DeviceSerial = '" + Escape(serial) + "') AND (" + sqlL + ".DeviceType = " + type + ")) AND " +
-                "((" + sqlLD + ".Time >= " + AppGlobals.CalcSecs(dtStart) + ") AND (" + sqlLD + ".Time <= " + AppGlobals.CalcSecs(dtEnd) + ")) " +
-                "ORDER BY " + sqlLD + ".ID ASC";
+            string logsTable = "Logs", logDataTable = "LogData";
+            string sql = "Select Raw FROM " + logsTable + " INNER JOIN " + logDataTable + " On " + logsTable + ".ID = " + logDataTable + ".LogKey " +
+                "WHERE ((" + logsTable + ".DeviceSerial = '" + Escape(serial) + "') AND (" + logsTable + ".DeviceType = " + type + ")) AND " +
+                "((" + logDataTable + ".Time >= " + AppGlobals.CalcSecs(dtStart) + ") AND (" + logDataTable + ".Time <= " + AppGlobals.CalcSecs(dtEnd) + ")) " +
+                "ORDER BY " + logDataTable + ".ID ASC";
 
             if (Execute(sql))
             {
@@ -715,8 +715,8 @@ namespace Renriren.Device
         public ushort GetLogCRC(int id)
         {
             ushort result = 0;
-            string sqlL = "Logs";
-            string sql = "SELECT Verify FROM " + sqlL + " WHERE ID = " + id;
+            string logsTable = "Logs";
+            string sql = "SELECT Verify FROM " + logsTable + " WHERE ID = " + id;
 
             if (Execute(sql))
             {
@@ -733,8 +733,8 @@ namespace Renriren.Device
         public string GetLogUnit(int id)
         {
             string result = "";
-            string sqlL = "Logs";
-            string sql = "SELECT DeviceUnit FROM " + sqlL + " WHERE ID = " + id.ToString();
+            string logsTable = "Logs";
+            string sql = "SELECT DeviceUnit FROM " + logsTable + " WHERE ID = " + id.ToString();
 
             if (Execute(sql))
             {
@@ -748,11 +748,11 @@ namespace Renriren.Device
             List<Info> _reportInfos = new List<Info>();
 
             // Build up query
-            string sql = "Reports";
+            string table = "Reports";
 
             // Perform execution of query
             if (Execute("SELECT DeviceSerial, DeviceType, DeviceFirmware, "
-            + "ReportType, Created, DeviceSerial2, DeviceType2, DeviceFirmware2, ID" + " FROM " + sql))
+            + "ReportType, Created, DeviceSerial2, DeviceType2, DeviceFirmware2, ID" + " FROM " + table))
             {
                 ReportInfo newInfoItem;
                 foreach (DataRow dbRow in DataTable.Rows)       // Process the query results
@@ -786,13 +786,13 @@ namespace Renriren.Device
             ReportInfo result = null;
 
             // Build up query
-            string sql = "Reports";
+            string table = "Reports";
 
             // Perform execution of query
-            string sqlq = "SELECT DeviceSerial, DeviceType, DeviceFirmware, " +
-                "ReportType, Created, DeviceSerial2, DeviceType2, DeviceFirmware2" + " FROM " + sql + " WHERE [ID] = " + key;
+            string sql = "SELECT DeviceSerial, DeviceType, DeviceFirmware, " +
+                "ReportType, Created, DeviceSerial2, DeviceType2, DeviceFirmware2" + " FROM " + table + " WHERE [ID] = " + key;
 
-            if (Execute(sqlq))
+            if (Execute(sql))
             {
                 ReportInfo newInfoItem;
                 foreach (DataRow dbRow in DataTable.Rows)       // Process the query results
