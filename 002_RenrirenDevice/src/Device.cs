@@ -623,7 +623,7 @@ namespace Renriren.Device
 
         public virtual ushort GetProcessState(FeatureType type)
         {
-            return (ushort)0;
+            return 0;
         }
 
         public virtual object GetProcessValue(FeatureType type, ushort channel)

@@ -1110,7 +1110,7 @@ namespace Renriren.Device
                 {
                     // The last service date is written as seconds from CalcSecs of the current PC
                     // time.
-                    if (!this.Write(701, Convert.ToInt32(AppGlobals.CalcSecs(DateTime.Now)), ModbusComms.IntegerType.UInt32))
+                    if (!this.Write(701, AppGlobals.CalcSecs(DateTime.Now), ModbusComms.IntegerType.UInt32))
                         return false;
                 }
                 if (!this.Parent.SetProcessState(FeatureType.ForceNVMSave, 1))

@@ -438,13 +438,13 @@ namespace Renriren.Device
                 case FeatureType.SmartBump:
                     if (Read(502, 1))
                     {
-                        retVal = (ushort)AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
+                        retVal = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                     }
                     break;
                 case FeatureType.DualRangeCal:
                     if (Read(536, 1))
                     {
-                        retVal = (ushort)AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
+                        retVal = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                     }
                     break;
                 case FeatureType.DualRangeMode:
@@ -456,7 +456,7 @@ namespace Renriren.Device
                 case FeatureType.PumpCal:
                     if (Read(278, 1))
                     {
-                        retVal = (ushort)AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
+                        retVal = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
                     }
                     break;
                 case FeatureType.ForceNVMSave:
@@ -734,11 +734,11 @@ namespace Renriren.Device
                     // Index 0 goes to register 372 and index 1 to register 370. This is the same
                     // order GetProcessValue reads them back in.
                     var n = (float[])val;
-                    if (!Write(372, Convert.ToSingle(n[0])))
+                    if (!Write(372, n[0]))
                     {
                         return false;
                     }
-                    if (!Write(370, Convert.ToSingle(n[1])))
+                    if (!Write(370, n[1]))
                     {
                         return false;
                     }

@@ -353,7 +353,7 @@ namespace Renriren.Device
         {
             // Loads characterisation from the database by key and writes it; the progress worker
             // passed in is not forwarded.
-            return SetGasCharacterisation((CharacterisationData) new CharacterisationData(this, id), null);
+            return SetGasCharacterisation(new CharacterisationData(this, id), null);
         }
 
         /// <summary>

@@ -48,14 +48,14 @@ namespace Renriren.Device
             {
                 // read status block
                 if (!Read(101, 4)) { return false; }
-                byte[] b = (byte[])MBComms.ResultBytes;
+                byte[] b = MBComms.ResultBytes;
                 Status1 = AppGlobals.UInt32FromBytes(b, 0);
                 Status2 = AppGlobals.UInt32FromBytes(b, 4);
                 for (Int32 index = 1; index <= 4; index++)
                 {
                     // Read 'Valid' flag
                     if (!Read(index * 1000 + 0, 1)) { return false; }
-                    b = (byte[])MBComms.ResultBytes;
+                    b = MBComms.ResultBytes;
                     // The first empty channel ends the read successfully, so later channels are
                     // not updated even if they are populated.
                     if (AppGlobals.UInt16FromBytes(b, 0) == 0)
@@ -65,17 +65,17 @@ namespace Renriren.Device
                     }
                     // read status
                     if (!Read(index * 1000 + 100, 2)) { return false; }
-                    b = (byte[])MBComms.ResultBytes;
+                    b = MBComms.ResultBytes;
                     get_ChannelData(index).Status = AppGlobals.UInt32FromBytes(b, 0);
 
                     // Read raw gas type
                     if (!Read(index * 1000 + 106, 1)) { return false; }
-                    set_RawGas(index, Convert.ToInt16(AppGlobals.UInt16FromBytes((byte[])MBComms.ResultBytes, 0)));
+                    set_RawGas(index, Convert.ToInt16(AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0)));
 
 
                     // Read actual reading/value
                     if (!Read(index * 1000 + 102, 2)) { return false; }
-                    set_Value(index, AppGlobals.FloatFromBytes((byte[])MBComms.ResultBytes, 0));
+                    set_Value(index, AppGlobals.FloatFromBytes(MBComms.ResultBytes, 0));
 
                 }
                 return true;

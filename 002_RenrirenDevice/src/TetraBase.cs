@@ -115,7 +115,7 @@ namespace Renriren.Device
             {
                 if (!Write(212, 4, ModbusComms.IntegerType.Int16)) { return ""; }
                 if (!Read(215, 32)) { return ""; }
-                return AppGlobals.StringFromBytes((byte[])MBComms.ResultBytes, 0, 64, true);
+                return AppGlobals.StringFromBytes(MBComms.ResultBytes, 0, 64, true);
             }
 
             /// <summary>
@@ -241,7 +241,7 @@ namespace Renriren.Device
                     Thread.Sleep(1000);
                     if (!Write(triggerreg, 1, ModbusComms.IntegerType.UInt16)) { return false; }
                     if (!Read(checkreg, 1)) { return false; }
-                    if (AppGlobals.Int16FromBytes((byte[])MBComms.ResultBytes, 0) == idleLogState) { break; }
+                    if (AppGlobals.Int16FromBytes(MBComms.ResultBytes, 0) == idleLogState) { break; }
                 }
                 // Clearing the trigger afterwards returns the log to normal operation.
                 if (!Write(triggerreg, 0, ModbusComms.IntegerType.UInt16)) return false;
@@ -319,14 +319,14 @@ namespace Renriren.Device
                     int channelBase = i * 1000;
                     if (!Read(channelBase + 0, 1)) { return false; }
                     // Byte 1 is the low byte of the big-endian valid register.
-                    if (AppGlobals.Int8FromBytes((byte[])MBComms.ResultBytes, 1) == 0)
+                    if (AppGlobals.Int8FromBytes(MBComms.ResultBytes, 1) == 0)
                     {
                         // empty channel
                         continue;
                     }
                     // 16 registers give 32 bytes: bytes 0..15 hold the name and 16..31 the unit.
                     if (!Read(channelBase + 301, 16)) { return false; }
-                    byte[] b = (byte[])MBComms.ResultBytes;
+                    byte[] b = MBComms.ResultBytes;
                     gasNames.Add(AppGlobals.StringFromBytes(b, 0, 16, true));
                     gasUnits.Add(AppGlobals.StringFromBytes(b, 16, 16, true));
                 }
@@ -338,7 +338,7 @@ namespace Renriren.Device
                 if (!Read(553, 1)) { return false; }
                 // The total only feeds the progress percentage; the loop below ends when a batch
                 // reports no entries.
-                TotalLogs = AppGlobals.UInt16FromBytes((byte[])MBComms.ResultBytes, 0);
+                TotalLogs = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
 
                 List<byte> currentBatch = new List<byte>();
                 while (true)
@@ -351,18 +351,18 @@ namespace Renriren.Device
                     if (!Read(501, 1)) { return false; }
                     // Only the count modulo 100 is kept, so a full batch of 100 reads as 0 and
                     // ends the loop.
-                    int curLog = AppGlobals.Int16FromBytes((byte[])MBComms.ResultBytes, 0) % 100;
+                    int curLog = AppGlobals.Int16FromBytes(MBComms.ResultBytes, 0) % 100;
                     // if there are no logs in this next batch thenwe're done!
                     if (curLog == 0) { break; }
 
                     // Next get next batch of 100 logs
                     if (!Read(502, (curLog * 4 * 2))) { return false; }
-                    currentBatch.AddRange((byte[])MBComms.ResultBytes);
+                    currentBatch.AddRange(MBComms.ResultBytes);
                     // Next check channel/PID/spares are valid, set individually invalid bytes to 0
                     for (int batchChannel = 0; batchChannel <= 3; batchChannel++)
                     {
                         if (!Read(544 + batchChannel, 2)) { return false; }
-                        int pidCheck = AppGlobals.Int32FromBytes((byte[])MBComms.ResultBytes, 0, true);
+                        int pidCheck = AppGlobals.Int32FromBytes(MBComms.ResultBytes, 0, true);
                         if (pidCheck != 0) { continue; }
                         // if here then PID == 0, so this current gas channel is not populated and we need to erase the data
                         for (int j = 0; j < currentBatch.Count; j++)
@@ -386,8 +386,8 @@ namespace Renriren.Device
                         if (!Read(542, 4)) { return false; }
                         // The 8 meta bytes at 542 are an interval (first 4) and an end time (last
                         // 4), which InterpretDataLog reads back from the front of the block.
-                        List<byte> first = ((byte[])MBComms.ResultBytes).Take(4).ToList();
-                        List<byte> second = ((byte[])MBComms.ResultBytes).Skip(4).ToList();
+                        List<byte> first = MBComms.ResultBytes.Take(4).ToList();
+                        List<byte> second = MBComms.ResultBytes.Skip(4).ToList();
                         List<byte> temp = new List<byte>();
                         temp.AddRange(first);
                         temp.AddRange(second);
@@ -426,7 +426,7 @@ namespace Renriren.Device
 
                 // get how many logs there are
                 if (!Read(333, 1)) { return false; }
-                TotalLogs = AppGlobals.UInt16FromBytes((byte[])MBComms.ResultBytes, 0);
+                TotalLogs = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 0);
 
                 // read logs in batches of 10 (itemIndex counts from 1)
                 for (int itemIndex = 1; itemIndex <= TotalLogs; itemIndex++)
@@ -446,8 +446,8 @@ namespace Renriren.Device
 
                     if (!Read(eventBlockAddress, 5)) { return false; }
 
-                    AddRawLog(((byte[])MBComms.ResultBytes));
-                    InterpretEventLog(((byte[])MBComms.ResultBytes), bgw);
+                    AddRawLog(MBComms.ResultBytes);
+                    InterpretEventLog(MBComms.ResultBytes, bgw);
 
                 }
 
@@ -980,12 +980,12 @@ namespace Renriren.Device
             {
                 case FeatureType.FieldZero:
                     Read(whittle + 200, 1);
-                    ret = (UInt16)AppGlobals.Int16FromBytes((byte[])MBComms.ResultBytes, 0);
+                    ret = (UInt16)AppGlobals.Int16FromBytes(MBComms.ResultBytes, 0);
                     break;
                 case FeatureType.FieldCal:
                 case FeatureType.ProdCal:
                     Read(whittle + 201, 1);
-                    ret = (UInt16)AppGlobals.Int16FromBytes((byte[])MBComms.ResultBytes, 0);
+                    ret = (UInt16)AppGlobals.Int16FromBytes(MBComms.ResultBytes, 0);
                     break;
             }
             return ret;
@@ -1034,7 +1034,7 @@ namespace Renriren.Device
                 // read to DateTime
                 if (Read(202, 2))
                 {
-                    sec = AppGlobals.CalcDate(AppGlobals.Int32FromBytes((byte[])MBComms.ResultBytes, 0, true));
+                    sec = AppGlobals.CalcDate(AppGlobals.Int32FromBytes(MBComms.ResultBytes, 0, true));
                 }
             }
             return sec;
@@ -1106,7 +1106,7 @@ namespace Renriren.Device
 
                 // startup/general 200 - 212
                 if (!Read(200, 13)) { return false; }
-                b = (byte[])MBComms.ResultBytes;
+                b = MBComms.ResultBytes;
                 StartupZero = AppGlobals.Int8FromBytes(b, 1);
                 Pumped = (TetraPumpSetting)AppGlobals.Int16FromBytes(b, 2);
                 DateTime a = AppGlobals.CalcDate(AppGlobals.Int32FromBytes(b, 4, true));
@@ -1122,7 +1122,7 @@ namespace Renriren.Device
 
                 // one button cal / data logging 249 - 261
                 if (!Read(249, 13)) { return false; }
-                b = (byte[])MBComms.ResultBytes;
+                b = MBComms.ResultBytes;
                 PumpmALimit = AppGlobals.FloatFromBytes(b, 0);
                 // Stored in seconds and shown in whole days, e.g. 2,592,000 s → 30.
                 OneButtonCalibrationInterval = Convert.ToUInt32(AppGlobals.UInt32FromBytes(b, 4) / 60 / 60 / 24);
