@@ -543,7 +543,7 @@ namespace Renriren.Device
         {
             if (!dt.HasValue)
             {
-                dt = new DateTime(1970, 1, 1);
+                dt = AppGlobals.BaseDate;
             }
 
             return false;

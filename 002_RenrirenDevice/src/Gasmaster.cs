@@ -137,7 +137,7 @@ namespace Renriren.Device
         public override bool SetDateTime(DateTime? dt = null)
         {
             if (dt == null)
-                dt = new DateTime(1970, 1, 1);
+                dt = AppGlobals.BaseDate;
             return true;
         }
         #endregion

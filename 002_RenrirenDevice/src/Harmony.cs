@@ -779,7 +779,7 @@ namespace Renriren.Device
         {
             if (!dt.HasValue)
             {
-                dt = new DateTime(1970, 1, 1);
+                dt = AppGlobals.BaseDate;
             }
             if (IsVirtual)
             {
@@ -806,7 +806,7 @@ namespace Renriren.Device
 
             // A missing date, or the placeholder used for it, keeps the channel's existing due
             // date rather than clearing it.
-            if (dt == new DateTime(1970, 1, 1) || !dt.HasValue)
+            if (dt == AppGlobals.BaseDate || !dt.HasValue)
             {
                 dt = AppGlobals.CalcDate(get_HarmonyChannel(idx - 1).CalDueDate);
             }
@@ -4496,7 +4496,7 @@ namespace Renriren.Device
                 DateOfManufacture = AppGlobals.CalcDate(AppGlobals.Int32FromBytes(result, 64));
 
                 // If the date reads as before 1970, read it with the other byte order
-                if (DateOfManufacture < new DateTime(1970, 1, 1))
+                if (DateOfManufacture < AppGlobals.BaseDate)
                 {
                     DateOfManufacture = AppGlobals.CalcDate(AppGlobals.Int32FromBytes(result, 64, false));
                 }

@@ -458,10 +458,10 @@ namespace Renriren.Device
 		{
 			// Null and the 1970 epoch both mean "use the local time now".
 			if (!(dt.HasValue))
-				dt = new DateTime(1970, 1, 1);
+				dt = AppGlobals.BaseDate;
 			if (IsVirtual) return true; 
 			bool b = false;
-			if (dt == new DateTime(1970, 1, 1))
+			if (dt == AppGlobals.BaseDate)
 				dt = DateTime.Now;
 			if (IsVirtual) return true;
 			// Sent as a 32-bit count of seconds computed by CalcSecs, in the same form that
@@ -651,7 +651,7 @@ namespace Renriren.Device
 				}
 				nlist.Add(new NotificationData(this, t, cat));
 			}
-			if (IQOperational.Alarm1State > 0 || IQOperational.Alarm2State > 0) nlist.Add(new NotificationData(this, NotificationType.InAlarm, 3));
+			if (IQOperational.Alarm1State > 0 || IQOperational.Alarm2State > 0) nlist.Add(new NotificationData(this, NotificationType.InAlarm, (int)NotificationListType.AlarmNotification));
 			// CalDue replaces CalNag. Only the first CalNag entry is removed.
 			if (calDue)
 			{
@@ -672,10 +672,10 @@ namespace Renriren.Device
 				case Status.Nag:
 					break;
 				case Status.Warning:
-					nlist.Add(new NotificationData(this, NotificationType.InWarning, 2));
+					nlist.Add(new NotificationData(this, NotificationType.InWarning, (int)NotificationListType.WarningNotification));
 					break;
 				case Status.Fault:
-					nlist.Add(new NotificationData(this, NotificationType.InFault, 3));
+					nlist.Add(new NotificationData(this, NotificationType.InFault, (int)NotificationListType.AlarmNotification));
 					break;
 				default:
 					break;

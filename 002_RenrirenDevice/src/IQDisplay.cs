@@ -581,7 +581,7 @@ namespace Renriren.Device
                     Status2 = Renriren.Device.AppGlobals.UInt32FromBytes(MBComms.ResultBytes, 4);
                     if (Status1 > 0 || Status2 > 0)
                     {
-                        notificationInfoList.Add(new NotificationData(this, NotificationType.InFault, 3));
+                        notificationInfoList.Add(new NotificationData(this, NotificationType.InFault, (int)NotificationListType.AlarmNotification));
                     }
                 }
 

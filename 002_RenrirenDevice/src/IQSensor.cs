@@ -248,7 +248,7 @@ namespace Renriren.Device
 
                 if ((IQSensorOperational.Status1 != 0) || (IQSensorOperational.Status2 != 0))
                 {
-                    notifications.Add(new NotificationData(this, NotificationType.InFault, 3));
+                    notifications.Add(new NotificationData(this, NotificationType.InFault, (int)NotificationListType.AlarmNotification));
                 }
 
                 if (IQSensorOperational.PositiveSafety != 0)

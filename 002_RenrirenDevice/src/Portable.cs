@@ -28,7 +28,7 @@ namespace Renriren.Device
             {
                 // A missing date becomes 1970-01-01 before the call reaches the throw, so an
                 // override can rely on the same default.
-                dt = new DateTime(1970, 1, 1);
+                dt = AppGlobals.BaseDate;
             }
             throw new UnoverriddenException();
         }

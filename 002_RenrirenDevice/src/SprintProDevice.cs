@@ -371,7 +371,7 @@ namespace Renriren.Device
         {
             // The epoch here has Unspecified kind, so the device time is compared directly against
             // local DateTime.Now without any zone conversion.
-            DateTime dateTime = new DateTime(1970, 1, 1, 0, 0, 0, 0);
+            DateTime dateTime = AppGlobals.BaseDate;
             dateTime = dateTime.AddSeconds(Convert.ToDouble(unixTimeStamp));
             return dateTime;
         }

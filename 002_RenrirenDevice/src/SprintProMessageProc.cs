@@ -133,9 +133,9 @@ namespace Renriren.Device
                     // Only worry about adjusting the settings if it isn't connected
                     sprintProPort = new SerialPort();
                     sprintProPort.BaudRate = baudRate;
-                    sprintProPort.StopBits = StopBits.One;
-                    sprintProPort.Parity = Parity.None;
-                    sprintProPort.DataBits = 8;
+                    sprintProPort.StopBits = stopBits;
+                    sprintProPort.Parity = parity;
+                    sprintProPort.DataBits = dataBits;
                     sprintProPort.PortName = sprintProPortName;
                 }
 
@@ -208,9 +208,9 @@ namespace Renriren.Device
             {
                 sprintProPort = new SerialPort();
                 sprintProPort.BaudRate = baudRate;
-                sprintProPort.StopBits = StopBits.One;
-                sprintProPort.Parity = Parity.None;
-                sprintProPort.DataBits = 8;
+                sprintProPort.StopBits = stopBits;
+                sprintProPort.Parity = parity;
+                sprintProPort.DataBits = dataBits;
                 sprintProPort.PortName = sprintProPortName;
 
                 deviceName = sprintProUsbCommsProvider.ProvideDeviceName();
@@ -1084,7 +1084,7 @@ namespace Renriren.Device
                 response = TalkToDevice(message);
             }
 
-            if (IsBusy(response)) return -1;
+            if (IsBusy(response)) return busy;
 
             if (string.IsNullOrEmpty(response))
             {

@@ -1018,10 +1018,10 @@ namespace Renriren.Device
         /// </summary>
         public override bool SetCalDueDate(int idx, DateTime? dt)
         {
-            if (dt == null) { dt = new DateTime(1970, 01, 01); }
+            if (dt == null) { dt = AppGlobals.BaseDate; }
             int whittle = idx * 1000;
             TimeSpan sec;
-            sec = (DateTime)dt - new DateTime(1970, 1, 1);
+            sec = (DateTime)dt - AppGlobals.BaseDate;
             if (!Write(whittle + 203, Convert.ToInt32(sec.TotalSeconds), ModbusComms.IntegerType.UInt32)) { return false; }
             return true;
         }
@@ -1044,8 +1044,8 @@ namespace Renriren.Device
         {
             // A null date and the epoch both end up as the current time, and anything before 2010
             // is raised to 2010. The device never gets an earlier time.
-            if (dt == null) { dt = new DateTime(1970, 1, 1, 0, 0, 0); }
-            if (dt == new DateTime(1970, 1, 1)) { dt = DateTime.Now; }
+            if (dt == null) { dt = AppGlobals.BaseDate; }
+            if (dt == AppGlobals.BaseDate) { dt = DateTime.Now; }
             if (dt < new DateTime(2010, 1, 1)) { dt = new DateTime(2010, 1, 1); }
             if (!Write(202, AppGlobals.CalcSecs((DateTime)dt), ModbusComms.IntegerType.UInt32)) { return false; }
             // The NVM save keeps the new time; it adds the 1 s pause from SetProcessState.
