@@ -433,7 +433,7 @@ Public Class GasmasterConfigurationDocument
                                       ' Keep these four labels in step with the four values in
                                       ' each cell at 389 to 418.
                                       p.AppendBoldLine("On Threshold")
-                                      p.AppendBoldLine("Semse")
+                                      p.AppendBoldLine("Sense")
                                       p.AppendBoldLine("Type")
                                       p.AppendBoldLine("Energisation")
                                   End Sub)
