@@ -35,7 +35,7 @@ Public Class confSprintFuels
         ' The instrument holds ten fuel slots, indexes 0 to 9.
         For index = 0 To 9
             Dim SprintFuel As Renriren.Device.FuelData = Sprint.SprintConfiguration.get_FuelData(index)
-            If fuel.ID = SprintFuel.ID Then
+            If SprintFuel IsNot Nothing AndAlso fuel.ID = SprintFuel.ID Then
                 Return True
             End If
         Next
