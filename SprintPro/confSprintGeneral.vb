@@ -30,7 +30,7 @@ Public Class confSprintGeneral
         With Me.Sprint.SprintConfiguration
 
 
-            Me.cmbFuelSelection.InitValue(.FuelSelection)
+            Me.cmbFuelSelection.InitValue(Me.cmbFuelSelection.GetIndexByTag(CInt(.FuelSelection)))
             Me.cmbBacklight.InitValue(.BacklightLevel)
             Me.nudTimeout.InitValue(.AutoOffTimeout)
             Me.cmbEfficiency.InitValue(.Efficiency)
@@ -128,7 +128,7 @@ Public Class confSprintGeneral
         'Write-back all data to the config data structure
 
         With Me.Sprint.SprintConfiguration
-            .FuelSelection = Me.cmbFuelSelection.SelectedIndex
+            .FuelSelection = If(Me.cmbFuelSelection.SelectedTag, .FuelSelection)
             .BacklightLevel = Me.cmbBacklight.SelectedIndex
             .AutoOffTimeout = Convert.ToInt16(Me.nudTimeout.Value)
             .Efficiency = Me.cmbEfficiency.SelectedIndex
