@@ -5,6 +5,8 @@ Imports Renriren.Controls.AppGlobalsModule
 Public Class pgSprintConfiguration
     Inherits ConfigPage
 
+    Private WriteSucceeded As Boolean
+
 
     Public Overrides Sub Init()
         'Ensure that all child controls are disabled until loaded
@@ -45,6 +47,8 @@ Public Class pgSprintConfiguration
     End Sub
 
     Private Sub bgwInit_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwInit.RunWorkerCompleted
+        If e.Error IsNot Nothing OrElse Not CBool(e.Result) Then Return
+
         ' Paired with ResumeDrawing below so the three sections appear together.
         SuspendDrawing(Nothing)
 
@@ -88,14 +92,16 @@ Public Class pgSprintConfiguration
         Next
 
         Progress.InitProgress(Sections.Count, LoadStr("WritingToDevice"))
+        WriteSucceeded = False
         bgwWrite.RunWorkerAsync()
         ' This blocks until the progress dialog closes, so the re-read below starts after the
         ' write.
         Progress.ShowDialog()
+        Progress.Dispose()
 
         If Not bgwInit.IsBusy Then bgwInit.RunWorkerAsync()
 
-        Return True
+        Return WriteSucceeded
     End Function
 
     Private Sub bgwWrite_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwWrite.DoWork
@@ -114,6 +120,7 @@ Public Class pgSprintConfiguration
     End Sub
 
     Private Sub bgwWrite_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwWrite.RunWorkerCompleted
-        Progress.SetResult(If(e.Result, "Completed", "Failed"), e.Result)
+        WriteSucceeded = e.Error Is Nothing AndAlso CBool(e.Result)
+        Progress.SetResult(If(WriteSucceeded, "Completed", "Failed"), WriteSucceeded)
     End Sub
 End Class
