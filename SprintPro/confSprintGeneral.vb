@@ -94,7 +94,7 @@ Public Class confSprintGeneral
         With Me.cmbFuelSelection
             .Items.Clear()
             For i As Integer = 0 To 9
-                Dim tmpName As String = Sprint.SprintConfiguration.get_FuelData(i).Name
+                Dim tmpName As String = Sprint.SprintConfiguration.get_FuelData(i)?.Name
                 If tmpName <> "" Then
                     .AddItem(tmpName, i)
                 End If
