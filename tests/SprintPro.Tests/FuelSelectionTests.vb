@@ -47,4 +47,26 @@ Public Class FuelSelectionTests
         Assert.Equal(6.0F, slots(3).get_Constants(3))
     End Sub
 
+    ''' <summary>
+    ''' The General section lists only the named fuel slots, so an empty slot before the chosen
+    ''' fuel shifts list positions: the choice is shown and written by its slot number.
+    ''' </summary>
+    <Fact>
+    Public Sub TheChosenFuelIsShownAndWrittenByItsSlotPastAnEmptySlot()
+        Dim dev As New SprintV()
+        dev.SprintConfiguration.set_FuelData(1, New FuelData(2, "Propane", New Single(7) {}))
+        dev.SprintConfiguration.set_FuelData(2, New FuelData(5, "Light Oil", New Single(7) {}))
+        dev.SprintConfiguration.FuelSelection = 2
+
+        Dim section As New confSprintGeneral() With {.Device = dev}
+        section.Init()
+        Dim fuels = DirectCast(section.Controls.Find("cmbFuelSelection", True)(0), Renriren.Controls.ComboBox)
+        Assert.Equal("Light Oil", fuels.Text)
+        Assert.False(section.IsChanged)
+
+        fuels.SelectedIndex = 0
+        section.ToDataStructure()
+        Assert.Equal(1S, dev.SprintConfiguration.FuelSelection)
+    End Sub
+
 End Class
