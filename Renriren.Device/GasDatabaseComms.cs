@@ -41,9 +41,8 @@ namespace Renriren.Device
 					if (Version != null && Version.Contains("V"))
 					{
 						string[] parts = Version.Replace("V", "").Split('.');
-						// A version with no dot, such as "V3", has no second part, so reading the
-						// minor number throws.
-						int.TryParse(parts[1]?.ToString(), out val);
+						// A version with no dot, such as "V3", has no second part and gives minor 0.
+						int.TryParse(parts.ElementAtOrDefault(1), out val);
 					}
 					return val;
 				}

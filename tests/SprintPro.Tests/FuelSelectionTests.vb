@@ -69,4 +69,23 @@ Public Class FuelSelectionTests
         Assert.Equal(1S, dev.SprintConfiguration.FuelSelection)
     End Sub
 
+    ''' <summary>
+    ''' Of the gas databases in the folder the newest is used; a version with no minor part counts
+    ''' as minor 0.
+    ''' </summary>
+    <Fact>
+    Public Sub TheNewestGasDatabaseIsUsedWhenAVersionHasNoMinorPart()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "SprintV V1.mdb"), "")
+        File.WriteAllText(Path.Combine(folder, "SprintV V1.2.mdb"), "")
+        GasDatabaseComms.FolderPath = folder
+        Try
+            Assert.Equal("V1.2", New SprintVDatabaseComms(New JetSqlite.JetSqliteConnectionFactory()).FileDetails.Version)
+        Finally
+            GasDatabaseComms.FolderPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Databases")
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
