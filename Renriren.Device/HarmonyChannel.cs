@@ -47,7 +47,7 @@ namespace Renriren.Device
 		public Int16 BumpTestGroup { get; set; }
 		public Int16 FollowOnCalEnable { get; set; }
 		public Int16 BumpTestLimits { get; set; }
-		public Int16 CalInterval { get; set; }
+		public UInt16 CalInterval { get; set; }
 		public float PIDCorrectionFactor { get; set; }
 		public float AmbientGasLevel { get; set; }
 		#endregion
@@ -122,9 +122,8 @@ namespace Renriren.Device
 
 			reg = MBComms.ResultBytes;
 			// The device holds the calibration interval in seconds. For example, 15,552,000
-			// divided by 86,400 gives 180 days. Convert.ToInt16 rounds the result and throws if it
-			// is over 32,767.
-			CalInterval = Convert.ToInt16(AppGlobals.UInt32FromBytes(reg, 0) / 86400d);
+			// divided by 86,400 gives 180 days; the all-ones default gives 49,710.
+			CalInterval = Convert.ToUInt16(AppGlobals.UInt32FromBytes(reg, 0) / 86400d);
 			LastCalSuccess = AppGlobals.Int16FromBytes(reg, 4);
 			SerialBumpLimit = AppGlobals.Int16FromBytes(reg, 6);
 			SerialBumpInterval = AppGlobals.Int16FromBytes(reg, 8);
