@@ -406,7 +406,7 @@ namespace Renriren.Device
 				case FeatureType.FieldCal:
 					if (Read(3000, 8))
 					{
-						b = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 10);
+						b = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 8);
 						StateTimeout = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 14);
 					}
 					break;
@@ -422,7 +422,7 @@ namespace Renriren.Device
 				case FeatureType.ProdCal:
 					if (Read(3000, 8))
 					{
-						b = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 12);
+						b = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 10);
 						StateTimeout = AppGlobals.UInt16FromBytes(MBComms.ResultBytes, 14);
 					}
 					break;
