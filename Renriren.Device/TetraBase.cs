@@ -378,9 +378,8 @@ namespace Renriren.Device
                             currentBatch[j] = (byte)0;
                         }
                     }
-                    // Batches are only stored when the count is below 10. Otherwise currentBatch
-                    // keeps growing and is carried into the next pass.
-                    if (curLog < 10)
+                    // Each batch is stored with its own meta block as soon as it is read.
+                    if (currentBatch.Count > 0)
                     {
                         // prefix the batch with the 8-byte meta-data block
                         if (!Read(542, 4)) { return false; }
