@@ -803,6 +803,8 @@ namespace Renriren.Device
         public bool OpenPort()
         {
             bool retval = false;
+            if (sprintProPort == null)
+                sprintProPort = new SerialPort(COMPort, baudRate, parity, dataBits, stopBits);
             if (!sprintProPort.IsOpen)
             {
                 try
