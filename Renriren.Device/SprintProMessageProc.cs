@@ -398,7 +398,8 @@ namespace Renriren.Device
                             string messageOut;
                             if (messagesOut.TryDequeue(out messageOut))
                             {
-                                // Send the pump message
+                                // Send the pump message; the input reader skips its echo
+                                currentCommand = messageOut;
                                 if (sprintProPort != null)
                                     sprintProPort.WriteLine(messageOut);
                                 else
@@ -466,9 +467,8 @@ namespace Renriren.Device
                             if (!string.IsNullOrEmpty(tempKey))
                                 key = tempKey;
 
-                            // Lines containing currentCommand are treated as the command echo and
-                            // skipped, except for "V?" lines. While currentCommand is empty, every
-                            // line contains it, so only "V?" lines get through.
+                            // Lines containing currentCommand, the last command sent, are treated
+                            // as the command echo and skipped, except for "V?" lines.
                             if (!lineOut.Contains(currentCommand) || lineOut.Contains("V?"))
                             {
                                 if (lineOut.Contains(EndPrompt))
