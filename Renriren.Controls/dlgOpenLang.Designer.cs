@@ -11,13 +11,18 @@ namespace Renriren.Controls
         internal Label lblMessage;
         internal TableLayoutPanel tlpMessage;
         internal ComboBox cmbLanguage;
-        private List<Renriren.Device.LanguageInfo> Languages;
+        private List<Renriren.Device.LanguageInfo> Languages = new List<Renriren.Device.LanguageInfo>();
 
         public int Result { get; set; }
 
         public dlgOpenLang()
         {
             InitializeComponent();
+        }
+
+        public dlgOpenLang(List<Renriren.Device.LanguageInfo> languages) : this()
+        {
+            Languages = languages;
         }
 
         private void dlgOpenLang_Load(object sender, EventArgs e)
