@@ -216,8 +216,14 @@ namespace Renriren.Controls
             {
                 if (value)
                 {
-                    // decimal.Parse throws if Text still carries a unit suffix or is not a number.
-                    this.Tag = decimal.Parse(this.Text);
+                    // The " unit" suffix is removed as in the getter; decimal.Parse throws if the
+                    // rest is not a number.
+                    var text = Text;
+                    if (!string.IsNullOrEmpty(UnitString))
+                    {
+                        text = text.Replace(" " + UnitString, "");
+                    }
+                    this.Tag = decimal.Parse(text);
                 }
             }
         }
